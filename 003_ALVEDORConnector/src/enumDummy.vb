@@ -1,0 +1,7 @@
+''' <summary>
+''' The only member, dummy, has value 0.
+''' </summary>
+Public Enum enumDummy
+
+    dummy
+End Enum

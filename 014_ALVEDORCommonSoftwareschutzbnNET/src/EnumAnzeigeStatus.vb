@@ -1,0 +1,25 @@
+''' <summary>
+''' Demo is 0, so an unset status means Demo. The other members follow as 1 to 4.
+''' </summary>
+Public Enum EnumAnzeigeStatus
+    ''' <summary>
+    ''' Alle Funktionen sind gesperrt. Im Dialog kann eine Lizenz aktivert werden.
+    ''' </summary>
+    Demo = 0
+    ''' <summary>
+    ''' Wird nur für allgemeine Lizenz gefrdert. Im Dialog kann eine Lizenz aktivert werden.
+    ''' </summary>
+    AktivierungNötig
+    ''' <summary>
+    ''' Es sind viele Funktionen einsetzbar. Im Dialog kann ein Update angezeigt werden.
+    ''' </summary>
+    StandardAnzeige
+    ''' <summary>
+    ''' Es sind viele Funktionen einsetzbar. Der Dialog zeigt nur Serienummer, Updatenummer keine Links zu Dialogen.
+    ''' </summary>
+    StandardAnzeigeOhneUmzug
+    ''' <summary>
+    ''' Anforderung eines Addressupdates
+    ''' </summary>
+    AdresseingabeDongel
+End Enum

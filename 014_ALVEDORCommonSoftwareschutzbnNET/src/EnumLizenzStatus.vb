@@ -1,0 +1,17 @@
+''' <summary>
+''' OhneAktivierung is 0 and is the default. Fehlerhaft is 2.
+''' </summary>
+Public Enum EnumLizenzStatus
+    ''' <summary>
+    ''' Für Lizenzen muß keine Freischaltung beantragt werden
+    ''' </summary>
+    OhneAktivierung
+    ''' <summary>
+    ''' Für Lizenz muß ein Freischaltcode vom Hersteller angefordert werden
+    ''' </summary>
+    MitAktivierung
+    ''' <summary>
+    ''' In der Lizenzdatei sind Widersprüche enthalten. Es kann keine gültige Lizenz abgeleitet werden
+    ''' </summary>
+    Fehlerhaft
+End Enum

@@ -1,0 +1,13 @@
+using System;
+
+namespace Alvedor.Communication
+{
+    internal interface IRandomRetryDelay
+    {
+        #region methods
+
+        TimeSpan GetRetryDelay();
+
+        #endregion
+    }
+}

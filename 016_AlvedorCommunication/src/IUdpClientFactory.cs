@@ -1,0 +1,11 @@
+namespace Alvedor.Communication
+{
+    internal interface IUdpClientFactory
+    {
+        #region methods
+
+        IUdpClient Create(int serverPort);
+
+        #endregion
+    }
+}
