@@ -1,0 +1,19 @@
+#!/usr/bin/env bash
+# Startet die Suite: baut bei Bedarf, legt die SQLite-Dateien aus data/*.sql an und führt Start.exe aus.
+# Aufruf: ./start.sh <Befehl> [Argumente]   (ohne Befehl: Liste der Befehle)
+set -e
+ROOT="$(cd "$(dirname "$0")" && pwd)"
+export MONO_IOMAP=all
+export ProgramFiles="$ROOT/run"
+export ALVEDOR_DATA="${ALVEDOR_DATA:-$ROOT/data/}"
+EXE="$ROOT/run/bnwinlocal/bin/Start.exe"
+if [ ! -f "$EXE" ] || [ -n "$(find "$ROOT" -newer "$EXE" \( -name '*.vb' -o -name '*.cs' -o -name '*.*proj' -o -name '*.resx' \) -not -path '*/obj/*' -not -path '*/bin/*' -print -quit)" ]; then
+  dotnet build "$ROOT/ALVEDOR.sln" -v q -nologo >&2
+fi
+mkdir -p "$ROOT/run/bnwinlocal/log"
+for sql in "$ROOT"/data/*.sql; do
+  [ -e "$sql" ] || continue
+  db="${sql%.sql}.db"
+  [ -f "$db" ] || sqlite3 "$db" < "$sql"
+done
+exec mono "$EXE" "$@"

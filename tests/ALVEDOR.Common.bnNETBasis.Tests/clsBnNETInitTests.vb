@@ -1,0 +1,32 @@
+Public Class clsBnNETInitTests
+
+    <Fact>
+    Public Sub LoginInfo_liefert_Firma_und_Benutzer()
+        clsBnNETInit.ResetLoginInfo()
+        clsBnNETInit.LoginInfo = "F01" & vbTab & "U7"
+        Assert.Equal("F01", clsBnNETInit.FirmenID)
+        Assert.Equal("U7", clsBnNETInit.BenutzerID)
+
+        ' Ohne Tabulator ist der Wert allein der Benutzer.
+        clsBnNETInit.ResetLoginInfo()
+        clsBnNETInit.LoginInfo = "U8"
+        Assert.Equal("", clsBnNETInit.FirmenID)
+        Assert.Equal("U8", clsBnNETInit.BenutzerID)
+    End Sub
+
+    <Fact>
+    Public Sub Verschluesselung_kehrt_um()
+        Dim sGeheim As String = Security.encryptString("Hallo Welt")
+        Assert.NotEqual("Hallo Welt", sGeheim)
+        Assert.Equal("Hallo Welt", Security.decryptString(sGeheim))
+    End Sub
+
+    <Fact>
+    Public Sub Kalenderwoche_nach_ISO()
+#Disable Warning BC40008
+        Assert.Equal(53, clsBnNETRessources.getKW(New Date(2021, 1, 1)))
+        Assert.Equal(1, clsBnNETRessources.getKW(New Date(2024, 12, 30)))
+#Enable Warning BC40008
+    End Sub
+
+End Class
