@@ -86,7 +86,7 @@ Public Class bnNETUnitInput
     ''' <param name="bEigeneGrundDaten">Sollen die Anwenderdaten vom Anwenderdatenpfad (True) oder die Daten aus dem bnNET-Pool (False) verwendet werden?</param>
     ''' <param name="sParam">Übergebene Parameter</param>
     ''' <returns>True, falls die Initialisierung erfolgreich war, sonst False</returns>
-    Public Function Init(ByVal sAppPath As String, ByVal sLoginInfo As String, ByVal bEigeneGrundDaten As Boolean, ByRef sParam As String) As Boolean
+    Public Function Init(ByVal sAppPath As String, ByVal sLoginInfo As String, ByVal bEigeneGrundDaten As Boolean, ByRef sParam As String) As Boolean Implements clsBnNETInit.IBnInit.Init
         Return Init(New clsBnNETInit(sAppPath, sLoginInfo, bEigeneGrundDaten, sParam), sParam)
     End Function
 
@@ -117,6 +117,7 @@ Public Class bnNETUnitInput
                 Call EinheitenLaden()
                 bUnitsLoaded = True
             End If
+            Return True
 
         Catch ex As Exception
             ' After a failure the cursor is reset and the connection and recordset are dropped, so

@@ -144,11 +144,11 @@ Public Class clsJoined
         MonteursteuerungMonteure
         MonteursteuerungOrt
         ''' <summary>
-        ''' Ort, PLZ and Strasse all equal 2, so HauptlagerRohstoffVorhanden becomes 3.
+        ''' Ort, PLZ and Strasse all equal 2; HauptlagerRohstoffVorhanden is the weight query at index 2.
         ''' </summary>
         MonteursteuerungPLZ = 2
         MonteursteuerungStrasse = 2
-        HauptlagerRohstoffVorhanden
+        HauptlagerRohstoffVorhanden = 2
     End Enum
 
 End Class

@@ -51,7 +51,7 @@ Public Class bnNETFilterleiste
     ''' Ein Filter soll bearbeitet werden
     ''' </summary>
     ''' <param name="oFeld">Zugehöriges Filterfeld</param>
-    Friend Event OnFilterEdit(ByRef oFeld As ALVEDOR.Common.Controls.bnNETControls.bnNETListBox.clsFilterManagerFeld)
+    Friend Event OnFilterEdit(ByRef oFeld As clsFilterManagerFeld)
 
     ''' <summary>
     ''' Es soll ein neuer Filter hinzugefügt werden
@@ -66,7 +66,7 @@ Public Class bnNETFilterleiste
     ''' </summary>
     ''' <param name="oFeld">Zugehöriges Filterfeld</param>
     ''' <remarks></remarks>
-    Friend Event OnNewFilterSelected(ByRef oFeld As ALVEDOR.Common.Controls.bnNETControls.bnNETListBox.clsFilterManagerFeld)
+    Friend Event OnNewFilterSelected(ByRef oFeld As clsFilterManagerFeld)
 
     Public Event OnFilterChanged()
 #End Region

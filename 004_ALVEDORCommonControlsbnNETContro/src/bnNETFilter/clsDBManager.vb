@@ -678,7 +678,7 @@ Friend Class clsDBManager
         Dim bNeedsappostroph As Boolean = False
 
         Select Case oDBParameter.SpaltenTyp
-            Case "nvarchar", "smalldatetime", "ntext"
+            Case "nvarchar", "smalldatetime", "ntext", "text"
                 bNeedsappostroph = True
             Case Else
                 bNeedsappostroph = False

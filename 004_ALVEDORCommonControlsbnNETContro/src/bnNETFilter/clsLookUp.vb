@@ -393,7 +393,6 @@ Namespace bnNETFilter
                     While Not .EOF
                         ' The text takes the form "(PersonalNr) Name", for example "(12) Name",
                         ' and sorting follows the name because of the query.
-                        _Lookup.Rows.Add(0, 0, 0, "(" & .Field("PersonalNr") & ") " & .Field("Name"), True, index)
                         ' id16 is an Int16 column, so PersonalNr is folded into its range with Mod
                         ' 32767. For example, 40000 gives 7233. Two different numbers can
                         ' therefore share an id16, while id32 and float keep the full PersonalNr.
@@ -433,9 +432,8 @@ Namespace bnNETFilter
             Try
                 With ConnRS
                     While Not .EOF
-                        ' Only id32 and float carry AbtNr; id16 is 0 for every department. The
-                        ' text takes the form "(AbtNr) AbtText", for example "(5) Service".
-                        _Lookup.Rows.Add(0, .Field("AbtNr"), .Field("AbtNr"), "(" & .Field("AbtNr") & ") " & .Field("AbtText"), True, index)
+                        ' The text takes the form "(AbtNr) AbtText", for example "(5) Service".
+                        _Lookup.Rows.Add(CShort(.Field("AbtNr")), .Field("AbtNr"), .Field("AbtNr"), "(" & .Field("AbtNr") & ") " & .Field("AbtText"), True, index)
                         .MoveNext()
                     End While
                 End With

@@ -19,7 +19,7 @@ Friend Class ucFilterFuerStrukturierteDaten
     Private _Werte As List(Of String)
     Private _DbParameter As clsDbParameter
     Private _DataTable As DataTable
-    Public Sub bnFilterAuslesen()
+    Public Sub bnFilterAuslesen() Implements IBnNETFilterControl.bnFilterAuslesen
         Dim row As Row
 
         ' _Werte is the same List instance the caller passed to bnFilterInitialisieren, so
