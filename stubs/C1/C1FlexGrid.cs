@@ -562,16 +562,18 @@ namespace C1.Win.C1FlexGrid
     public class Column : RowCol
     {
         private string _caption = "";
-        private int _width = 100;
+        private int _width = -1;
         internal Column(C1FlexGrid grid) : base(grid) { }
         public string Name { get; set; } = "";
         public string Caption { get { return _caption; } set { _caption = value ?? ""; Grid.Invalidate(); } }
-        public int Width { get { return _width; } set { _width = value < 0 ? 100 : value; Grid.Invalidate(); } }
-        public int WidthDisplay { get { return Visible ? _width : 0; } }
+        /// <summary>Width in pixels; a negative value stands for the default (17 for a fixed column, else 100).</summary>
+        public int Width { get { return _width >= 0 ? _width : Index < Grid.Cols.Fixed ? 17 : 100; } set { _width = value < 0 ? -1 : value; Grid.Invalidate(); } }
+        public int WidthDisplay { get { return Visible ? Width : 0; } }
         /// <summary>Left edge of the column in the unscrolled grid.</summary>
         public int Left { get { int x = 0; foreach (Column c in Grid.Cols) { if (c == this) break; x += c.WidthDisplay; } return x; } }
         public AllowFiltering AllowFiltering { get; set; } = AllowFiltering.Default;
-        public IC1ColumnFilter Filter { get; set; }
+        public IC1ColumnFilter Filter { get { return _filter; } set { _filter = value; Grid.Invalidate(); } }
+        private IC1ColumnFilter _filter;
         /// <summary>The filter the column uses, or Nothing where filtering is off for it.</summary>
         public IC1ColumnFilter ActiveFilter { get { return AllowFiltering == AllowFiltering.None ? null : Filter; } }
     }

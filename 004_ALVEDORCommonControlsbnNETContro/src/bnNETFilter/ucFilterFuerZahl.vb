@@ -22,6 +22,11 @@ Friend Class ucFilterFuerZahl
     Public Sub New()
         Me.BackColor = Color.White
         Me.Size = New Size(253, 96)
+        chkOhneWert.Name = "chkOhneWert"
+        cboOperator1.Name = "cboOperator1"
+        cboOperator2.Name = "cboOperator2"
+        txtWert1.Name = "txtWert1"
+        txtWert2.Name = "txtWert2"
         chkOhneWert.Text = "ohne Wert"
         chkOhneWert.SetBounds(12, 8, 200, 22)
         cboOperator1.Items.AddRange(New Object() {">=", ">", "=", "<>"})
