@@ -15,8 +15,12 @@ End Class
 ''' <summary>
 ''' Passing True makes any reference to this class a compile error, not just a warning.
 ''' </summary>
+#If BNNETBASICS Then
+Partial Public Class clsBnNETErrorLog
+#Else
 <Obsolete("bnNETBasics.dll benutzen", True)>
-Public Class clsBnNETErrorLog
+Friend Class clsBnNETErrorLog
+#End If
     Private Const LOGS = "log"
     Private Shared m_oInit As clsBnNETInit
     Private Shared oSilentModeMethodsSignedUp As New Dictionary(Of String, clsSilentModeError) 'Liste mit allen Instanzen bzw Methoden, die die Fehler Message und SilentMode benutzen

@@ -5,8 +5,12 @@ Imports System.Windows.Forms
 
 
 
+#If BNNETBASICS Then
+Partial Public Class clsBnNETRessources
+#Else
 <Obsolete("bnNETBasics.dll benutzen", False)> _
-Public Class clsBnNETRessources
+Friend Class clsBnNETRessources
+#End If
 
 	Public Enum enuCursors
 		ContextMenu = 1

@@ -1,7 +1,11 @@
 Imports System.Windows.Forms
 
+#If BNNETBASICS Then
+Partial Public Class clsBnNETUserRights
+#Else
 <Obsolete("bnNETBasics.dll benutzen", True)> _
-Public Class clsBnNETUserRights
+Friend Class clsBnNETUserRights
+#End If
     '----------------------------------------------------------------------------------------------------------------------------------
 	'	Klassenmodul:		clsBnNETUserRights
 	'
