@@ -175,7 +175,7 @@ unsigned GetPrivateProfileStringA(const char *app, const char *key, const char *
     return (unsigned)strlen(buf);
 }
 
-int WritePrivateProfileStringA(const char *app, const char *key, const char *value, const char *file)
+long WritePrivateProfileStringA(const char *app, const char *key, const char *value, const char *file)
 {
     char path[4096], sect[1024], k[1024];
     char **lines;
