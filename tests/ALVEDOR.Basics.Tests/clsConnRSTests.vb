@@ -121,4 +121,31 @@ Public Class clsConnRSTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub Tabellen_einer_zweiten_Datenbank_werden_mit_ihrer_Datei_verbunden()
+        Using oOrdner As New Testordner, oDB As New clsConnDB, oRS As New clsConnRS
+            File.WriteAllText(oOrdner.Pfad & "bnContrl.ini", "[Datenbanken]" & vbCrLf & "Lagerbasis=Lager.db" & vbCrLf)
+            Using oLager As New clsConnDB(oOrdner.Datenbank("Lager.db"))
+                oLager.ExecuteSQL("CREATE TABLE Artikel (ArtNr TEXT, Bezeichnung TEXT)")
+                oLager.ExecuteSQL("INSERT INTO Artikel VALUES ('A1', 'Schraube')")
+            End Using
+            oDB.OpenDatabase(oOrdner.Datenbank("Haupt.db"))
+            oDB.ExecuteSQL("CREATE TABLE Bestand (ArtNr TEXT, Menge INT)")
+            oDB.ExecuteSQL("INSERT INTO Bestand VALUES ('A1', 5)")
+
+            clsBnNETInit.ResetAppPath()
+            clsBnNETInit.AppPath = oOrdner.Pfad
+            Dim sSQL As String = "SELECT Artikel.Bezeichnung, Bestand.Menge FROM Bestand INNER JOIN Artikel ON Artikel.ArtNr = Bestand.ArtNr"
+            Dim sMeldung As String = ""
+            Assert.True(clsConnRS.ErsetzeTabelleDurchDBTabelleAll(sSQL, New List(Of DBArten) From {DBArten.Lagerbasis}, sMeldung))
+            oRS.Database = oDB
+            oRS.SQL(sSQL, "x")
+            Assert.Equal("Schraube", oRS.Field("Bezeichnung"))
+            Assert.Equal(5, oRS.Field("Menge"))
+
+            Assert.False(clsConnRS.ErsetzeTabelleDurchDBTabelleAll(sSQL, New List(Of DBArten) From {DBArten.Lager}, sMeldung))
+            Assert.Contains("Lager", sMeldung)
+        End Using
+    End Sub
+
 End Class
