@@ -5,9 +5,8 @@ Namespace bnNETControls
     Public Class FilterAttribute
         Inherits Attribute
 
-        ''' <summary>Der Dialog, mit dem das Feld gefiltert wird. Die Menü- und Grundabfrage-Namen sind andere Namen derselben Dialoge.</summary>
+        ''' <summary>Der Dialog, mit dem das Feld gefiltert wird. Die Menü- und Grundabfrage-Namen sind andere Namen derselben Dialoge; Standard ist die Werteliste.</summary>
         Public Enum FilterDialogType
-            Standard = 0
             Keiner = 1
             StrukturierteDaten = 2
             FestenWerteliste = 3
@@ -16,6 +15,7 @@ Namespace bnNETControls
             DatumMitJoin = 6
             Zahlen = 7
             UserDefinedFilterDialog = 8
+            Standard = StrukturierteDaten
             struktFilterMenueEins = StrukturierteDaten
             struktFilterMenueZwei = FestenWerteliste
             struktFilterMenueDrei = StrukturierteDaten_

@@ -4,7 +4,8 @@ Imports System.Text.RegularExpressions
 
 ''' <summary>
 ''' Passt die Anweisungen der Teile, geschrieben für Access/Jet und SQL Server, an SQLite an, an
-''' dieser einen Stelle: #Datum#-Literale, TOP n, True/False, IsNull/Nz, DateValue und CAST(.. AS DATE),
+''' dieser einen Stelle: #Datum#-Literale, TOP n, True/False, IsNull/Nz, CBool, DateValue und CAST(.. AS DATE),
+''' UNION-Teile mit eigenem ORDER BY oder TOP,
 ''' Now()/GetDate(), UCase/LCase/Len/Mid, [Datei].Tabelle und die DDL-Typen (AUTOINCREMENT, COUNTER,
 ''' IDENTITY, MEMO, YESNO, ON [PRIMARY]). Zeichenketten in '...' bleiben unberührt.
 ''' Datumswerte stehen in der Datenbank als 'yyyy-MM-dd HH:mm:ss'.
@@ -40,6 +41,7 @@ Friend NotInheritable Class clsSQLDialekt
         s = Regex.Replace(s, "\bLen\s*\(", "length(", OPTIONEN)
         s = Regex.Replace(s, "\bMid\s*\(", "substr(", OPTIONEN)
         s = Funktionen(s)
+        s = Vereinigung(s)
         s = Top(s)
         s = Ddl(s)
         ' Zeichenketten zurück.
@@ -62,9 +64,9 @@ Friend NotInheritable Class clsSQLDialekt
         Return "'" & d.ToString(DATUMSFORMAT, CultureInfo.InvariantCulture) & "'"
     End Function
 
-    ''' <summary>IsNull(a, b) und Nz(a, b) → ifnull; IsNull(a) → (a IS NULL); DateValue(a) und CAST(a AS DATE) → Datum ohne Zeit.</summary>
+    ''' <summary>IsNull(a, b) und Nz(a, b) → ifnull; IsNull(a) → (a IS NULL); CBool(a) → (a &lt;&gt; 0); DateValue(a) und CAST(a AS DATE) → Datum ohne Zeit.</summary>
     Private Shared Function Funktionen(ByVal s As String) As String
-        Dim oMuster As New Regex("\b(IsNull|Nz|DateValue|CAST)\s*\(", OPTIONEN)
+        Dim oMuster As New Regex("\b(IsNull|Nz|CBool|DateValue|CAST)\s*\(", OPTIONEN)
         Dim nStart As Integer = 0
         Do
             Dim m As Match = oMuster.Match(s, nStart)
@@ -82,6 +84,8 @@ Friend NotInheritable Class clsSQLDialekt
                     Else
                         sNeu = "ifnull(" & sInnen & ")"
                     End If
+                Case "CBOOL"
+                    sNeu = "((" & sInnen & ") <> 0)"
                 Case "DATEVALUE"
                     sNeu = "datetime(date(" & sInnen & "))"
                 Case "CAST"
@@ -112,6 +116,33 @@ Friend NotInheritable Class clsSQLDialekt
                 " LIMIT " & m.Groups(2).Value & s.Substring(nEnde)
         Loop
         Return s
+    End Function
+
+    ''' <summary>
+    ''' A UNION B, deren Teile ein eigenes ORDER BY (vor dem UNION) oder TOP haben, was SQLite nur in
+    ''' Unterabfragen kennt: jeder Teil wird zu SELECT * FROM (Teil).
+    ''' </summary>
+    Private Shared Function Vereinigung(ByVal s As String) As String
+        Dim oTrenner As New List(Of Match)
+        For Each m As Match In Regex.Matches(s, "\bUNION(\s+ALL)?\b", OPTIONEN)
+            If s.Substring(0, m.Index).Count(Function(c) c = "("c) = s.Substring(0, m.Index).Count(Function(c) c = ")"c) Then oTrenner.Add(m)
+        Next
+        If oTrenner.Count = 0 Then Return s
+        Dim oTeile As New List(Of String)
+        Dim nAnfang As Integer = 0
+        For Each m As Match In oTrenner
+            oTeile.Add(s.Substring(nAnfang, m.Index - nAnfang))
+            nAnfang = m.Index + m.Length
+        Next
+        oTeile.Add(s.Substring(nAnfang))
+        Dim bAnpassen As Boolean = oTeile.Any(Function(t) Regex.IsMatch(t, "\bTOP\s+\d+", OPTIONEN)) OrElse _
+                                   oTeile.Take(oTeile.Count - 1).Any(Function(t) Regex.IsMatch(t, "\bORDER\s+BY\b", OPTIONEN))
+        If Not bAnpassen Then Return s
+        Dim sb As New StringBuilder("SELECT * FROM (" & oTeile(0).Trim & ")")
+        For i As Integer = 0 To oTrenner.Count - 1
+            sb.Append(" ").Append(oTrenner(i).Value).Append(" SELECT * FROM (").Append(oTeile(i + 1).Trim).Append(")")
+        Next
+        Return sb.ToString
     End Function
 
     ''' <summary>Access- und SQL-Server-DDL → SQLite.</summary>
