@@ -398,7 +398,7 @@ namespace C1.Win.C1FlexGrid
                     }
                     text.Width -= FilterButtonWidth;
                 }
-                TextRenderer.DrawText(g, s, Font, text, fore, TextFormatFlags.Left | TextFormatFlags.VerticalCenter | TextFormatFlags.EndEllipsis);
+                TextRenderer.DrawText(g, s, Font, text, fore, TextFormatFlags.Left | TextFormatFlags.VerticalCenter | TextFormatFlags.EndEllipsis | TextFormatFlags.NoPrefix);
             }
         }
 

@@ -641,7 +641,7 @@ Namespace bnNETFilter
         ''' <summary>
         ''' Expects column 0 of dt1 to hold the display value and column 1 the code. The result has
         ''' the columns Display, text and ID, and ID is renamed to SpaltenName. Column 1 must be
-        ''' Int16, Int32, Double or Boolean, because no other type gets a branch.
+        ''' Int16, Int32, Int64, Double or Boolean, because no other type gets a branch.
         ''' </summary>
         Friend Shared Function getJoinedTable(ByRef dt1 As DataTable, SpaltenName As String, LookUpId As Integer) As DataTable
             Dim dtA As DataTable = Lookup
@@ -665,6 +665,10 @@ Namespace bnNETFilter
             ElseIf dt1.Columns(1).DataType Is GetType(Int32) Then
                 Dim query = From T1 In dt1 Join T2 In dtA On T1.Item(1) Equals T2.Item(1) Where T2.Item(5) = LookUpId Select Display = CType(T1.Item(0), Object), text = T2.Item(3).ToString, ID = CType(T1.Item(1), Object)
                 '// LINQ to DataSet
+                _joined = CustomLINQtoDataSetMethods.CopyToDataTable(query)
+            ElseIf dt1.Columns(1).DataType Is GetType(Int64) Then
+                ' SQLite liefert berechnete ganze Zahlen als Int64; verglichen wird mit id32.
+                Dim query = From T1 In dt1 Join T2 In dtA On CLng(T1.Item(1)) Equals CLng(T2.Item(1)) Where T2.Item(5) = LookUpId Select Display = CType(T1.Item(0), Object), text = T2.Item(3).ToString, ID = CType(T1.Item(1), Object)
                 _joined = CustomLINQtoDataSetMethods.CopyToDataTable(query)
             ElseIf dt1.Columns(1).DataType Is GetType(System.Double) Then
                 Dim query = From T1 In dt1 Join T2 In dtA On T1.Item(1) Equals T2.Item(2) Where T2.Item(5) = LookUpId Select Display = CType(T1.Item(0), Object), text = T2.Item(3).ToString, ID = CType(T1.Item(1), Object)
