@@ -181,8 +181,10 @@ Public Class frmSteuerelemente
         End Using
         Dim iAnzahl As Integer = grdAdressen.Rows.Count - grdAdressen.Rows.Fixed
         If sWhere = "" Then iGesamt = iAnzahl
-        pgbAnzahl.Maximum = Math.Max(iGesamt, 1)
-        pgbAnzahl.Value = Math.Min(iAnzahl, pgbAnzahl.Maximum)
+        ' Der Balken zeichnet in Schritten (Step) und einen Schritt weiter: in Hundertsteln gezählt.
+        pgbAnzahl.Step = 1
+        pgbAnzahl.Maximum = Math.Max(iGesamt, 1) * 100
+        pgbAnzahl.Value = Math.Min(iAnzahl * 100, pgbAnzahl.Maximum)
         pgbAnzahl.Text = iAnzahl & " von " & iGesamt & " Adressen"
         Console.WriteLine("Geladen: " & iAnzahl & " Adressen  WHERE " & sWhere & "  ORDER BY " & sOrder)
     End Sub
