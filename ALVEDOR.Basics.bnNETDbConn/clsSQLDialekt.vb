@@ -64,7 +64,7 @@ Friend NotInheritable Class clsSQLDialekt
         Return "'" & d.ToString(DATUMSFORMAT, CultureInfo.InvariantCulture) & "'"
     End Function
 
-    ''' <summary>IsNull(a, b) und Nz(a, b) → ifnull; IsNull(a) → (a IS NULL); CBool(a) → (a &lt;&gt; 0); DateValue(a) und CAST(a AS DATE) → Datum ohne Zeit.</summary>
+    ''' <summary>IsNull(a, b) und Nz(a, b) → ifnull; IsNull(a) → -(a IS NULL), wahr ist -1 wie in Jet; CBool(a) → (a &lt;&gt; 0); DateValue(a) und CAST(a AS DATE) → Datum ohne Zeit.</summary>
     Private Shared Function Funktionen(ByVal s As String) As String
         Dim oMuster As New Regex("\b(IsNull|Nz|CBool|DateValue|CAST)\s*\(", OPTIONEN)
         Dim nStart As Integer = 0
@@ -80,7 +80,7 @@ Friend NotInheritable Class clsSQLDialekt
             Select Case m.Groups(1).Value.ToUpperInvariant
                 Case "ISNULL", "NZ"
                     If oArgumente.Count = 1 Then
-                        sNeu = If(m.Groups(1).Value.ToUpperInvariant = "NZ", "ifnull(" & sInnen & ", '')", "((" & sInnen & ") IS NULL)")
+                        sNeu = If(m.Groups(1).Value.ToUpperInvariant = "NZ", "ifnull(" & sInnen & ", '')", "(-((" & sInnen & ") IS NULL))")
                     Else
                         sNeu = "ifnull(" & sInnen & ")"
                     End If
