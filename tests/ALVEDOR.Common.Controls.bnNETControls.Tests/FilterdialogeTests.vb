@@ -62,6 +62,20 @@ Public Class FilterdialogeTests
     End Sub
 
     <Fact>
+    Public Sub Verknuepfte_Abfrage_Rohstoff_vorhanden_filtert_ueber_den_Join()
+        Using f As New clsFenster(GetType(clsLagerZeile))
+            Dim oDialog As Form = f.FilterOeffnen("Gewicht")
+            Dim oListe As C1FlexGrid = Liste(oDialog)
+            Assert.Equal({"(Alles auswählen)", "nein", "ja"}, Enumerable.Range(0, oListe.Rows.Count).Select(Function(r) CStr(oListe.Rows(r)(2))))
+            Haken(oListe, "nein")
+            clsFenster.Ok(oDialog)
+            Assert.Equal(" (IsNull(Gewicht)+1) IN (1) ", f.sWhere)
+            Assert.Equal({"Rohstoff=ja"}, f.Chips())
+            Assert.Equal(2, Testdaten.Anzahl("Lagerbasis", "SELECT A.LagerNr FROM hptl_LagerArtikelQualifikation A LEFT JOIN hptl_LagerGewichtRohstoffe ON A.LagerNr = hptl_LagerGewichtRohstoffe.LagerNr WHERE " & f.sWhere))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Nachschlagetabellen_aus_der_Datenbank_haben_eindeutige_Codes()
         Dim sDaten As String = Testdaten.Pfad
         Assert.Equal({"(1) Heizung", "(2) Sanitär", "(3) Elektro"}, clsLookUp.GetDictionaryByIndex(clsLookUp.LookUpIDs.Abteilung).OrderBy(Function(p) p.Key).Select(Function(p) p.Value))

@@ -6,7 +6,7 @@ Imports ALVEDOR.Common.bnNETBasis
 ''' einmal je Prozess): bnContrl.ini und die Datenbanken aus data/*.sql; deutsche Kultur wie in der Suite.
 ''' </summary>
 Friend Module Testdaten
-    Private ReadOnly sDatenbanken() As String = {"StammBasis", "RechList", "Personal", "Lager", "datacVer"}
+    Private ReadOnly sDatenbanken() As String = {"StammBasis", "RechList", "Personal", "Lager", "datacVer", "Lagerbasis"}
     Private sPfad As String
 
     Public ReadOnly Property Pfad As String
@@ -31,12 +31,17 @@ Friend Module Testdaten
         End Get
     End Property
 
-    ''' <summary>Anzahl der Adressen, die eine Bedingung des Filtermanagers trifft (so lädt das Fenster).</summary>
-    Public Function AnzahlAdressen(sWhere As String) As Integer
-        Using oDB As New clsConnDB(Pfad & "StammBasis.db"), rs As New clsConnRS
+    ''' <summary>Anzahl der Zeilen einer Abfrage in einer Datenbank der Tests.</summary>
+    Public Function Anzahl(sDatenbank As String, sSQL As String) As Integer
+        Using oDB As New clsConnDB(Pfad & sDatenbank & ".db"), rs As New clsConnRS
             rs.Database = oDB
-            rs.SQL("SELECT AdrNrGes FROM AdrAdressen" & If(sWhere = "", "", " WHERE " & sWhere), "Adressen")
+            rs.SQL(sSQL, "Tabelle")
             Return rs.RecordCount
         End Using
+    End Function
+
+    ''' <summary>Anzahl der Adressen, die eine Bedingung des Filtermanagers trifft (so lädt das Fenster).</summary>
+    Public Function AnzahlAdressen(sWhere As String) As Integer
+        Return Anzahl("StammBasis", "SELECT AdrNrGes FROM AdrAdressen" & If(sWhere = "", "", " WHERE " & sWhere))
     End Function
 End Module

@@ -20,6 +20,12 @@ Public Class clsTestZeile
     Public Property Bemerkung As String
 End Class
 
+''' <summary>Zeilenklasse mit der verknüpften Abfrage "Rohstoff vorhanden" (Lagerbasis).</summary>
+Public Class clsLagerZeile
+    <Filter(Tabelle:="hptl_lagerartikelqualifikation", Feld:="Gewicht", Typ:="int", Anzeigename:="Rohstoff", Filterdialog:=FilterDialogType.StrukturierteDaten_, LookupID:=clsJoined.IDs.HauptlagerRohstoffVorhanden)>
+    Public Property Gewicht As Double
+End Class
+
 ''' <summary>
 ''' Ein Fenster wie beim Anwender: Grid, Filterleiste und bnNETFilterManager; Klicks gehen an das Grid,
 ''' bnFilterChanged lädt neu (hier: merkt WHERE und ORDER BY) und ruft AfterDataSourceReloaded.
@@ -36,10 +42,11 @@ Public Class clsFenster
     Public sOrder As String = ""
     Public iNeuLaden As Integer = 0
 
-    Public Sub New()
+    Public Sub New(Optional oZeilenTyp As Type = Nothing)
+        If oZeilenTyp Is Nothing Then oZeilenTyp = GetType(clsTestZeile)
         Dim sDaten As String = Testdaten.Pfad
         Dim dt As New DataTable
-        For Each p As PropertyInfo In GetType(clsTestZeile).GetProperties()
+        For Each p As PropertyInfo In oZeilenTyp.GetProperties()
             dt.Columns.Add(p.Name, p.PropertyType)
         Next
         oGrid.DataSource = dt
@@ -48,7 +55,7 @@ Public Class clsFenster
         oForm.Show()
         Application.DoEvents()
         oSpalten = New bnNETC1Manager.clsC1ColManager(oGrid)
-        oManager = New bnNETFilterManager(oGrid, GetType(clsTestZeile), oLeiste, Nothing, oSpalten)
+        oManager = New bnNETFilterManager(oGrid, oZeilenTyp, oLeiste, Nothing, oSpalten)
         oGrid.AllowFiltering = True
         oManager.AfterDataSourceReloaded()
     End Sub
