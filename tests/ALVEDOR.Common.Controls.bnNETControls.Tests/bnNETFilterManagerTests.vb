@@ -118,6 +118,23 @@ Public Class bnNETFilterManagerTests
     End Sub
 
     <Fact>
+    Public Sub Filter_setzen_bietet_die_sichtbaren_Spalten_und_oeffnet_den_Dialog()
+        Using f As New clsFenster
+            f.oSpalten.SpalteSichtbarSetzen("Ort", False)
+            Dim oLink As LinkLabel = clsFenster.Steuerelement(Of LinkLabel)(f.oLeiste, "lilaAdrKuerzel")
+            GetType(LinkLabel).GetMethod("OnLinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
+                .Invoke(oLink, New Object() {New LinkLabelLinkClickedEventArgs(oLink.Links(0))})
+            Dim oMenue As ContextMenuStrip = DirectCast(f.oLeiste.GetType().GetProperty("ContextMenuStrip1", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f.oLeiste), ContextMenuStrip)
+            Assert.Equal({"Nr.", "Name", "Aktiv", "Angelegt", "Umsatz", "Bemerkung"}, oMenue.Items.Cast(Of ToolStripItem)().Select(Function(i) i.Text))
+            oMenue.Items(0).PerformClick()
+            Dim oDialog As Form = Application.OpenForms.Cast(Of Form)().Last(Function(o) o.GetType().Name = "frmFilterBaseForm")
+            clsFenster.Steuerelement(Of TextBox)(oDialog, "txtWert1").Text = "2"
+            clsFenster.Ok(oDialog)
+            Assert.Equal("(AdrNrGes>=2)", f.sWhere)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Alte_Grunddaten_werden_zum_Zahlenfilter()
         Using f As New clsFenster
             f.oManager.ConvertOldGrunddatenFuerProjekt("UMSATZ", "100", "")
