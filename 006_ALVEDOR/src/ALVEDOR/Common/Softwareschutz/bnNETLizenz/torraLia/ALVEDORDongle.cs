@@ -34,7 +34,7 @@ namespace ALVEDOR.Common.Softwareschutz.bnNETLizenz.torraLia
             var communicationClientFactory = container.Resolve<ICommunicationClientFactory>();
             _logger = container.Resolve<ILogger>();
 
-            var discoveryPort = GetInteger("ServerDiscoveryPort");
+            var discoveryPort = GetInteger("ServerPort");
             int port;
             if (discoveryPort != null)
             {
@@ -125,7 +125,7 @@ namespace ALVEDOR.Common.Softwareschutz.bnNETLizenz.torraLia
 
             if (response != null && response.MessageTypeKey.StartsWith("REQUEST_VERSION_INFO") && response.Body != null)
             {
-                return Convert.ToInt32(Convert.ToDecimal(response.Body.Replace(".", ",")));
+                return Convert.ToInt32(Convert.ToDecimal(response.Body.Replace(",", "."), System.Globalization.CultureInfo.InvariantCulture));
             }
             else
             {
@@ -291,7 +291,7 @@ namespace ALVEDOR.Common.Softwareschutz.bnNETLizenz.torraLia
                 info.Lizenznehmer.Ort = _lizenz.Lizenznehmer.Ort;
                 info.Lizenznehmer.PLZ = _lizenz.Lizenznehmer.PLZ;
                 info.Lizenznehmer.Strasse = _lizenz.Lizenznehmer.Strasse;
-                info.Lizenznehmer.SolteriaLizenzNummer = _lizenz.Lizenznehmer.SolteriaLizenzNummer;
+                info.Lizenznehmer.VaillantLizenzNummer = _lizenz.Lizenznehmer.VaillantLizenzNummer;
 
                 DongleLizenzmodul dlzm;
                 IModul mod;

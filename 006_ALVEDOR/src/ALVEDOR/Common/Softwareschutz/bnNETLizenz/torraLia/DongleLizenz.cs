@@ -2,6 +2,7 @@ using System;
 using System.Collections.Generic;
 using System.Reflection;
 using ALVEDOR.Common.Softwareschutz.bnNETLizenz.Contracts;
+using ALVEDOR.Common.Softwareschutz.bnNETLizenz.bnNETDongle;
 
 namespace ALVEDOR.Common.Softwareschutz.bnNETLizenz.torraLia
 {
@@ -34,7 +35,7 @@ namespace ALVEDOR.Common.Softwareschutz.bnNETLizenz.torraLia
         /// <param name="modID">ID des Moduls, dessen Informationen man haben möchte</param>
         /// <returns>Eine bnAccess-Modulklasse, die so auch von dieser Lizenzbibliothek zur Laufzeit bereitgestellt wird.</returns>
         public IModul LiefereModulInfo(EnumModulliste modID) {
-            return new DongleModul();
+            return ProgramModule.Find(mod => mod.ID == modID) ?? new DongleModul();
         }
 
         /// <summary>
@@ -72,7 +73,7 @@ namespace ALVEDOR.Common.Softwareschutz.bnNETLizenz.torraLia
         /// </summary>
         public EnumKopierschutzStatus KopierschutzStatus {
             get {
-                return EnumKopierschutzStatus.EnumKSSOkay;
+                return EnumKopierschutzStatus.gültig;
             }
         }
 
@@ -95,7 +96,7 @@ namespace ALVEDOR.Common.Softwareschutz.bnNETLizenz.torraLia
         /// </summary>
         public EnumLizenzStatus LizenzStatus {
             get {
-                return EnumLizenzStatus.EnumLSModules;
+                return EnumLizenzStatus.OhneAktivierung;
             }
         }
 
