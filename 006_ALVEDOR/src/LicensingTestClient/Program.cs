@@ -3,7 +3,7 @@ using System.Configuration;
 using Autofac;
 using Alvedor.Communication;
 using Alvedor.Communication.Client;
-using ALVEDOR.Common.Softwareschutz.fenlaVioLizenz.fenlaVioDongle;
+using ALVEDOR.Common.Softwareschutz.bnNETLizenz.torraLia;
 using System.Runtime.CompilerServices;
 
 namespace LicensingTestClient
@@ -27,7 +27,7 @@ namespace LicensingTestClient
 
             try
             {
-                var url = new Uri("http://licenseserver.example:8564");
+                var url = new Uri(ConfigurationManager.AppSettings["LicenseServerUrl"] ?? "http://licenseserver.example:8564");
                 _client = communicationClientFactory.ConnectToServer(url);
                 _client.Verbindungsfehler += _client_Verbindungsfehler;
                 Console.WriteLine("Licensing server found. Url: {0}.", url);
