@@ -47,7 +47,7 @@ namespace LicensingTestClient
                     if (response.MessageTypeKey == "REQUEST_LICENSE_INFO_RESPONSE" && response.Body != null)
                     {
                         lizenzInfo = response.GetBodyAsObject<DongleLizenz>();
-                        var info = "LizenzInfo:\nS/N: " + lizenzInfo.SeriennummerSerialisiert + "\nLizeznehmer: " + lizenzInfo.Lizenznehmer.Name + "\n";
+                        var info = "LizenzInfo:\nS/N: " + lizenzInfo.SeriennummerSerialisiert + "\nLizenznehmer: " + lizenzInfo.Lizenznehmer.Name + "\n";
                         Console.WriteLine(info);
                     }
                     else

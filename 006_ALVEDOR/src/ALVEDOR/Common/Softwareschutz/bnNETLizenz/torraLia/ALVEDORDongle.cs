@@ -148,7 +148,7 @@ namespace ALVEDOR.Common.Softwareschutz.bnNETLizenz.torraLia
             try
             {
                 _lizenz = responseMessage.GetBodyAsObject<DongleLizenz>();
-                info = "LizenzInfo:\nS/N: " + _lizenz.SeriennummerSerialisiert + "\n" + "Lizeznehmer: " + _lizenz.Lizenznehmer.Name + "\n";
+                info = "LizenzInfo:\nS/N: " + _lizenz.SeriennummerSerialisiert + "\n" + "Lizenznehmer: " + _lizenz.Lizenznehmer.Name + "\n";
             }
             catch (Exception e)
             {
