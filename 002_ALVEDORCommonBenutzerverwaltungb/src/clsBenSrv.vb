@@ -76,8 +76,10 @@ Public Class clsBenSrv
     Try
       ' The literal ID ADMIN is given Admin without looking up the user.
       If BenutzerID = "ADMIN" Then Return enumRechte.Admin
-      Return clsSrvGrunddaten.SrvGrdDaten.clsSrvUser.Benutzer(BenutzerID).Rechte(ModulID)
+      Return clsSrvGrunddaten.SrvGrdDaten.clsSrvUser.Benutzer(BenutzerID).Rechte()(ModulID)
     Catch ex As KeyNotFoundException
+      Return enumRechte.Keine
+    Catch ex As ArgumentException
       Return enumRechte.Keine
     Catch ex As Exception
       clsBnNETErrorLog.Init(clsBnNETInit.AppPath, clsBnNETInit.LoginInfo, clsBnNETInit.EigeneGrundDaten)

@@ -213,7 +213,6 @@ Public Class clsGruppe
       Return String.Empty
     End Get
     Set(value As String)
-      myBeschProjekte = value
     End Set
   End Property
 
@@ -536,7 +535,7 @@ Public Class clsGruppe
         Rechte.Remove(objRecht.ID)
       Else
         'Recht aktuallisieren
-        Rechte(objRecht.ID) = clsSrvRechte.checkMaxRecht(objRecht, Rechtstatus)
+        Rechte()(objRecht.ID) = clsSrvRechte.checkMaxRecht(objRecht, Rechtstatus)
       End If
     Else
       If Rechtstatus > enumRechte.Keine Then
@@ -566,10 +565,10 @@ Public Class clsGruppe
     For Each iRecht As Integer In Rechte.Keys
       If BenRechte.ContainsKey(iRecht) Then
         'prüfen ob der Rechtstatus geändert wurde
-        If Not BenRechte(iRecht) = Rechte(iRecht) Then editliste.Add(iRecht, Rechte(iRecht))
+        If Not BenRechte(iRecht) = Rechte()(iRecht) Then editliste.Add(iRecht, Rechte()(iRecht))
       Else
         'Recht ist komplett neu
-        neuliste.Add(iRecht, Rechte(iRecht))
+        neuliste.Add(iRecht, Rechte()(iRecht))
       End If
     Next
 
@@ -602,7 +601,7 @@ Public Class clsGruppe
         ' Gruppenrecht = 1 marks the row as a group right, which is what the delete and update
         ' statements filter on.
         strSQL = String.Format("INSERT INTO logRechte (RechteID, BenutzerId, Gruppenrecht, Recht) VALUES ({0}, {1}, 1, {2});", _
-                                 iRid, Me.ID, CInt(Rechte(iRid)))
+                                 iRid, Me.ID, CInt(Rechte()(iRid)))
         rs.SQL(strSQL, "RechteHinzu")
       Next iRid
 

@@ -83,6 +83,14 @@ Namespace Datenobjekte
             lesenSchreiben
             lesenLöschen
             schreibenLöschen
+            Dialog
+            Feld
+            Klasse
+            Objekt
+            Zeile
+            Dokument
+            Dateiordner
+            Dateien
         End Enum
 #End Region
     End Class

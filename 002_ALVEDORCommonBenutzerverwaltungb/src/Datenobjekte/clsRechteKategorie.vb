@@ -3,6 +3,7 @@ Option Infer Off
 Option Strict On
 
 Namespace Datenobjekte
+    <System.Reflection.DefaultMember("Unterkategorien")>
     Public Class clsRechteKategorie
 
 #Region "Membervariablen, Konstruktor"
@@ -53,7 +54,7 @@ Namespace Datenobjekte
         ''' Default property, so category("Name") reaches a subcategory. Throws DataException when
         ''' none were ever added and ArgumentException for an unknown name.
         ''' </summary>
-        Default Public ReadOnly Property Unterkategorien(ByVal Kategorie As String) As clsRechteKategorie
+        Public ReadOnly Property Unterkategorien(ByVal Kategorie As String) As clsRechteKategorie
             Get
                 If myDictUKategorien Is Nothing Then
                     Throw New DataException(String.Format(My.Resources.txtNachrichten.Fehler_RechteUnterkategorie, Name))

@@ -695,6 +695,8 @@ Namespace Datenobjekte
                 myDB.OpenDatabase(Servers.clsSrvGrunddaten.SrvGrdDaten.clsSrvDB(Servers.clsSrvDB.enumDBType.Benutzerdaten))
                 rs.Database = myDB
                 rs.SQL(strSQL, "UserSpeichern")
+                rs.MoveFirst()
+                rs.Edit()
 
                 rs.Field("syncAdresse") = CInt(CByte(Me.SyncAdressen))
                 rs.Field("syncAdresseSQLExpert") = Me.SyncAdressenExpertenModus
@@ -934,7 +936,7 @@ Namespace Datenobjekte
                 rs.SQL("DELETE FROM logRechte WHERE BenutzerID = " & Me.ID & " AND (Gruppenrecht = 0 OR Gruppenrecht IS NULL);", "delUser")
                 rs.SQL("DELETE FROM logGruppenZugang WHERE BenutzerID = " & Me.ID & ";", "delUser")
                 rs.SQL("DELETE FROM logFirmenZugang WHERE BenutzerID = " & Me.ID & ";", "delUser")
-                rs.SQL("DELETE FROM logGruppenZugang WHERE BenutzerID = " & Me.ID & ";", "delUser")
+                rs.SQL("DELETE FROM logZugriffe WHERE BenutzerID = " & Me.ID & " AND Gruppenzugang = 0;", "delUser")
                 rs.SQL("DELETE FROM logBenutzer WHERE logBenutzer.ID = " & Me.ID & ";", "delUser")
 
                 myDB.CommitTrans()
@@ -990,7 +992,7 @@ Namespace Datenobjekte
                 rs.SQL("SELECT FirmenID FROM logFirmenZugang WHERE BenutzerID = " & Me.ID, "FirmenZugang")
                 rs.MoveFirst()
                 While Not rs.EOF
-                    Me.myFirmen.Add(CInt(rs.Field("FirmenID")), Servers.clsSrvGrunddaten.SrvGrdDaten.clsSrvFirmen(CInt(rs.Field("FirmenID"))))
+                    Me.myFirmen.Add(CInt(rs.Field("FirmenID")), Servers.clsSrvGrunddaten.SrvGrdDaten.clsSrvFirmen.Firmen(CInt(rs.Field("FirmenID"))))
                     rs.MoveNext()
                 End While
             Catch ex As Exception

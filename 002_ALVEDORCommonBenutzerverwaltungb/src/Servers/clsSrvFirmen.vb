@@ -141,9 +141,9 @@ Namespace Servers
             ElseIf Me.Firmen.ContainsKey(objFirma.Kürzel) Then
                 ' For an existing company only the Bezeichnung is copied to the cached object, and
                 ' that object is saved. The passed object then gets the stored ID.
-                Me.Firmen(objFirma.Kürzel).Bezeichnung = objFirma.Bezeichnung
-                Me.Firmen(objFirma.Kürzel).speichern()
-                objFirma.ID = Me.Firmen(objFirma.Kürzel).ID
+                Me.Firmen()(objFirma.Kürzel).Bezeichnung = objFirma.Bezeichnung
+                Me.Firmen()(objFirma.Kürzel).speichern()
+                objFirma.ID = Me.Firmen()(objFirma.Kürzel).ID
 
             Else
                 Try

@@ -391,7 +391,7 @@ Public Class clsSrvGrunddaten
         ' option.
         myBenutzerVerwenden = True
         clsBnNETErrorLog.Init(clsBnNETInit.AppPath, clsBnNETInit.LoginInfo, clsBnNETInit.EigeneGrundDaten, clsBnNETInit.Param)
-        clsBnNETErrorLog.ErrorLog(ex, My.Resources.txtNachrichten.FehlerZugriffGrdDaten, String.Concat(My.Resources.txtNachrichten.FehlerBenutzerverwaltungAktivLesen, ex.Message), MessageBoxIcon.Error)
+        clsBnNETErrorLog.ErrorLog(ex, My.Resources.txtNachrichten.FehlerZugriffGrdDaten, String.Concat(My.Resources.txtNachrichten.FehlerBenutzerverwaltungAktivSchreiben, ex.Message), MessageBoxIcon.Error)
         clsBnNETErrorLog.Dispose()
       Finally
         RS.Dispose()

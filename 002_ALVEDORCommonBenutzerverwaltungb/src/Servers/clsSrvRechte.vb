@@ -14,6 +14,7 @@ Namespace Servers
     ''' Reads rights categories from two XML files and a user's rights from the user database. Both
     ''' category trees are cached after the first read until Dispose.
     ''' </summary>
+    <System.Reflection.DefaultMember("RechteKategorien")>
     Public Class clsSrvRechte
         Implements IDisposable
 
@@ -83,7 +84,7 @@ Namespace Servers
         ''' Default property. An unknown name throws ArgumentException naming it, not
         ''' KeyNotFoundException.
         ''' </summary>
-        Default Public ReadOnly Property RechteKategorien(ByVal Kategorie As String) As clsRechteKategorie
+        Public ReadOnly Property RechteKategorien(ByVal Kategorie As String) As clsRechteKategorie
             Get
                 If Not Kategorien.ContainsKey(Kategorie) Then Throw New ArgumentException(String.Format("Die gesuchte Kategorie '{0}' ist nicht vorhanden.", Kategorie))
                 Return Kategorien(Kategorie)
