@@ -30,4 +30,64 @@ Partial Public Class Befehle
         Return 0
     End Function
 
+    ' Die folgenden Befehle rufen 013s Klassen, die als Obsolete("bnNETBasics.dll benutzen", True) markiert
+    ' sind und nur in 013 stehen; das Obsolete-Attribut des Befehls lässt den Aufruf zu.
+
+    <Obsolete("bnNETBasics.dll benutzen", True)>
+    <Description("Registry [LM] <Programmschlüssel> <Name> [Wert]: Wert in der Registry speichern und lesen (LM: verschlüsselt unter HKLM)")>
+    Public Shared Function Registry(args() As String) As Integer
+        Dim bLM As Boolean = args(0).ToUpper = "LM"
+        If bLM Then args = args.Skip(1).ToArray()
+        Dim sWert As String = ""
+        If args.Length > 2 Then
+            If bLM Then
+                Console.WriteLine("gespeichert: " & clsBnNETRegistry.ValueToRegistryLocalMachine(args(2), args(0), args(1), True))
+                Console.WriteLine("roh:         " & CStr(Microsoft.Win32.Registry.LocalMachine.OpenSubKey(clsBnNETRegistry.KEY_BNWIN & args(0)).GetValue(args(1))))
+            Else
+                Console.WriteLine("gespeichert: " & clsBnNETRegistry.ValueToRegistry(args(2), args(0), args(1)))
+            End If
+        End If
+        If bLM Then
+            clsBnNETRegistry.ValueFromRegistryLocalMachine1(sWert, args(0), args(1), True)
+        Else
+            clsBnNETRegistry.ValueFromRegistry(sWert, args(0), args(1))
+        End If
+        Console.WriteLine(args(1) & " = " & sWert)
+        Return 0
+    End Function
+
+    <Obsolete("bnNETBasics.dll benutzen", True)>
+    <Description("Formlayout [Links Oben Breite Höhe Spaltenbreite]: Lage, Größe und Listenspalten eines Fensters speichern (mit Werten) und wiederherstellen")>
+    Public Shared Function Formlayout(args() As String) As Integer
+        If args.Length >= 5 Then
+            Using frm As Form = LayoutFenster()
+                frm.SetBounds(CInt(args(0)), CInt(args(1)), CInt(args(2)), CInt(args(3)))
+                CType(frm.Controls(0), ListView).Columns(1).Width = CInt(args(4))
+                Console.WriteLine("gespeichert:       " & clsBnNETRegistry.FormToRegistry(frm, clsBnNETRegistry.KEY_BASISTEST))
+            End Using
+        End If
+        Dim frmNeu As Form = LayoutFenster()
+        Console.WriteLine("wiederhergestellt: " & clsBnNETRegistry.FormFromRegistry(frmNeu, clsBnNETRegistry.KEY_BASISTEST))
+        Console.WriteLine("Lage, Größe:       " & frmNeu.Left & ";" & frmNeu.Top & ";" & frmNeu.Width & ";" & frmNeu.Height)
+        Console.WriteLine("Spalte Name:       " & CType(frmNeu.Controls(0), ListView).Columns(1).Width)
+        frmNeu.Dispose()
+        Return 0
+    End Function
+
+    Private Shared Function LayoutFenster() As Form
+        Dim frm As New Form With {.Name = "frmLayout", .StartPosition = FormStartPosition.Manual}
+        Dim lv As New ListView With {.Name = "lvListe", .View = View.Details}
+        lv.Columns.Add("Kürzel", 60)
+        lv.Columns.Add("Name", 120)
+        frm.Controls.Add(lv)
+        Return frm
+    End Function
+
+    <Obsolete("bnNETBasics.dll benutzen", True)>
+    <Description("Programminfo: das Fenster mit den Angaben zum Start und seinen Assemblies")>
+    Public Shared Function Programminfo(args() As String) As Integer
+        Call New clsBnNETAssemblyInfo().ShowAssemblyInfo(GetType(Befehle).Assembly, "ALVEDOR")
+        Return 0
+    End Function
+
 End Class
