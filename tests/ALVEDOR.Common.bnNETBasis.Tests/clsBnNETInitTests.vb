@@ -29,4 +29,19 @@ Public Class clsBnNETInitTests
 #Enable Warning BC40008
     End Sub
 
+    <Fact>
+    Public Sub Icons_Cursor_und_bnwinlocal_Pfad()
+#Disable Warning BC40008
+        Dim oRes As New clsBnNETRessources
+        Assert.Equal(New Drawing.Size(32, 32), oRes.APP_ICON32x32AsBitmap.Size)
+        Assert.Equal(New Drawing.Size(16, 16), oRes.APP_ICON16x16.Size)
+        Assert.NotSame(Windows.Forms.Cursors.Default, oRes(clsBnNETRessources.enuCursors.ContextMenuHand))
+
+        Dim sVorher As String = Environment.GetEnvironmentVariable("ProgramFiles")
+        Environment.SetEnvironmentVariable("ProgramFiles", IO.Path.GetTempPath() & "pf")
+        Assert.Equal(IO.Path.GetTempPath() & "pf\bnwinlocal\", clsBnNETRessources.BNWINLOCAL_PATH)
+        Environment.SetEnvironmentVariable("ProgramFiles", sVorher)
+#Enable Warning BC40008
+    End Sub
+
 End Class
