@@ -45,7 +45,7 @@ Implements IDisposable
     clsBnNETInit.Param = sParam
 
     ' Used as the caption of the create and show prompts.
-    APP_NAME = clsBnNETRessources.GetAppName("Ereignisaktivitäten")
+    APP_NAME = ALVEDOR.Basics.bnNETBasis.clsBnNETRessources.GetAppName("Ereignisaktivitäten")
     Return True
   End Function
 #End Region
@@ -167,7 +167,7 @@ Implements IDisposable
           End If
           .DatumErfasst = Now
           .UserErfasst = clsBnNETInit.BenutzerID
-          .Status = WorkFlow.renvoNix.clsWorkFlowSrv.enuStatus.AngelegtAutomatisch
+          .Status = WorkFlow.renvoNix.clsWorkFlowSrv.enuStatus.Offen
           ' "EIGEN" matches in any letter case. The owner then comes from the event parameters and
           ' falls back to the logged-in user.
           If aEreignisAktivtaeten(nAnz).BenutzerId.ToUpper = "EIGEN" Then
@@ -179,7 +179,7 @@ Implements IDisposable
           Else
             .Eigentümer = aEreignisAktivtaeten(nAnz).BenutzerId
           End If
-          .ErfassungsArt = WorkFlow.renvoNix.Aktivitaet.enuErfassungsArt.PCErfasst
+          .ErfassungsArt = WorkFlow.renvoNix.Aktivitaet.enuErfassungsArt.AusEreignis
           .AbteilungsNr = aEreignisAktivtaeten(nAnz).AbteilungsNr
           .Selekt = aEreignisAktivtaeten(nAnz).Selekt
           .BenutzerFeld1 = Left(ReplacePlatzhalter(aEreignisAktivtaeten(nAnz).BenutzerFeld1, oPlatzhalter), 50)
@@ -267,8 +267,8 @@ Implements IDisposable
           aArchivItems = cArchCom.getArchivItemsListByIDs(aArchivItemsIDs)
 
           If aArchivItems.Count > 0 Then
-            ' Order, offer and price request numbers go into the Vorgang number. Address, project
-            ' and object numbers go into the Bezug number. All other kinds leave both empty.
+            ' Regie numbers go into the Vorgang number. Address, project
+            ' and maintenance numbers go into the Bezug number. All other kinds leave both empty.
             oVorgangsArt = GetVorgangsArt(oAktivitaet.Vorgang, sVorgangsNr, oAktivitaet.VorgangsNr)
             oBezugsArt = GetBezugsArt(oAktivitaet.Vorgang, sBezugsNr, oAktivitaet.VorgangsNr)
 
@@ -279,18 +279,18 @@ Implements IDisposable
               .HBezugsArt1 = oBezugsArt
               .HBezugsNr1 = sBezugsNr
               ' The second reference always links the cloned document to the new activity.
-              .HBezugsArt2 = clsEnums.enuBezugsArt.Aktivitätenverweis
+              .HBezugsArt2 = clsEnums.enuBezugsArt._20_Aktivität
               .HBezugsNr2 = oAktivitaet.AktivitaetenId
               .HAdrNrGes1 = oAktivitaet.AdrNrGes
             End With
             ' Error messages are suppressed only while the document is cloned.
-            clsBnNETErrorLog.SilentMode = True
+            ALVEDOR.Basics.bnNETBasis.clsBnNETErrorLog.SilentMode = True
             cArchCom.archiveFilesCloneExt(oNeuAnlageInfos, aArchivItems(0), sItemNr, True)
           End If
         End If
         ' This runs for every activity, including those without a document. It always sets False
         ' and does not restore an earlier value.
-        clsBnNETErrorLog.SilentMode = False
+        ALVEDOR.Basics.bnNETBasis.clsBnNETErrorLog.SilentMode = False
 
         'Aktivität anzeigen?
         If AktivitätAnzeigen(aEreignisAktivtaeten(nAnz).Anzeigen, oAktivitaet.Betreff) = True Then
@@ -308,11 +308,11 @@ Implements IDisposable
 
   Private Function AktivitätAnlegen(nAnlegen As WorkFlow.renvoNix.EreignisAktivitaet.enuAnlegen, sBetreff As String) As Boolean
     Select Case nAnlegen
-      Case WorkFlow.renvoNix.EreignisAktivitaet.enuAnlegen.Nein
+      Case WorkFlow.renvoNix.EreignisAktivitaet.enuAnlegen.None
         Return False
-      Case WorkFlow.renvoNix.EreignisAktivitaet.enuAnlegen.Ja
+      Case WorkFlow.renvoNix.EreignisAktivitaet.enuAnlegen.Automatisch
         Return True
-      Case WorkFlow.renvoNix.EreignisAktivitaet.enuAnlegen.Fragen
+      Case WorkFlow.renvoNix.EreignisAktivitaet.enuAnlegen.Wahlweise
         ' In silent mode an activity marked for asking is created without a prompt.
         If _bSilentMode = True Then
           Return True
@@ -335,11 +335,11 @@ Implements IDisposable
       Return False
     End If
     Select Case nAnzeigen
-      Case WorkFlow.renvoNix.EreignisAktivitaet.enuAnzeigen.Nein
+      Case WorkFlow.renvoNix.EreignisAktivitaet.enuAnzeigen.None
         Return False
-      Case WorkFlow.renvoNix.EreignisAktivitaet.enuAnzeigen.Ja
+      Case WorkFlow.renvoNix.EreignisAktivitaet.enuAnzeigen.Automatisch
         Return True
-      Case WorkFlow.renvoNix.EreignisAktivitaet.enuAnzeigen.Fragen
+      Case WorkFlow.renvoNix.EreignisAktivitaet.enuAnzeigen.Wahlweise
         Dim nAntwort As DialogResult = MessageBox.Show("Aus Ereignisaktivität '" & sBetreff & "' erstellte Aktivität anzeigen?", APP_NAME, MessageBoxButtons.YesNo, MessageBoxIcon.Question)
         If nAntwort = vbYes Then
           Return True
@@ -353,75 +353,63 @@ Implements IDisposable
   End Function
 
   ''' <summary>
-  ''' Sets sVorgangsNr to the activity's number only for orders, offers and price requests. Every
+  ''' Sets sVorgangsNr to the activity's number only for Regie. Every
   ''' other case clears it.
   ''' </summary>
   Friend Function GetVorgangsArt(nVorgang As WorkFlow.renvoNix.clsWorkFlowSrv.enuVorgang, ByRef sVorgangsNr As String, sVorgangsNrAktivität As String) As enuVorgangsArt
 
     Select Case nVorgang
-      Case WorkFlow.renvoNix.clsWorkFlowSrv.enuVorgang.Ohne
+      Case WorkFlow.renvoNix.clsWorkFlowSrv.enuVorgang.None
         sVorgangsNr = ""
-        Return enuVorgangsArt.Ohne
-      Case WorkFlow.renvoNix.clsWorkFlowSrv.enuVorgang.bbAufAuftrag
+        Return enuVorgangsArt._n1_Keine
+      Case WorkFlow.renvoNix.clsWorkFlowSrv.enuVorgang.Regie
         sVorgangsNr = sVorgangsNrAktivität
-        Return enuVorgangsArt.KWA
-      Case WorkFlow.renvoNix.clsWorkFlowSrv.enuVorgang.bbAufAngebot
-        sVorgangsNr = sVorgangsNrAktivität
-        Return enuVorgangsArt.ANB
-      Case WorkFlow.renvoNix.clsWorkFlowSrv.enuVorgang.bbAufPreisanfrage
-        sVorgangsNr = sVorgangsNrAktivität
-        Return enuVorgangsArt.PRA
-      Case WorkFlow.renvoNix.clsWorkFlowSrv.enuVorgang.bbAufGesAdr
+        Return enuVorgangsArt._0_Regie
+      Case WorkFlow.renvoNix.clsWorkFlowSrv.enuVorgang.Adresse
         sVorgangsNr = ""
-        Return enuVorgangsArt.Ohne
-      Case WorkFlow.renvoNix.clsWorkFlowSrv.enuVorgang.bbAufProjekt
+        Return enuVorgangsArt._n1_Keine
+      Case WorkFlow.renvoNix.clsWorkFlowSrv.enuVorgang.Projekt
         sVorgangsNr = ""
-        Return enuVorgangsArt.Ohne
-      Case WorkFlow.renvoNix.clsWorkFlowSrv.enuVorgang.bbAufObjekt
+        Return enuVorgangsArt._n1_Keine
+      Case WorkFlow.renvoNix.clsWorkFlowSrv.enuVorgang.Wartung
         sVorgangsNr = ""
-        Return enuVorgangsArt.Ohne
-      Case WorkFlow.renvoNix.clsWorkFlowSrv.enuVorgang.Sonstige
+        Return enuVorgangsArt._n1_Keine
+      Case WorkFlow.renvoNix.clsWorkFlowSrv.enuVorgang.Sonstiges
         sVorgangsNr = ""
-        Return enuVorgangsArt.Ohne
+        Return enuVorgangsArt._n1_Keine
       Case Else
         sVorgangsNr = ""
-        Return enuVorgangsArt.Ohne
+        Return enuVorgangsArt._n1_Keine
     End Select
   End Function
 
   ''' <summary>
   ''' This is the counterpart of GetVorgangsArt. It passes the activity's number on only for
-  ''' address, project and object, and clears it in every other case.
+  ''' address, project and maintenance, and clears it in every other case.
   ''' </summary>
   Friend Function GetBezugsArt(nBezug As WorkFlow.renvoNix.clsWorkFlowSrv.enuVorgang, ByRef sBezugsNr As String, sVorgangsNrAktivität As String) As enuBezugsArt
     Select Case nBezug
-      Case WorkFlow.renvoNix.clsWorkFlowSrv.enuVorgang.Ohne
+      Case WorkFlow.renvoNix.clsWorkFlowSrv.enuVorgang.None
         sBezugsNr = ""
-        Return enuBezugsArt.ohne
-      Case WorkFlow.renvoNix.clsWorkFlowSrv.enuVorgang.bbAufAuftrag
+        Return enuBezugsArt._n1_Keine
+      Case WorkFlow.renvoNix.clsWorkFlowSrv.enuVorgang.Regie
         sBezugsNr = ""
-        Return enuBezugsArt.ohne
-      Case WorkFlow.renvoNix.clsWorkFlowSrv.enuVorgang.bbAufAngebot
-        sBezugsNr = ""
-        Return enuBezugsArt.ohne
-      Case WorkFlow.renvoNix.clsWorkFlowSrv.enuVorgang.bbAufPreisanfrage
-        sBezugsNr = ""
-        Return enuBezugsArt.ohne
-      Case WorkFlow.renvoNix.clsWorkFlowSrv.enuVorgang.bbAufGesAdr
+        Return enuBezugsArt._n1_Keine
+      Case WorkFlow.renvoNix.clsWorkFlowSrv.enuVorgang.Adresse
         sBezugsNr = sVorgangsNrAktivität
-        Return enuBezugsArt.Adressauszug_100
-      Case WorkFlow.renvoNix.clsWorkFlowSrv.enuVorgang.bbAufProjekt
+        Return enuBezugsArt._04_Adresse
+      Case WorkFlow.renvoNix.clsWorkFlowSrv.enuVorgang.Projekt
         sBezugsNr = sVorgangsNrAktivität
-        Return enuBezugsArt.ProjektNr_180
-      Case WorkFlow.renvoNix.clsWorkFlowSrv.enuVorgang.bbAufObjekt
+        Return enuBezugsArt._01_Projekt
+      Case WorkFlow.renvoNix.clsWorkFlowSrv.enuVorgang.Wartung
         sBezugsNr = sVorgangsNrAktivität
-        Return enuBezugsArt.ObjektNr_135
-      Case WorkFlow.renvoNix.clsWorkFlowSrv.enuVorgang.Sonstige
+        Return enuBezugsArt._02_Wartungsanlage
+      Case WorkFlow.renvoNix.clsWorkFlowSrv.enuVorgang.Sonstiges
         sBezugsNr = ""
-        Return enuBezugsArt.ohne
+        Return enuBezugsArt._n1_Keine
       Case Else
         sBezugsNr = ""
-        Return enuBezugsArt.ohne
+        Return enuBezugsArt._n1_Keine
     End Select
   End Function
 #End Region

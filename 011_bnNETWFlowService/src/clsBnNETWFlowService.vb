@@ -15,6 +15,8 @@ Public Class clsBnNETWFlowService
 
 	Private _MeineEinstellungen As New Einstellungen
 
+	Private ConfigFileFullPath As String
+
 	Private e As Object
 
 	Private _ConfigForm As frmConfig
@@ -443,7 +445,8 @@ Public Class clsBnNETWFlowService
 			tEreignis.BenutzerId = oNode.Item("Benutzerid").InnerText()
 
 			Dim iP As Integer = 0
-			' An event without placeholder children leaves Platzhalter as Nothing.
+			' An event without placeholder children has an empty Platzhalter list.
+			tEreignis.Platzhalter = New T_Platzhalter() {}
 			For Each oPlaceholder As XmlElement In oNode.Item("Platzhalter").ChildNodes
 				' The array grows by one slot for each placeholder.
 				ReDim Preserve tEreignis.Platzhalter(iP)

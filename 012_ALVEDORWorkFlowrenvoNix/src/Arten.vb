@@ -24,7 +24,7 @@ Public Class Arten
     '------------
     ' Collection
     '------------
-    Private m_oArten() As clsArt
+    Private m_oArten() As Art
 
     '---------------------------
     ' Konstruktor / Destruktor
@@ -81,14 +81,14 @@ Public Class Arten
     '----------------------------------
     ' Indexierte Eigenschaft (Property)
     '----------------------------------
-    Public Property Item(ByVal nIndex As Int32) As clsArt
+    Default Public Property Item(ByVal nIndex As Int32) As Art
         Get
             ' Valid indices are 0..Count-1. Only the array bounds are enforced, and the array can
             ' be one slot longer than Count after an empty Find. Setting an item changes only the
             ' local list, not the database.
             Item = m_oArten(nIndex)
         End Get
-        Set(ByVal Value As clsArt)
+        Set(ByVal Value As Art)
             m_oArten(nIndex) = Value
         End Set
     End Property
@@ -98,14 +98,14 @@ Public Class Arten
     '----------------------------------
     Public Sub NewArt()
         ' Resets the list to a single blank activity type for entering a new one. The format
-        ' fields, AutoArchivierung and ArchivOrdnerId are not set here and keep clsArt's defaults.
-        Dim oNewArt As clsArt
+        ' fields, AutoArchivierung and ArchivOrdnerId are not set here and keep Art's defaults.
+        Dim oNewArt As Art
 
         ' ReDim without Preserve drops every loaded entry, so the list holds exactly this one
         ' fresh entry with ArtId -1 and Count 1.
         ReDim m_oArten(0)
         If m_oArten(0) Is Nothing Then
-            m_oArten(0) = New clsArt
+            m_oArten(0) = New Art
         End If
 
         m_nCount = 1
@@ -116,7 +116,7 @@ Public Class Arten
             .Art = ""
             .HintergrundFarbe = -1
             .TextFarbe = -1
-            .TerminAktivitaet = clsArt.enuTerminAktivitaet.kein
+            .TerminAktivitaet = Art.enuTerminAktivitaet.kein
             .Betreff = ""
             .BenutzerFeld1Bezeichnung = ""
             .BenutzerFeld2Bezeichnung = ""
@@ -143,7 +143,7 @@ Public Class Arten
         End With
     End Sub
 
-    Public Function Add(ByVal oNewArt As clsArt) As Int32
+    Public Function Add(ByVal oNewArt As Art) As Int32
         
         ' bTransaction is True when the caller already holds an open dbWorkFlow, and the method
         ' then leaves that connection and its recordsets alone. Otherwise the method opens the
@@ -216,7 +216,7 @@ Public Class Arten
     ''' pass the index of the entry with that id. The slot is replaced only after the database
     ''' update succeeds, and the result is False on any failure.
     ''' </summary>
-    Public Function Update(ByVal nIndex As Int32, ByVal oNewArt As clsArt) As Boolean
+    Public Function Update(ByVal nIndex As Int32, ByVal oNewArt As Art) As Boolean
 
         Dim bTransaction As Boolean
 
@@ -599,7 +599,7 @@ Public Class Arten
         Dim Counter As Int32
         Dim nStart As Int32
         Dim nEnd As Int32
-        Dim oArt As clsArt
+        Dim oArt As Art
 
         Try
 
@@ -608,7 +608,7 @@ Public Class Arten
             ' return early on an empty recordset, so this path always sees at least one row.
             If nIndex = -1 Then
                 m_nCount = RS.RecordCount
-                ' Preserve keeps existing clsArt objects, so slots are reused rather than
+                ' Preserve keeps existing Art objects, so slots are reused rather than
                 ' replaced. Example: after NewArt the array has one slot, and 5 rows give indices
                 ' 0..4. Slot 0 keeps its object and slots 1..4 get new ones below.
                 ReDim Preserve m_oArten(m_nCount - 1)
@@ -623,7 +623,7 @@ Public Class Arten
             For Counter = nStart To nEnd
 
                 If m_oArten(Counter) Is Nothing Then
-                    m_oArten(Counter) = New clsArt
+                    m_oArten(Counter) = New Art
                 End If
                 oArt = m_oArten(Counter)
 
@@ -636,11 +636,11 @@ Public Class Arten
                     ' whatever the reused or new object held before.
                     Select Case CInt(RS.Field("TerminAktivitaet"))
                         Case 0
-                            .TerminAktivitaet = clsArt.enuTerminAktivitaet.kein
+                            .TerminAktivitaet = Art.enuTerminAktivitaet.kein
                         Case 1
-                            .TerminAktivitaet = clsArt.enuTerminAktivitaet.intern
+                            .TerminAktivitaet = Art.enuTerminAktivitaet.intern
                         Case 2
-                            .TerminAktivitaet = clsArt.enuTerminAktivitaet.extern
+                            .TerminAktivitaet = Art.enuTerminAktivitaet.extern
                     End Select
 
                     .Betreff = RS.Field("Betreff")

@@ -164,8 +164,7 @@ Public Class AutoAktivitaetAdressen
 		Else : bDBOpenOK = True
 		End If
 
-		' The row is deleted by AdrNrGes, not by AdressId.
-		If Not m_oWorkFlowSrv.SQL.DeleteAutoAktivitaetAdresse(m_oAutoAktivitaetAdressen(nIndex).AdrNrGes) Then
+		If Not m_oWorkFlowSrv.SQL.DeleteAutoAktivitaetAdresse(m_oAutoAktivitaetAdressen(nIndex).AdressId) Then
 			If Not bDBOpenOK Then
 				m_oWorkFlowSrv.SQL.dbWorkFlow.CloseDatabase()
 				m_oWorkFlowSrv.SQL.dbWorkFlow = Nothing

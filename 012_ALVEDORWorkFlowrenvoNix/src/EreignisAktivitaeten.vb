@@ -53,7 +53,7 @@ Public Class EreignisAktivitaeten
     ''' Index is checked only against the array length, not against Count, so a slot past Count can
     ''' still return an object.
     ''' </summary>
-    Public Property Item(ByVal Index As Integer) As EreignisAktivitaet
+    Default Public Property Item(ByVal Index As Integer) As EreignisAktivitaet
         Get
 
             Item = m_oEreignisAktivitäten(Index)

@@ -43,7 +43,7 @@ Public Class Prioritäten
     Public Sub New(ByVal oWorkFlowSrv As clsWorkFlowSrv)
         m_oWorkFlowSrv = oWorkFlowSrv
     End Sub
-    Public Property Item(ByVal nIndex As Integer) As Priorität
+    Default Public Property Item(ByVal nIndex As Integer) As Priorität
         Get
             Return (m_oPrioritäten(nIndex))
         End Get

@@ -22,7 +22,7 @@ Friend Class clsDefaultDim
             Return m_bBenutztEigeneGrdDaten
         End Get
         Set(ByVal Value As Boolean)
-            m_bBenutztEigeneGrdDaten = False
+            m_bBenutztEigeneGrdDaten = Value
         End Set
     End Property
     Friend Property BenutzerID() As String

@@ -32,7 +32,7 @@ Partial Friend Class clsSQL
     ' Exceptions:   intern abgefangen
     '----------------------------------------------------------------------------
     '
-    Friend Function UpdateArt(ByRef oNewArt As clsWfArt) As Boolean
+    Friend Function UpdateArt(ByRef oNewArt As Art) As Boolean
         '
         Dim sDebug As String = ""
         '
@@ -519,7 +519,7 @@ Partial Friend Class clsSQL
     ' Exceptions:   intern abgefangen
     '----------------------------------------------------------------------------
     '
-    Friend Function UpdatePriorität(ByRef oNewPriorität As clsWFPriorität) As Boolean
+    Friend Function UpdatePriorität(ByRef oNewPriorität As Priorität) As Boolean
         '
         Dim sDebug As String = ""
         '

@@ -316,14 +316,12 @@ Partial Friend Class clsSQL
 		
 	End Function
 	
-	Friend Function DeleteAutoAktivitaetAdresse(ByVal sAdrNrGes As String) As Boolean
+	Friend Function DeleteAutoAktivitaetAdresse(ByVal nAdressId As Integer) As Boolean
 		
 		Try
             dbWorkFlow.Begintrans()
 
-            ' Removes every auto-activity row for this address across all AutoAktivitaetenIds, not
-            ' only one.
-            Dim sSQL As String = "DELETE FROM wflowAutoAktivitaetenAdressen WHERE AdrNrGes = '" & SQLReplace(sAdrNrGes) & "'"
+            Dim sSQL As String = "DELETE FROM wflowAutoAktivitaetenAdressen WHERE AdressId = " & nAdressId.ToString
             dbWorkFlow.ExecuteSQL(sSQL, Nothing)
 
             dbWorkFlow.CommitTrans()
@@ -331,7 +329,7 @@ Partial Friend Class clsSQL
 		
         Catch ex As Exception
 			dbWorkFlow.RollBack()
-            modErrorLog.ErrorLog(ex, "Fehler beim Löschen der AutoAktivitaetAdresse '" & sAdrNrGes & "'!",
+            modErrorLog.ErrorLog(ex, "Fehler beim Löschen der AutoAktivitaetAdresse '" & nAdressId & "'!",
                                  modErrorLog.enuLogType.Full, modErrorLog.enuMessageType.MessageOnly, MessageBoxIcon.Warning,
                                  oWorkFlowSrv.oDefDim.LoginInfo, oWorkFlowSrv.APP_NAME, oWorkFlowSrv.sLogFile)
             Return False

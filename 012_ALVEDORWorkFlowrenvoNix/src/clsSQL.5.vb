@@ -230,7 +230,7 @@ Partial Friend Class clsSQL
 				.AddNew()
 
 				sType = "Selekt füllen"
-				.Field("Selekt") = oNewSelekt.d
+				.Field("Selekt") = oNewSelekt.Selekt
 
 				'Datensatz schreiben
 				sType = "Datensatz speichern"
@@ -240,7 +240,7 @@ Partial Friend Class clsSQL
 			Return True
 
 		Catch ex As Exception
-			ErrorLog(ex, "Selekt '" & oNewSelekt.d & "' konnte nicht gespeichert werden!" & vbCrLf & "Bei: '" & sType & "'", modErrorLog.enuLogType.Full, modErrorLog.enuMessageType.MessageOnly, MessageBoxIcon.Exclamation, oWorkFlowSrv.oDefDim.LoginInfo, oWorkFlowSrv.APP_NAME, oWorkFlowSrv.sLogFile)
+			ErrorLog(ex, "Selekt '" & oNewSelekt.Selekt & "' konnte nicht gespeichert werden!" & vbCrLf & "Bei: '" & sType & "'", modErrorLog.enuLogType.Full, modErrorLog.enuMessageType.MessageOnly, MessageBoxIcon.Exclamation, oWorkFlowSrv.oDefDim.LoginInfo, oWorkFlowSrv.APP_NAME, oWorkFlowSrv.sLogFile)
 			Return False
 		End Try
 	End Function
@@ -256,7 +256,7 @@ Partial Friend Class clsSQL
 			With rsSelekt
 
 				sType = "Selekt füllen"
-				.Field("Selekt") = oNewSelekt.d
+				.Field("Selekt") = oNewSelekt.Selekt
 
 				'Datensatz schreiben
 				sType = "Datensatz speichern"
@@ -266,7 +266,7 @@ Partial Friend Class clsSQL
 			Return True
 
 		Catch ex As Exception
-			ErrorLog(ex, "Selekt '" & oNewSelekt.d & "' konnte nicht geändert werden!" & vbCrLf & "Bei: '" & sType & "'", modErrorLog.enuLogType.Full, modErrorLog.enuMessageType.MessageOnly, MessageBoxIcon.Exclamation, oWorkFlowSrv.oDefDim.LoginInfo, oWorkFlowSrv.APP_NAME, oWorkFlowSrv.sLogFile)
+			ErrorLog(ex, "Selekt '" & oNewSelekt.Selekt & "' konnte nicht geändert werden!" & vbCrLf & "Bei: '" & sType & "'", modErrorLog.enuLogType.Full, modErrorLog.enuMessageType.MessageOnly, MessageBoxIcon.Exclamation, oWorkFlowSrv.oDefDim.LoginInfo, oWorkFlowSrv.APP_NAME, oWorkFlowSrv.sLogFile)
 			Return False
 		End Try
 	End Function

@@ -18,6 +18,12 @@ Partial Friend Class clsSQL
 
         opEquals = 0
         opLike = 1
+        eEqual = opEquals
+        eLike = opLike
+        [Equals] = opEquals
+        [Like] = opLike
+        Gleich_Equals = opEquals
+        Enthält_Contains = opLike
 
     End Enum
 

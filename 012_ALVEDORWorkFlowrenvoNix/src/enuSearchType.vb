@@ -7,4 +7,6 @@ Imports VB = Microsoft.VisualBasic
 Public Enum enuSearchType
     SearchDatabase = 0
     SearchArray = 1
+    ID = SearchArray
+    Name = SearchDatabase
 End Enum

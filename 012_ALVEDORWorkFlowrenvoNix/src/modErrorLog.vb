@@ -36,6 +36,8 @@ Friend Module modErrorLog
         Dim sLogFilePfad As String
         Dim sLogString As String
 
+        If oError Is Nothing Then oError = New Exception(sMessage)
+
         With oError
             Select Case nMessageType
                 Case enuMessageType.None
@@ -79,7 +81,7 @@ Friend Module modErrorLog
                     sLogString = sLogString & sMessage & vbNewLine _
                             & .ToString & vbNewLine _
                             & vbNewLine & "Komponente:" & vbNewLine & .Source _
-                            & vbNewLine & vbNewLine & "Prozedur:" & vbNewLine & .TargetSite.ToString() _
+                            & vbNewLine & vbNewLine & "Prozedur:" & vbNewLine & .TargetSite?.ToString() _
                             & vbNewLine & vbNewLine & "Aufrufliste:" & vbNewLine & .StackTrace
             End Select
 
