@@ -81,7 +81,7 @@ Partial Public Class clsbnNETArchivSrv
             ' so "123." becomes "like '123%'". The Length check keeps Substring from running on an
             ' empty string, and an empty number falls to the exact match against ''. BezugsNr must
             ' not be Nothing, since both branches call a member on it.
-            If enuBezugsArtFilter = clsEnums.enuBezugsArt._01_Vorgang And
+            If enuBezugsArtFilter = clsEnums.enuBezugsArt._01_Projekt And
                (oAnzeigeFilter.BezugsNr.Length > 0 AndAlso
                oAnzeigeFilter.BezugsNr.Substring(oAnzeigeFilter.BezugsNr.Length - 1, 1) = ".") Then
                 Dim szTmp As String = oAnzeigeFilter.BezugsNr.Substring(0, oAnzeigeFilter.BezugsNr.Length - 1)
@@ -123,7 +123,7 @@ Partial Public Class clsbnNETArchivSrv
             If oAnzeigeFilter IsNot Nothing Then
                 Dim enuBezugsArtFilter As Long = -9999 : enuBezugsArtFilter = oAnzeigeFilter.Bezugsart
                 Dim szBezugsNr As String = ""
-                If enuBezugsArtFilter = clsEnums.enuBezugsArt._01_Vorgang And
+                If enuBezugsArtFilter = clsEnums.enuBezugsArt._01_Projekt And
                    (oAnzeigeFilter.BezugsNr.Length > 0 AndAlso
                    oAnzeigeFilter.BezugsNr.Substring(oAnzeigeFilter.BezugsNr.Length - 1, 1) = ".") Then
                     Dim szTmp As String = oAnzeigeFilter.BezugsNr.Substring(0, oAnzeigeFilter.BezugsNr.Length - 1)

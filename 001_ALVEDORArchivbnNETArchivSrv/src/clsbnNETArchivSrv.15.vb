@@ -63,7 +63,7 @@ Partial Public Class clsbnNETArchivSrv
             Dim sBezugsOp As String = ""
             lBezugsArt = oAnzeigeFilter.Bezugsart
             Dim sBezugsNr As String = oAnzeigeFilter.BezugsNr.Replace("'", "''")
-            If lBezugsArt = clsEnums.enuBezugsArt._01_Vorgänge And _
+            If lBezugsArt = clsEnums.enuBezugsArt._01_Projekt And _
                 (Not oAnzeigeFilter.BezugsNr.Length <= 0 AndAlso oAnzeigeFilter.BezugsNr.Substring(oAnzeigeFilter.BezugsNr.Length - 1, 1) = ".") Then
                 Dim sNewBezug As String = oAnzeigeFilter.BezugsNr.Substring(0, oAnzeigeFilter.BezugsNr.Length - 1).Replace("'", "''")
                 sBezugsOp = " like '" & sNewBezug & "%"

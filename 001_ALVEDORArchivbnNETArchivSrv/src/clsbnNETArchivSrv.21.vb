@@ -167,14 +167,14 @@ Partial Public Class clsbnNETArchivSrv : Implements ALVEDOR.Common.bnNETBasis.cl
     Public Function enum_GetLabelVorgangsArt(ByVal eVorgangsArt As clsEnums.enuVorgangsArt) As String
         Dim sLabel As String = ""
         Select Case eVorgangsArt
-            Case clsEnums.enuVorgangsArt._00_Regie
+            Case clsEnums.enuVorgangsArt._0_Regie
                 sLabel = My.Resources.txtFunktionen.En0Regie
-            Case clsEnums.enuVorgangsArt._01_Projekt
+            Case clsEnums.enuVorgangsArt._1_Projekt
                 sLabel = My.Resources.txtFunktionen.En1Projekt
-            Case clsEnums.enuVorgangsArt._02_Wartungsanlage
+            Case clsEnums.enuVorgangsArt._2_Wartungsanlage
                 sLabel = My.Resources.txtFunktionen.En2WartAnlage
             ' The unknown kind has no label and returns an empty string.
-            Case clsEnums.enuVorgangsArt.unbekannt
+            Case clsEnums.enuVorgangsArt._n1_Keine
                 sLabel = ""
             Case Else
                 eVorgangsArt.ToString()

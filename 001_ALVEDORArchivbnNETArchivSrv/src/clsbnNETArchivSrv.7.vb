@@ -171,7 +171,7 @@ Partial Public Class clsbnNETArchivSrv
 						' "4711." becomes HVorgangsNr like '4711%'. Only HVorgangsNr gets the
 						' prefix match. The other reference columns still compare against the
 						' full number, dot included.
-						If lBezugsArt = enuBezugsArt._01_Vorgang And (oAnzeigeFilter.BezugsNr.Length > 0 AndAlso oAnzeigeFilter.BezugsNr.Substring(oAnzeigeFilter.BezugsNr.Length - 1, 1) = ".") Then	  'Sub-Vorgänge abrufen
+						If lBezugsArt = enuBezugsArt._01_Projekt And (oAnzeigeFilter.BezugsNr.Length > 0 AndAlso oAnzeigeFilter.BezugsNr.Substring(oAnzeigeFilter.BezugsNr.Length - 1, 1) = ".") Then	  'Sub-Vorgänge abrufen
 							Dim oBezugsNr As String
 							oBezugsNr = oAnzeigeFilter.BezugsNr.Substring(0, oAnzeigeFilter.BezugsNr.Length - 1)
 							' The operand is left without its closing quote. The "')" in the
@@ -217,7 +217,7 @@ Partial Public Class clsbnNETArchivSrv
 						lBezugsArt = oAnzeigeFilter.Bezugsart
 						stBooleanOp1 = ""
 						Dim stBezugsNr As String = oAnzeigeFilter.BezugsNr.Replace("'", "''")
-						If lBezugsArt = enuBezugsArt._01_Vorgang And (oAnzeigeFilter.BezugsNr.Length > 0 AndAlso oAnzeigeFilter.BezugsNr.Substring(oAnzeigeFilter.BezugsNr.Length - 1, 1) = ".") Then	  'Sub-Vorgänge abrufen
+						If lBezugsArt = enuBezugsArt._01_Projekt And (oAnzeigeFilter.BezugsNr.Length > 0 AndAlso oAnzeigeFilter.BezugsNr.Substring(oAnzeigeFilter.BezugsNr.Length - 1, 1) = ".") Then	  'Sub-Vorgänge abrufen
 							Dim oBezugsNr As String
 							oBezugsNr = oAnzeigeFilter.BezugsNr.Substring(0, oAnzeigeFilter.BezugsNr.Length - 1)
 							stBooleanOp1 = " like '" + oBezugsNr.Replace("'", "''") + "%"
@@ -254,7 +254,7 @@ Partial Public Class clsbnNETArchivSrv
 						lBezugsArt = oAnzeigeFilter.Bezugsart
 						stBooleanOp1 = ""
 						Dim stBezugsNr As String = oAnzeigeFilter.BezugsNr.Replace("'", "''")
-						If lBezugsArt = enuBezugsArt._01_Vorgang And (oAnzeigeFilter.BezugsNr.Length > 0 AndAlso oAnzeigeFilter.BezugsNr.Substring(oAnzeigeFilter.BezugsNr.Length - 1, 1) = ".") Then	  'Sub-Vorgänge abrufen
+						If lBezugsArt = enuBezugsArt._01_Projekt And (oAnzeigeFilter.BezugsNr.Length > 0 AndAlso oAnzeigeFilter.BezugsNr.Substring(oAnzeigeFilter.BezugsNr.Length - 1, 1) = ".") Then	  'Sub-Vorgänge abrufen
 							Dim oBezugsNr As String
 							oBezugsNr = oAnzeigeFilter.BezugsNr.Substring(0, oAnzeigeFilter.BezugsNr.Length - 1)
 							stBooleanOp1 = " like '" + oBezugsNr.Replace("'", "''") + "%"
@@ -289,7 +289,7 @@ Partial Public Class clsbnNETArchivSrv
 						lBezugsArt = oAnzeigeFilter.Bezugsart
 						stBooleanOp1 = ""
 						Dim stBezugsNr As String = oAnzeigeFilter.BezugsNr.Replace("'", "''")
-						If lBezugsArt = enuBezugsArt._01_Vorgang And (oAnzeigeFilter.BezugsNr.Length > 0 AndAlso oAnzeigeFilter.BezugsNr.Substring(oAnzeigeFilter.BezugsNr.Length - 1, 1) = ".") Then	  'Sub-Vorgänge abrufen
+						If lBezugsArt = enuBezugsArt._01_Projekt And (oAnzeigeFilter.BezugsNr.Length > 0 AndAlso oAnzeigeFilter.BezugsNr.Substring(oAnzeigeFilter.BezugsNr.Length - 1, 1) = ".") Then	  'Sub-Vorgänge abrufen
 							Dim oBezugsNr As String
 							oBezugsNr = oAnzeigeFilter.BezugsNr.Substring(0, oAnzeigeFilter.BezugsNr.Length - 1)
 							stBooleanOp1 = " like '" + oBezugsNr.Replace("'", "''") + "%"

@@ -12,7 +12,6 @@ Partial Public Class clsbnNETArchivSrv
     Friend _objSettings As clsSettings
     Friend _objSettingsPersoenlich As clsSettingsPersoenlich
 
-    Private Const ZipPwd As String = "<ZIP_PASSWORD>"
 #End Region
 
 #Region "Path2DB"
@@ -469,9 +468,9 @@ Partial Public Class clsbnNETArchivSrv
 
 
 #Region "Volltextsuche"
-    Private WithEvents _objLuceneSrv As Lucene.clsLucene
+    Private WithEvents _objLuceneSrv As clsLucene
 
-    Private ReadOnly Property objLuceneSrv As Lucene.clsLucene
+    Private ReadOnly Property objLuceneSrv As clsLucene
         Get
             ' No index path means no full-text search, and callers get Nothing. The instance is
             ' created once, so a later change of the path is not picked up.
@@ -480,7 +479,7 @@ Partial Public Class clsbnNETArchivSrv
             End If
 
             If _objLuceneSrv Is Nothing Then
-                _objLuceneSrv = New Lucene.clsLucene(objSettings.VolltextIndexpfad, Nothing, Me)
+                _objLuceneSrv = New clsLucene(objSettings.VolltextIndexpfad, Nothing, Me)
             End If
 
             Return _objLuceneSrv
@@ -550,7 +549,7 @@ Partial Public Class clsbnNETArchivSrv
 #Region "Initialisieren"
     Public Event NewRevisionAdded As NewRevisionAddedEventHandler
 
-    Public Function Init(ByVal oInit As Common.bnNETBasis.clsBnNETInit) As Boolean
+    Public Function Init(ByVal oInit As Common.bnNETBasis.clsBnNETInit) As Boolean Implements Common.bnNETBasis.clsBnNETInit.IBnInit.Init
         _m_oInit = oInit
 
         ' Taken from the shared init state, not from oInit.
@@ -564,7 +563,7 @@ Partial Public Class clsbnNETArchivSrv
         Return True
     End Function
 
-    Public Function Init(ByVal oInit As Common.bnNETBasis.clsBnNETInit, ByRef sParam As String) As Boolean
+    Public Function Init(ByVal oInit As Common.bnNETBasis.clsBnNETInit, ByRef sParam As String) As Boolean Implements Common.bnNETBasis.clsBnNETInit.IBnInit.Init
         _m_oInit = oInit
 
         BenutzerID = Common.bnNETBasis.clsBnNETInit.BenutzerID
@@ -576,7 +575,7 @@ Partial Public Class clsbnNETArchivSrv
         Return True
     End Function
 
-    Public Function Init(ByVal sAppPath As String, ByVal sLoginInfo As String, ByVal bEigeneGrundDaten As Boolean) As Boolean
+    Public Function Init(ByVal sAppPath As String, ByVal sLoginInfo As String, ByVal bEigeneGrundDaten As Boolean) As Boolean Implements Common.bnNETBasis.clsBnNETInit.IBnInit.Init
         _m_oInit = New Common.bnNETBasis.clsBnNETInit(sAppPath, sLoginInfo, bEigeneGrundDaten)
 
         BenutzerID = Common.bnNETBasis.clsBnNETInit.BenutzerID
@@ -588,7 +587,7 @@ Partial Public Class clsbnNETArchivSrv
         Return True
     End Function
 
-    Public Function Init(ByVal sAppPath As String, ByVal sLoginInfo As String, ByVal bEigeneGrundDaten As Boolean, ByRef sParam As String) As Boolean
+    Public Function Init(ByVal sAppPath As String, ByVal sLoginInfo As String, ByVal bEigeneGrundDaten As Boolean, ByRef sParam As String) As Boolean Implements Common.bnNETBasis.clsBnNETInit.IBnInit.Init
         _m_oInit = New Common.bnNETBasis.clsBnNETInit(sAppPath, sLoginInfo, bEigeneGrundDaten, sParam)
 
         BenutzerID = Common.bnNETBasis.clsBnNETInit.BenutzerID

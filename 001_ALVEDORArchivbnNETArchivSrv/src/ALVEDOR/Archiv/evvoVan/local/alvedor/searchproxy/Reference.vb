@@ -4,7 +4,7 @@ Imports System.Web.Services
 Imports System.Web.Services.Protocols
 Imports System.Xml.Serialization
 
-Namespace Global.ALVEDOR.Archiv.evvoVan.local.alvedor.searchproxy
+Namespace local.alvedor.searchproxy
     
     ''' <summary>
     ''' One metadata entry for a search hit. Value is an array, so one Key can carry several values.
