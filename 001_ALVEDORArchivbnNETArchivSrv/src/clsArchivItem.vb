@@ -64,7 +64,7 @@ Public Class clsArchivItem
     ''' bErzwingeNeuladen is True. The cached list itself is returned, so changes to it by callers
     ''' are also changes to the cache.
     ''' </summary>
-    Default Public ReadOnly Property Relations(ByVal objSrvArchiv As clsbnNETArchivSrv, ByVal bErzwingeNeuladen As Boolean) As List(Of clsArchivRelation)
+    Default Public ReadOnly Property Relations(ByVal objSrvArchiv As clsbnNETArchivSrv, Optional ByVal bErzwingeNeuladen As Boolean = False) As List(Of clsArchivRelation)
         Get
             If bErzwingeNeuladen = True Then _RelationsGeladen = False
             If _RelationsGeladen = False Then
@@ -80,7 +80,7 @@ Public Class clsArchivItem
     'Property Files
     '#########################################################################################
 
-    Public ReadOnly Property Files(ByVal objSrvArchiv As clsbnNETArchivSrv, ByVal bErzwingeNeuladen As Boolean) As List(Of clsArchivFile)
+    Public ReadOnly Property Files(ByVal objSrvArchiv As clsbnNETArchivSrv, Optional ByVal bErzwingeNeuladen As Boolean = False) As List(Of clsArchivFile)
         Get
             ' A forced reload only resets the flag, and the fetch below then replaces the cached
             ' list.

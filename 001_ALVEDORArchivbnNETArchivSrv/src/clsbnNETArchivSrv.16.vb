@@ -4,6 +4,7 @@ Imports ALVEDOR.Common.bnNETBasis
 Imports ALVEDOR.Basics.bnNETBasis
 
 Imports bnNET = ALVEDOR.Basics.bnNETDbConn
+Imports clsBnNETErrorLog = ALVEDOR.Basics.bnNETBasis.clsBnNETErrorLog
 
 #End Region
 
@@ -39,7 +40,7 @@ Partial Public Class clsbnNETArchivSrv
             Dim dictARelLoeschen As New Dictionary(Of Integer, clsArchivItem)
 
             For Each oArchivitem As clsArchivItem In getArchivItemsListAlle(oFromInitAnzeigefilter, -1)
-                For Each oRelation As clsArchivRelation In oArchivitem.ArchivRelation(Me, False)
+                For Each oRelation As clsArchivRelation In oArchivitem.Relations(Me, False)
                     ' The reference number is compared case-insensitively, so "ab12" matches
                     ' "AB12". The kind must match exactly.
                     If oRelation.BezugsArt = oZuLoeschenderBezug.Bezugsart _
@@ -66,7 +67,7 @@ Partial Public Class clsbnNETArchivSrv
                         ' This call runs after the delete and before luceneUpdateArchivItem,
                         ' so its effect on the item is in place when the index is updated. The
                         ' order must stay.
-                        Dim voLoad As List(Of clsArchivRelation) = kvp.Value.ArchivRelation(Me, True)
+                        Dim voLoad As List(Of clsArchivRelation) = kvp.Value.Relations(Me, True)
                         luceneUpdateArchivItem(kvp.Value)
                     Next
                 End If

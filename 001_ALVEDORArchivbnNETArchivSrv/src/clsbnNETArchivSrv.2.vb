@@ -187,16 +187,17 @@ Partial Public Class clsbnNETArchivSrv
         aFiles.CopyTo(aStr)
 
         Dim oNeuanlageInfos = oNeuanlage.ToNeuanlageInfos()
-        ' CopyPropertiesTo runs after this and assigns a new WeitereBezuege. The references
-        ' that reach the new entry are therefore those of oArchivItem.
+        ' CopyPropertiesTo runs after this and adds the references of oArchivItem to the
+        ' caller's references copied here.
         CloneRelations(oNeuanlage, oNeuanlageInfos)
 
         CopyPropertiesTo(oArchivItem, oNeuanlageInfos)
 
 
         Dim res As clsArchiveResult = archiveFilesExt(oNeuanlageInfos, aStr, False, False, bUnterdrückeAnzeige, "")
+        If Not res.state Then sError = res.sMessage
 
-        Return True
+        Return res.state
     End Function
 
 
@@ -273,8 +274,6 @@ Partial Public Class clsbnNETArchivSrv
             Else
                 .OrdnerId = src.VerzeichnisId
             End If
-
-            .WeitereBezuege = New ALVEDOR.Archiv.bnNETArchivSrv.clsArchivRelations
 
             ' Each relation becomes a new object with the five listed fields only. The
             ' source's relation objects are never shared.

@@ -233,7 +233,7 @@ Partial Public Class clsbnNETArchivSrv
                 'CheckHash 3
                 If Not BlobHash = objTempArchivDateiBlob.CheckHash Then
                     sMessage = My.Resources.txtNachrichten.RevisionssicherheitverletztBlob
-                    Revisionssicherheit.WriteErrorLog(Path2ArchiveDB, "", "", Revisionssicherheit.lAlvedorLizenzID, String.Format("{0}({1})", clsRevisionssicherheit.enumCheckHash.bnNET_Archivsrv_Blob.ToString, objTempArchivDateiBlob.ID.ToString))
+                    Revisionssicherheit.WriteErrorLog(Path2ArchiveDB, "", "", Revisionssicherheit.lAlvedorLizenzID, String.Format("{0}({1})", clsRevisionssicherheit.ErrorNr.BlobHashStimmtNicht.ToString, objTempArchivDateiBlob.ID.ToString))
                     ' On a hash mismatch the method returns Nothing but leaves bState unchanged.
                     ' Callers must test the result for Nothing, not only bState.
                     objTempArchivDateiBlob = Nothing
@@ -312,7 +312,7 @@ Partial Public Class clsbnNETArchivSrv
                     End If
 
                     bCheckHashError = True
-                    Revisionssicherheit.WriteErrorLog(Path2ArchiveDB, "", "", Revisionssicherheit.lAlvedorLizenzID, String.Format("{0}({1})", clsRevisionssicherheit.enumCheckHash.bnNET_Archivsrv_Blob.ToString, idBlob.ToString))
+                    Revisionssicherheit.WriteErrorLog(Path2ArchiveDB, "", "", Revisionssicherheit.lAlvedorLizenzID, String.Format("{0}({1})", clsRevisionssicherheit.ErrorNr.BlobHashStimmtNicht.ToString, idBlob.ToString))
 
                     Continue While
 

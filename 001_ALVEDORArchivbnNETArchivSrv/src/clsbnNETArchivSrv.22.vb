@@ -515,7 +515,7 @@ Partial Public Class clsbnNETArchivSrv
         Dim bReturn As Boolean = False
         Try
             Dim bIsFound As Boolean = False
-            Dim sql As String = New Xml.Linq.XCData("
+            Dim sql As String = New System.Xml.Linq.XCData("
     Select ArchivRelations.ID, ArchivRelations.Bezugsbemerkung from 
     ArchivHeader
     inner join ArchivRelations

@@ -216,7 +216,7 @@ Partial Public Class clsbnNETArchivSrv
                         Dim objRelation As clsArchivRelation = Nothing
                         ' Existing extra references count as present too, so they are never
                         ' inserted twice.
-                        For Each objRelation In oArchivItem.ArchivRelations(Me, False)
+                        For Each objRelation In oArchivItem.Relations(Me, False)
                             lstBezuegeVorhanden.Add(CInt(objRelation.BezugsArt).ToString & "|!|" & objRelation.BezugsNr)
                         Next
 

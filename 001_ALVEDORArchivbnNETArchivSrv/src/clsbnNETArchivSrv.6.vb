@@ -6,6 +6,7 @@ Imports ALVEDOR.Basics.bnNETBasis
 Imports ALVEDOR.Common.bnNETBasis
 Imports Microsoft.VisualBasic
 Imports combit.ListLabel19
+Imports clsBnNETErrorLog = ALVEDOR.Basics.bnNETBasis.clsBnNETErrorLog
 
 
 Partial Public Class clsbnNETArchivSrv
@@ -276,7 +277,7 @@ Partial Public Class clsbnNETArchivSrv
                         sConStr = " SELECT *  FROM CleanupLog  where 1=2"
                         connRevLog.SQL(sConStr, "CleanupLog", iErr, 0)
                         connRevLog.AddNew()
-                        connRevLog.Field("TaskID") = CStr(connSchluessel.Field("ID")) & "58"
+                        connRevLog.Field("TaskID") = CLng(clsRevisionssicherheit.OffsetKPWLizenzIDToArchivDateiBlobID) + CLng(connSchluessel.Field("ID"))
                         ' This hash is built from the licence row's ID and hash. The licence row
                         ' must therefore be written before this one.
                         connRevLog.Field("EAN") = Revisionssicherheit.GetHashFuerCleanupLog(CLng(connSchluessel.Field("ID")), CStr(connSchluessel.Field("HashValue")))

@@ -13,6 +13,7 @@ Imports ALVEDOR.Adressen.bnNETAdrSrv
 Imports ALVEDOR.Administration.bnNETBenVerwSrv
 
 Imports Independentsoft.Msg
+Imports clsBnNETErrorLog = ALVEDOR.Basics.bnNETBasis.clsBnNETErrorLog
 
 
 ''' <summary>
