@@ -122,7 +122,6 @@ namespace Alvedor.Communication.Client
       catch (Exception ex)
       {
         _logger.LogError("Error during sending message to server. Exception: {0}.", ex);
-        throw;
       }
     }
     public async Task<CommunicationMessage> SendMessageToServerAndRetrieveResponse(
