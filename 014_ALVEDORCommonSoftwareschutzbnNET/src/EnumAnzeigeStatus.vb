@@ -22,4 +22,24 @@ Public Enum EnumAnzeigeStatus
     ''' Anforderung eines Addressupdates
     ''' </summary>
     AdresseingabeDongel
+
+    ''' <summary>
+    ''' Die Namen, unter denen Dialoge (Dialoge), Lizenzierung und bnNETHasp dieselben Anzeigen anfordern.
+    ''' </summary>
+    AnzeigeDialogAktivierung = AktivierungNötig
+    AnzeigeDialogStandard = StandardAnzeige
+    AnzeigeDialogStandardOhneUmzug = StandardAnzeigeOhneUmzug
+    AnzeigeAdressEingabeDongle = AdresseingabeDongel
+    ''' <summary> Willkommen in der Demoversion: der Demo-Dialog
+    ''' </summary>
+    WillkommensMeldung = Demo
+    ''' <summary> Lizenzanzeige mit Updates
+    ''' </summary>
+    UpGrades = StandardAnzeige
+    ''' <summary> Die Laufzeit endet bald oder ist abgelaufen: der Dialog Lizenz ohne Aktivierung zeigt das Ablaufdatum
+    ''' </summary>
+    LaufzeitWarnung = AktivierungNötig
+    ''' <summary> Der Lizenznehmer fehlt: Adresseingabe
+    ''' </summary>
+    LizenznehmerDialog = AdresseingabeDongel
 End Enum

@@ -8,6 +8,10 @@ Public Enum EnumKopierschutzStatus
     ''' </summary>
     gültig = 2
     ''' <summary>
+    ''' Safenet: der Schutz sitzt im Hardwareschlüssel und kann nicht zurückgesetzt werden
+    ''' </summary>
+    nichtZurücksetzbarerSoftwareSchlosseltreiber = 1
+    ''' <summary>
     ''' Violations can be combined with Or, for example 4 Or 16 = 20. No member is 0.
     ''' </summary>
     Verletzung_Datum = 4

@@ -14,4 +14,8 @@ Public Enum EnumLizenzStatus
     ''' In der Lizenzdatei sind Widersprüche enthalten. Es kann keine gültige Lizenz abgeleitet werden
     ''' </summary>
     Fehlerhaft
+    ''' <summary>
+    ''' Lizenz eines Hardwareschlüssels: ohne Freischaltung aktiv
+    ''' </summary>
+    Aktiv = OhneAktivierung
 End Enum

@@ -50,7 +50,7 @@ Public Enum EnumModulliste As Long
     ÖnormSchnittstelle = 8192
     ''' <summary> Addressübernahmemodul
     ''' </summary>
-    Adresskonvertierung = 2147483648
+    Adresskonvertierung = 16384
     ''' <summary> Mobiler Service
     ''' </summary>
     MobilerService = 32768
@@ -64,7 +64,7 @@ Public Enum EnumModulliste As Long
     ''' </summary>
     AktivitätenManagement = 524288
     ''' <summary>
-    ''' Every value up to 2 ^ 31 (Adresskonvertierung) needs the Long base type.
+    ''' Every value up to 2 ^ 31 (RevisionssicheresArchiv) needs the Long base type.
     ''' </summary>
     ERBuch = 1048576
     Mareon = 2097152
@@ -81,11 +81,82 @@ Public Enum EnumModulliste As Long
     ''' </summary>
     SyncDienste = 1073741824
     ''' <summary>
-    ''' 2 ^ 14 is 16384. UNBEKANNT (16385) and UpdateModul (16386) also carry that bit, plus the
-    ''' Regie bit (1) or the Kalkulation bit (2). A bit test for any of these three modules
-    ''' therefore also matches the others.
+    ''' Bit 31 (2147483648), the same number the connector (003) hands over. UNBEKANNT adds bit 0,
+    ''' UpdateModul bit 1.
     ''' </summary>
-    RevisionssicheresArchiv = 2 ^ 14
-    UNBEKANNT = 2 ^ 14 + 1
-    UpdateModul = 2 ^ 14 + 2
+    RevisionssicheresArchiv = &H80000000L
+    UNBEKANNT = &H80000001L
+    UpdateModul = &H80000002L
+
+    ''' <summary>
+    ''' Namen der Module im elbeLia-Kopierschutz (Lizenzierung) und im Archiv (bnNETArchivSrv):
+    ''' dieselben Module wie oben.
+    ''' </summary>
+    AdressKonvert = Adresskonvertierung
+    ArbeitsvorbereitungCheckListe = AktivitätenManagement
+    Archivierung = Vorgangsarchivierung
+    Archiv = Vorgangsarchivierung
+    bnBasisLight = Basis
+    DA11 = DA11Schnittstelle
+    Fibu = FiBuÜbergabe
+    GaebErzeugen = GAEB_Erzeugen
+    GaebExport = GAEB_Export
+    GaebImport = GAEB_Import
+    Lohnschnittstelle = LohnÜbergabe
+    MobService = MobilerService
+    MobileAufmaß = MobilesAufmass
+    MonteurSteuerung = Monteursteurung
+    OCR = OCRErkennung
+    Öno = ÖnormSchnittstelle
+    RevisionssicheArchivierung = RevisionssicheresArchiv
+    Revisionssicherheit = RevisionssicheresArchiv
+    Rohrnetz = Rohrnetzberechnung
+    SQL = SqlConnect
+    SyncService = SyncDienste
+    Wärmebedarf = ShkTechnikStandard
+    ''' <summary> Module des elbeLia-Kopierschutzes ohne eigenes Bit oben
+    ''' </summary>
+    PlattformBasis = &H100000000L
+    bnSurvey = &H200000000L
+    SWH = &H400000000L
+
+    ''' <summary>
+    ''' Module des Safenet-Schlüssels (bnNETHasp). Der Schlüssel führt sie unter eigenen Feature-Bits,
+    ''' HaspLizenz.KonvertiereModulIDinEnum übersetzt sie; hier haben sie eigene Werte ab 2 ^ 40.
+    ''' </summary>
+    KeineModule = &H10000000000L
+    ModulLizenzierung = &H10000000001L
+    ModulKonfigurieren = &H10000000002L
+    ModulLesenSchreiben = &H10000000003L
+    ModulBatchtestErstellen = &H10000000004L
+    ModulBatchtestAbarbeiten = &H10000000005L
+    ModulBatchtestauswerten = &H10000000006L
+    ModulOnlineAnbindung = &H10000000007L
+    ModulDatenbankEE = &H10000000008L
+    ModulDatenbankGM = &H10000000009L
+    ModulDatenbankLD = &H1000000000AL
+    ModulGrafischeAnzeige = &H1000000000BL
+    ModulDatenbankCH = &H1000000000CL
+    ModulVersionDemo = &H1000000000DL
+    ModulDatenbankFO = &H1000000000EL
+    ModulBatchtestxml = &H1000000000FL
+    ModulVersionSilentMode = &H10000000010L
+    ModulDatenbankDM = &H10000000011L
+    ModulDatenbankEregGM = &H10000000012L
+    ModulDatenbankEregWP = &H10000000013L
+    ModulDatenbankDrucker = &H10000000014L
+    ModulDatenbankLogger = &H10000000015L
+    ModulTextverarbeitung = &H10000000016L
+    ModulPublikation = &H10000000017L
+    ModulDatenbankPublikation = &H10000000018L
+    ModulStandardschnittstelle = &H10000000019L
+    ModulTranslator = &H1000000001AL
+    ModulOnlineRecord = &H1000000001BL
+    ModulArchiv = &H1000000001CL
+    ModulMerkfunktion = &H1000000001DL
+    ModulKommentar = &H1000000001EL
+    ModulStartanlasserprüfung = &H1000000001FL
+    ModulRestart = &H10000000020L
+    ModulDatenblockFragenKatalog = &H10000000021L
+    LegacyModulinformation = &H10000000022L
 End Enum

@@ -27,6 +27,10 @@ Public Interface ILizenz
     ''' A flags value: test single violations with And, not with =.
     ''' </summary>
     ReadOnly Property KopierschutzStatus As EnumKopierschutzStatus
+    ''' <summary>
+    ''' Die Lizenzinformation des alten Schlüssels als XML (Safenet); sonst leer.
+    ''' </summary>
+    Property LegacyInfo As String
 
     ''' <summary>
     ''' Looks up the module entry for one EnumModulliste value.

@@ -42,6 +42,16 @@ Public Interface ILizenzConnector
     Sub SchreibeUpdateNummer()
 
     ''' <summary>
+    ''' Die Seriennummer als Prüfsumme, mit der der Lizenzserver Änderungen annimmt.
+    ''' </summary>
+    Function RehashLizenz() As String
+
+    ''' <summary>
+    ''' Die angemeldeten Benutzer (Benutzername+++PC); Schutzarten ohne Lizenzserver liefern eine leere Liste.
+    ''' </summary>
+    Function LiefereAngemeldeteBenutzer() As List(Of String)
+
+    ''' <summary>
     ''' The exception itself is passed as the second argument, in place of EventArgs.
     ''' </summary>
     Event LizenzverbindungUnterbrochenEvent(sender As Object, e As Exception)

@@ -78,6 +78,13 @@ namespace ALVEDOR.Common.Softwareschutz.bnNETLizenz.torraLia
         }
 
         /// <summary>
+        /// Die Lizenzinformation eines alten Schlüssels (Safenet); der Dongle hat keine.
+        /// </summary>
+        public string LegacyInfo {
+            get; set;
+        }
+
+        /// <summary>
         /// Liefert das Ende der Dongle-Laufzeit: läuft i.d.R. bis in die Ewigkeit, wenn nichts anderes eingetragen ist.
         /// </summary>
         public DateTime? Laufzeit {
