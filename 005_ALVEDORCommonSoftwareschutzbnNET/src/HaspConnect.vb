@@ -1308,7 +1308,7 @@ Public Class HaspConnect
             haspinfoNode = xmlDoc.DocumentElement
             arraySentinelKeys = Nothing
             If haspinfoNode.HasChildNodes Then
-                ReDim arraySentinelKeys(haspinfoNode.ChildNodes.Count, 3)
+                ReDim arraySentinelKeys(haspinfoNode.ChildNodes.Count - 1, 2)
                 Dim iterator As Integer = 0
                 For Each haspNode As XmlNode In haspinfoNode
                     arraySentinelKeys(iterator, 0) = haspNode.Attributes("type").Value()
@@ -1365,9 +1365,24 @@ Public Class HaspConnect
 
 #End Region
 
+#Region "Lizenzserver"
+
+    Public Function RehashLizenz() As String Implements ILizenzConnector.RehashLizenz
+        Throw New NotImplementedException("Diese Funktion steht bei Safenet nicht zur Verfügung.")
+    End Function
+
+    ''' <summary>
+    ''' Safenet führt keine Liste der angemeldeten Benutzer.
+    ''' </summary>
+    Public Function LiefereAngemeldeteBenutzer() As List(Of String) Implements ILizenzConnector.LiefereAngemeldeteBenutzer
+        Return New List(Of String)
+    End Function
+
+#End Region
+
 #Region "Events"
 
-    Public Event LizenzverbindungUnterbrochenEvent() Implements ILizenzConnector.LizenzverbindungUnterbrochenEvent
+    Public Event LizenzverbindungUnterbrochenEvent(sender As Object, e As Exception) Implements ILizenzConnector.LizenzverbindungUnterbrochenEvent
     Public Event ZeigeDialoge(ByVal sender As Object, ByVal e As AnzeigeLizenzDialogeEventArgs) Implements ILizenzConnector.ZeigeDialoge
 
 #End Region

@@ -1,0 +1,16 @@
+Imports ALVEDOR.Common.Softwareschutz.bnNETLizenz.Contracts
+
+''' <summary>
+''' Lizenznehmer eines Safenet-Schlüssels, gelesen aus bnwin.lic.
+''' </summary>
+Public Class HaspLizenznehmer
+    Implements ILizenznehmer
+
+    Public Property Firmenname As String Implements ILizenznehmer.Firmenname
+    Public Property Name As String Implements ILizenznehmer.Name
+    Public Property Strasse As String Implements ILizenznehmer.Strasse
+    Public Property PLZ As String Implements ILizenznehmer.PLZ
+    Public Property Ort As String Implements ILizenznehmer.Ort
+    Public Property VaillantLizenzNummer As String Implements ILizenznehmer.VaillantLizenzNummer
+
+End Class
