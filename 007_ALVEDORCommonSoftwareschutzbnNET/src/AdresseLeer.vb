@@ -12,5 +12,5 @@ Public Class AdresseLeer
     Public Property Ort As String Implements ILizenznehmer.Ort
     Public Property PLZ As String Implements ILizenznehmer.PLZ
     Public Property Strasse As String Implements ILizenznehmer.Strasse
-    Public Property SolteriaLizenzNummer As String Implements ILizenznehmer.SolteriaLizenzNummer
+    Public Property VaillantLizenzNummer As String Implements ILizenznehmer.VaillantLizenzNummer
 End Class

@@ -53,7 +53,6 @@ Friend Class frmAdressänderung
 
     Private Sub btnOk_Click(sender As Object, e As EventArgs) Handles btnOk.Click
         AnschriftÄndern()
-        ReturnCode = EnumEndeStatus.ÄnderungGesichert
     End Sub
 
     Private Sub AnschriftÄndern()
@@ -83,6 +82,7 @@ Friend Class frmAdressänderung
                 _Connector.SetzeLizenznehmer(Adresse, "KWPNEU")
                 MessageBox.Show("Die Lizenzadresse wurde gesetzt.", Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Information)
             End If
+            ReturnCode = EnumEndeStatus.ÄnderungGesichert
             Me.Close()
         Catch ex As ArgumentNullException
             MessageBox.Show("Geben Sie den Änderungsschlüssel ein!" & vbNewLine & "Wenden Sie sich an: " & vbNewLine & lblHilfe.Text, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Warning)

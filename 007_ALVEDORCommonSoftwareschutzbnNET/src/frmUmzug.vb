@@ -206,7 +206,7 @@ Friend Class frmUmzug
             Dim tmpLN As Contracts.ILizenznehmer = _LicConnector.Lizenz.Lizenznehmer
             ' There are six fields separated by "|", for example "Name|Firma|Straße
             ' 1|12345|Ort|Nummer". A "|" inside any field shifts all the following fields.
-            Dim LizNehmerString As String = tmpLN.Name & "|" & tmpLN.Firmenname & "|" & tmpLN.Strasse & "|" & tmpLN.PLZ & "|" & tmpLN.Ort & "|" & tmpLN.SolteriaLizenzNummer
+            Dim LizNehmerString As String = tmpLN.Name & "|" & tmpLN.Firmenname & "|" & tmpLN.Strasse & "|" & tmpLN.PLZ & "|" & tmpLN.Ort & "|" & tmpLN.VaillantLizenzNummer
             tmpLN = Nothing
             For Each m As Contracts.IModul In _LicConnector.Lizenz.GültigeModule
                 If m.Ablaufdatum.HasValue Then

@@ -64,7 +64,7 @@ Partial Public NotInheritable Class Lizenzierung
         _prozessManager = New ProzessManager(_logAdapter)
     End Sub
 
-    Public Sub Dispose()
+    Public Sub Dispose() Implements IDisposable.Dispose
         Dispose(True)
         clsGarbageCollection.GCSuppressFinalize(Me)
     End Sub
@@ -171,16 +171,16 @@ Partial Public NotInheritable Class Lizenzierung
             lizenzschutz = InitLizenzParams.Lizenzschutz
 
             Select Case lizenzschutz
-                Case Is = enumLizenzschutz.DemoTimeLimited
+                Case Is = enumLizenzschutz.Mirage
                     InitialisiereMirageLizenz()
 
-                Case Is = enumLizenzschutz.DemoStandard
+                Case Is = enumLizenzschutz.Safenet
                     InitialisiereSafenet()
 
-                Case Is = enumLizenzschutz.Dongle
+                Case Is = enumLizenzschutz.ALVEDORDongle
                     InitialisiereDongle()
 
-                Case Is = enumLizenzschutz.Standard
+                Case Is = enumLizenzschutz.Keiner
                     DemoAnzeige()
             End Select
 
@@ -609,7 +609,7 @@ Partial Public NotInheritable Class Lizenzierung
         Catch ex As Exception
             Throw
         Finally
-            Runtime.InteropServices.Marshal.ReleaseComObject(copyControlObjekt)
+            If Runtime.InteropServices.Marshal.IsComObject(copyControlObjekt) Then Runtime.InteropServices.Marshal.ReleaseComObject(copyControlObjekt)
             copyControlObjekt = Nothing
         End Try
         Return adresse
@@ -638,7 +638,7 @@ Partial Public NotInheritable Class Lizenzierung
 
             Finally
                 If clsDialog IsNot Nothing Then
-                    Runtime.InteropServices.Marshal.ReleaseComObject(clsDialog)
+                    If Runtime.InteropServices.Marshal.IsComObject(clsDialog) Then Runtime.InteropServices.Marshal.ReleaseComObject(clsDialog)
                     clsDialog = Nothing
                 End If
             End Try
