@@ -30,6 +30,28 @@ Partial Public Class Befehle
         Return 0
     End Function
 
+    <Description("Benutzerrechte <RechteID>: Recht des angemeldeten Benutzers über clsBnNETUserRights (lädt bin\bnNETBenVerwSrv.dll) und seine Adresseinschränkung")>
+    Public Shared Function Benutzerrechte(args() As String) As Integer
+        Console.WriteLine(clsBnNETInit.BenutzerID & ", Recht " & args(0) & ": " & clsBnNETUserRights.GetUserRights(CInt(args(0))).ToString)
+        Console.WriteLine("Adresseinschränkung: '" & clsBnNETUserRights.GetAdressEinschraenkung() & "'")
+        Return 0
+    End Function
+
+    <Description("Fehlerprotokoll <Meldung> [anzeigen]: einen Fehler protokollieren (log\Start.log); still, oder mit dem Fehlerfenster")>
+    Public Shared Function Fehlerprotokoll(args() As String) As Integer
+        Dim bAnzeigen As Boolean = args.Length > 1 AndAlso args(1).ToLower = "anzeigen"
+        clsBnNETErrorLog.SilentMode = Not bAnzeigen
+        Try
+            Throw New InvalidOperationException(args(0))
+        Catch ex As Exception
+            clsBnNETErrorLog.ErrorLog(ex, "Fehlerprotokoll", args(0), MessageBoxIcon.Error)
+        End Try
+        If Not bAnzeigen Then Console.WriteLine("still gemeldet: " & clsBnNETErrorLog.SilentErrorMessage("").Split(ChrW(10))(0))
+        clsBnNETErrorLog.SilentMode = False
+        Console.WriteLine("Protokoll: " & clsBnNETRessources.BNWINLOCAL_PATH & "log\Start.log")
+        Return 0
+    End Function
+
     ' Die folgenden Befehle rufen 013s Klassen, die als Obsolete("bnNETBasics.dll benutzen", True) markiert
     ' sind und nur in 013 stehen; das Obsolete-Attribut des Befehls lässt den Aufruf zu.
 

@@ -1516,7 +1516,7 @@ Namespace Datenobjekte
             Using objDBPfad As New DBConnect
 
                 objDBPfad.Init(clsBnNETInit.AppPath, clsBnNETInit.LoginInfo, clsBnNETInit.EigeneGrundDaten)
-                Dim DBPfad As String = objDBPfad.GetDBPfad(DBArten.General)
+                Dim DBPfad As String = objDBPfad.GetDBPfad(DBArten.Benutzerdaten)
 
                 Using objDBConn As New clsConnDB(DBPfad)
                     Using rs As New clsConnRS
