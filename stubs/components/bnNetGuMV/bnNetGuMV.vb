@@ -1,0 +1,62 @@
+' Stand-in for bnNetGuMV.dll, a component of the ALVEDOR suite that is not in this repository: the
+' members ALVEDOR.Connector binds to by reflection, each doing the plain work its name says.
+
+Namespace Global.ALVEDOR.Materialwirtschaft.Geraeteverwaltung.bnNetGuMV
+
+    Public Class clsBnNETGeraete
+
+        Public Event sUebernommeneGeraeteNummer(ByVal sdata As String)
+
+        Public sAppPath As String
+        Public sdbPath As String
+
+        Public Sub New()
+        End Sub
+
+        Public Sub Dispose()
+            Komponente.Schliessen(Me)
+        End Sub
+
+        Public Function Init(ByVal oInit As Global.ALVEDOR.Common.bnNETBasis.clsBnNETInit) As Boolean
+            Komponente.Init(Me)
+            Return True
+        End Function
+
+        Public Function Init(ByVal oInit As Global.ALVEDOR.Common.bnNETBasis.clsBnNETInit, ByRef sParam As String) As Boolean
+            Komponente.Init(Me)
+            sParam = ""
+            Return True
+        End Function
+
+        Public Function Init(ByVal sAppPath As String, ByVal sLoginInfo As String, ByVal bEigeneGrundDaten As Boolean) As Boolean
+            Komponente.Init(Me)
+            Return True
+        End Function
+
+        Public Function Init(ByVal sAppPath As String, ByVal sLoginInfo As String, ByVal bEigeneGrundDaten As Boolean, ByRef sParam As String) As Boolean
+            Komponente.Init(Me)
+            sParam = ""
+            Return True
+        End Function
+
+        Public Function ShowGeraeteVerwaltung(ByVal bModal As Boolean, ByVal Vorgang As Global.ALVEDOR.Materialwirtschaft.Geraeteverwaltung.bnNetGuMV.clsBnNETGeraete.enuGeraeteVorgang, ByVal Vorgangsnummer As String) As Boolean
+            Dim bOk As Boolean = Komponente.Fenster(Me, "ShowGeraeteVerwaltung", bModal, Nothing, "bModal", bModal, "Vorgang", Vorgang, "Vorgangsnummer", Vorgangsnummer)
+            Return bOk
+        End Function
+
+        Public Function ShowGeraeteVerwaltungUebernahme(ByVal bModal As Boolean, ByVal Vorgang As Global.ALVEDOR.Materialwirtschaft.Geraeteverwaltung.bnNetGuMV.clsBnNETGeraete.enuGeraeteVorgang, ByVal Vorgangsnummer As String, ByRef Geraetenummer As String) As Boolean
+            Dim bOk As Boolean = Komponente.Fenster(Me, "ShowGeraeteVerwaltungUebernahme", bModal, Nothing, "bModal", bModal, "Vorgang", Vorgang, "Vorgangsnummer", Vorgangsnummer, "Geraetenummer", Geraetenummer)
+            Return bOk
+        End Function
+
+        Public Enum enuGeraeteVorgang
+            Projektverwaltung = 1
+            Regieverwaltung = 2
+            Wartungswesen = 3
+            Personaldaten = 4
+            None = 5
+        End Enum
+
+    End Class
+
+End Namespace
