@@ -3,6 +3,7 @@ Imports System.Windows.Forms
 Imports ALVEDOR.Basics.bnNETBasis
 Imports ALVEDOR.Common.bnNETBasis
 Imports ALVEDOR.Common.Softwareschutz.bnNETLizenz.Contracts
+Imports clsBnNETErrorLog = ALVEDOR.Basics.bnNETBasis.clsBnNETErrorLog
 
 Namespace bnNETLizenz
 ''' <summary>
@@ -67,7 +68,7 @@ Public Class Lizenzierung
         eG.Ort = e.GeänderteLizenzInforamtion.Ort
         eG.PLZ = e.GeänderteLizenzInforamtion.PLZ
         eG.Strasse = e.GeänderteLizenzInforamtion.Strasse
-        eG.SolteriaLizenzNummer = e.GeänderteLizenzInforamtion.SolteriaLizenzNummer
+        eG.VaillantLizenzNummer = e.GeänderteLizenzInforamtion.VaillantLizenzNummer
         Dim e2 As New LizenzEingabeEventArgs(eG)
         RaiseEvent LizenzAdresseGeändert(sender, e2)
     End Sub
@@ -582,7 +583,7 @@ Public Class Lizenzierung
         oErg.Ort = oErgBack.Ort
         oErg.PLZ = oErgBack.PLZ
         oErg.Strasse = oErgBack.Strasse
-        oErg.SolteriaLizenzNummer = oErgBack.SolteriaLizenzNummer
+        oErg.VaillantLizenzNummer = oErgBack.VaillantLizenzNummer
         Return oErg
     End Function
 

@@ -141,17 +141,17 @@ Public Class clsArtikeldruckNEU
         End Try
     End Sub
 
-    Public Function Init(ByVal oInit As Common.bnNETBasis.clsBnNETInit) As Boolean
+    Public Function Init(ByVal oInit As ALVEDOR.Common.bnNETBasis.clsBnNETInit) As Boolean
         Try
             System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
             clsConnectorBasis.LogFunction("ALVEDOR.Artikel.bnNetArtikelDruck.clsArtikeldruckNEU", "Boolean Init(ALVEDOR.Common.bnNETBasis.clsBnNETInit)")
             ' Reads the shared members of clsBnNETInit, not members of oInit, to set up the error
             ' log and the instance before forwarding oInit itself.
-            If initArtikeldruckNEU(Common.bnNETBasis.clsBnNETInit.AppPath,
-                          Common.bnNETBasis.clsBnNETInit.LoginInfo,
-                          Common.bnNETBasis.clsBnNETInit.EigeneGrundDaten) = False Then Return (False)
+            If initArtikeldruckNEU(ALVEDOR.Common.bnNETBasis.clsBnNETInit.AppPath,
+                          ALVEDOR.Common.bnNETBasis.clsBnNETInit.LoginInfo,
+                          ALVEDOR.Common.bnNETBasis.clsBnNETInit.EigeneGrundDaten) = False Then Return (False)
             Dim _oType(0) As Type
-            _oType.SetValue(GetType(Common.bnNETBasis.clsBnNETInit), 0)
+            _oType.SetValue(GetType(ALVEDOR.Common.bnNETBasis.clsBnNETInit), 0)
             Dim _oMi As System.Reflection.MethodInfo = oTypeArtikeldruckNEU.GetMethod("Init", _oType)
             Dim oArgs(_oMi.GetParameters.Length - 1) As Object
             oArgs(0) = oInit
@@ -168,15 +168,15 @@ Public Class clsArtikeldruckNEU
         End Try
     End Function
 
-    Public Function Init(ByVal oInit As Common.bnNETBasis.clsBnNETInit, ByRef sParam As String) As Boolean
+    Public Function Init(ByVal oInit As ALVEDOR.Common.bnNETBasis.clsBnNETInit, ByRef sParam As String) As Boolean
         Try
             System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
             clsConnectorBasis.LogFunction("ALVEDOR.Artikel.bnNetArtikelDruck.clsArtikeldruckNEU", "Boolean Init(ALVEDOR.Common.bnNETBasis.clsBnNETInit, System.String ByRef)")
-            If initArtikeldruckNEU(Common.bnNETBasis.clsBnNETInit.AppPath,
-                          Common.bnNETBasis.clsBnNETInit.LoginInfo,
-                          Common.bnNETBasis.clsBnNETInit.EigeneGrundDaten) = False Then Return (False)
+            If initArtikeldruckNEU(ALVEDOR.Common.bnNETBasis.clsBnNETInit.AppPath,
+                          ALVEDOR.Common.bnNETBasis.clsBnNETInit.LoginInfo,
+                          ALVEDOR.Common.bnNETBasis.clsBnNETInit.EigeneGrundDaten) = False Then Return (False)
             Dim _oType(1) As Type
-            _oType.SetValue(GetType(Common.bnNETBasis.clsBnNETInit), 0)
+            _oType.SetValue(GetType(ALVEDOR.Common.bnNETBasis.clsBnNETInit), 0)
             ' Without MakeByRefType, GetMethod would not match a ByRef String parameter.
             _oType.SetValue(GetType(String).MakeByRefType, 1)
             Dim _oMi As System.Reflection.MethodInfo = oTypeArtikeldruckNEU.GetMethod("Init", _oType)

@@ -5,6 +5,7 @@ Imports System.Reflection
 Imports System.Windows.Forms
 Imports ALVEDOR.Common.bnNETBasis
 Imports ALVEDOR.Basics.bnNETBasis
+Imports clsBnNETErrorLog = ALVEDOR.Basics.bnNETBasis.clsBnNETErrorLog
 
 Namespace Eingangsrechnungsbuch.bnNETERBuch
     ''' <summary>

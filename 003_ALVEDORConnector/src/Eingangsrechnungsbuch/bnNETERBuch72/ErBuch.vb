@@ -419,7 +419,7 @@ Public Class ErBuch : Implements IDisposable
         ' must be an instance of exactly that type, or Invoke rejects it.
         Dim method As System.Reflection.MethodInfo = _typeErBuch.GetMethod("UglRechnungskontrolle", {_assemblyErBuch.GetType("ALVEDOR.Eingangsrechnungsbuch.bnNETERBuch.UglRechnungskontrolle.UglKopfdaten")})
 
-        Dim parameters = New Object() {parameter.c}
+        Dim parameters = New Object() {parameter._UglKopfdaten}
 
         method.Invoke(_erBuch, parameters)
     End Sub
@@ -429,7 +429,7 @@ Public Class ErBuch : Implements IDisposable
         ' method.
         Dim method As System.Reflection.MethodInfo = _typeErBuch.GetMethod("NeuanlageAusGeräteverwaltung", {_assemblyErBuch.GetType("ALVEDOR.Eingangsrechnungsbuch.bnNETERBuch.Geräteverwaltung.GeräteInitParams")})
 
-        Dim parameters = New Object() {parameter.b}
+        Dim parameters = New Object() {parameter._GeräteInitParams}
 
         method.Invoke(_erBuch, parameters)
     End Sub

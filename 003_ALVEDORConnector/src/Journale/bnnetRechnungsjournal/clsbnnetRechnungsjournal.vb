@@ -1,7 +1,8 @@
 Imports ALVEDOR.Common.bnNETBasis
-Imports ALVEDOR.Connector.bnNETBasis
+Imports ALVEDOR.Connector.clsConnectorBasis
 Imports System.Windows.Forms
 Imports ALVEDOR.Basics.bnNETBasis
+Imports clsBnNETErrorLog = ALVEDOR.Basics.bnNETBasis.clsBnNETErrorLog
 
 
 Namespace Journale.bnnetRechnungsjournal

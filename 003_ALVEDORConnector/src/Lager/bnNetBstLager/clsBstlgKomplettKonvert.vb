@@ -1,5 +1,6 @@
 Imports ALVEDOR.Common.bnNETBasis
 Imports ALVEDOR.Basics.bnNETBasis
+Imports clsBnNETErrorLog = ALVEDOR.Basics.bnNETBasis.clsBnNETErrorLog
 
 
 Namespace Lager.bnNetBstLager

@@ -4,6 +4,8 @@ Imports System.Windows.Forms
 Imports ALVEDOR.Basics.bnNETBasis
 Imports ALVEDOR.Common.bnNETBasis
 Imports ALVEDOR.Monteursteuerung.bnNetGanttSrv
+Imports clsBnNETErrorLog = ALVEDOR.Basics.bnNETBasis.clsBnNETErrorLog
+Imports ALVEDOR.Connector.clsConnectorBasis
 
 
 Namespace Monteursteuerung.bnNetGantt

@@ -1,6 +1,7 @@
 Imports System.Reflection
 Imports ALVEDOR.Basics.bnNETBasis
 Imports ALVEDOR.Common.bnNETBasis
+Imports clsBnNETErrorLog = ALVEDOR.Basics.bnNETBasis.clsBnNETErrorLog
 
 Namespace Verwaltung.bnNetBankVerbindungen
 ''' <summary>

@@ -3,6 +3,7 @@ Option Strict On
 
 Imports ALVEDOR.Common.bnNETBasis
 Imports ALVEDOR.Basics.bnNETBasis
+Imports clsBnNETErrorLog = ALVEDOR.Basics.bnNETBasis.clsBnNETErrorLog
 Namespace Materialwirtschaft.Geraeteverwaltung.bnNetGuMVnichtmehraktiv
 Public Class clsBnNETGeraete
     Implements IDisposable

@@ -4,6 +4,8 @@ Option Explicit On
 Imports System.Windows.Forms
 Imports ALVEDOR.Common.bnNETBasis
 Imports ALVEDOR.Basics.bnNETBasis
+Imports clsBnNETErrorLog = ALVEDOR.Basics.bnNETBasis.clsBnNETErrorLog
+Imports ALVEDOR.Connector.clsConnectorBasis
 
 
 Namespace Materialwirtschaft.Stundenerfassung.bnNetStdErfassung

@@ -4,6 +4,7 @@ Option Explicit On
 Imports ALVEDOR.Common.bnNETBasis
 Imports ALVEDOR.Basics.bnNETBasis
 Imports System.Reflection
+Imports clsBnNETErrorLog = ALVEDOR.Basics.bnNETBasis.clsBnNETErrorLog
 
 Namespace Materialwirtschaft.Stundenerfassung.bnNetStdErfassung
 ''' <summary>

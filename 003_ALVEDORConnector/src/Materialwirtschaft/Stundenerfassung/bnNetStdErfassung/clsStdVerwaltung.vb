@@ -3,6 +3,7 @@ Imports ALVEDOR.Common.bnNETBasis
 Imports ALVEDOR.Common.bnNETBasis.clsBnNETInit
 Imports System.Reflection
 Imports System.Windows.Forms
+Imports clsBnNETErrorLog = ALVEDOR.Basics.bnNETBasis.clsBnNETErrorLog
 
 
 Namespace Materialwirtschaft.Stundenerfassung.bnNetStdErfassung

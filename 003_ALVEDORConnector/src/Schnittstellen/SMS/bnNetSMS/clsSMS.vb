@@ -350,7 +350,7 @@ Public Class clsSMS
 
             Dim oTypeArray(3) As Type
             oTypeArray.SetValue(GetType(String), 0)
-            oTypeArray.SetValue(GetType(Adressverwaltung.bnNETAdrSrv.Adresse), 1)
+            oTypeArray.SetValue(GetType(ALVEDOR.Adressverwaltung.bnNETAdrSrv.Adresse), 1)
             oTypeArray.SetValue(GetType(Boolean), 2)
             oTypeArray.SetValue(GetType(String), 3)
 
