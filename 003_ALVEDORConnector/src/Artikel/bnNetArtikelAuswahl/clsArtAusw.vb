@@ -240,9 +240,8 @@ Namespace Artikel.bnNetArtikelAuswahl
                 Dim oProperty As Reflection.PropertyInfo
                 ' Property abfragen
                 oProperty = oTypeArtAusw.GetProperty("PositionsArt")
-                ' SetValue hands the boxed enum over unchanged, so the module's property must
-                ' accept exactly this enum type.
-                oProperty.SetValue(oArtAusw, value, Nothing)
+                ' The value crosses by its number, so the module's own enum must keep the same numbers.
+                oProperty.SetValue(oArtAusw, CInt(value), Nothing)
             End Set
         End Property
 
@@ -472,9 +471,9 @@ Namespace Artikel.bnNetArtikelAuswahl
                 oParamArray(4) = bVorInitialisiert
                 oParamArray(5) = sVorgangsNummer
                 oParamArray(6) = sAdresse
-                oParamArray(7) = sVorgangsartArt
+                oParamArray(7) = CInt(sVorgangsartArt)
                 oParamArray(8) = dMenge
-                oParamArray(9) = sPosart
+                oParamArray(9) = CInt(sPosart)
                 Dim oRet As Object = oMethode.Invoke(oArtAusw, oParamArray)
                 sParam = oParamArray(3)
                 Return DirectCast(oRet, [Boolean])
@@ -760,7 +759,7 @@ Namespace Artikel.bnNetArtikelAuswahl
                 oParamArray(2) = bEigeneGrundDaten
                 oParamArray(3) = Adresse
                 oParamArray(4) = Vorgangsnummer
-                oParamArray(5) = Projektart
+                oParamArray(5) = CInt(Projektart)
                 oParamArray(6) = sParam
                 Dim oRet As Object = oMethode.Invoke(oArtAusw, oParamArray)
                 sParam = oParamArray(6)

@@ -344,11 +344,11 @@ Public Class clsArtikelverwaltung
             Parameter(0) = Modal
             Parameter(1) = sKatalog
             Parameter(2) = sArtikelNr
-            Parameter(3) = Vorgangsart
+            Parameter(3) = CInt(Vorgangsart)
             Parameter(4) = sVorgangsNr
             Parameter(5) = SADRNRGES
             Parameter(6) = sParam
-            Parameter(7) = eArt
+            Parameter(7) = CInt(eArt)
 
             Dim obj As Object = Method.Invoke(oArtikelverwaltung, Parameter)
             Return DirectCast(obj, Boolean)
@@ -415,7 +415,7 @@ Public Class clsArtikelverwaltung
 
             Parameter(0) = Katalog
             Parameter(1) = SArtNr
-            Parameter(2) = Vorgangsart
+            Parameter(2) = CInt(Vorgangsart)
             Parameter(3) = sVorgangsNr
             Parameter(4) = SADRNRGES
             Parameter(5) = Artikel
@@ -434,7 +434,7 @@ Public Class clsArtikelverwaltung
             Parameter(11) = myenumObj
 
             Parameter(12) = dblRohstoff
-            Parameter(13) = Herkunft
+            Parameter(13) = CInt(Herkunft)
             Parameter(14) = bMehfachauswahl
             Dim obj As Object = Method.Invoke(oArtikelverwaltung, Parameter)
             ' -- Übergabeparameter aktualisieren

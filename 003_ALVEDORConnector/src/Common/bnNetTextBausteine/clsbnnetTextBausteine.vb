@@ -208,7 +208,7 @@ Public Class clsbnnetTextBausteine
             ' searched for. Five parameters give New Object(4).
             Dim parameters = New Object(oFunction.GetParameters.Length - 1) {}
             parameters(0) = bModal
-            parameters(1) = vorgangsart
+            parameters(1) = CInt(vorgangsart)
             parameters(2) = Vorgangsnummer
             parameters(3) = Caption
             parameters(4) = sParam
@@ -273,9 +273,9 @@ Public Class clsbnnetTextBausteine
 
             Dim parameters = New Object(oFunction.GetParameters.Length - 1) {}
             parameters(0) = bModal
-            parameters(1) = vorgangsart
+            parameters(1) = CInt(vorgangsart)
             parameters(2) = Vorgangsnummer
-            parameters(3) = Wartungsart
+            parameters(3) = CInt(Wartungsart)
             parameters(4) = Wartungsvorgangsnummer
             parameters(5) = Caption
             parameters(6) = sParam
@@ -325,7 +325,7 @@ Public Class clsbnnetTextBausteine
             parameters(1) = sUebergabetext
             parameters(2) = CursorPos
             parameters(3) = bIsRTF
-            parameters(4) = vorgangsart
+            parameters(4) = CInt(vorgangsart)
             parameters(5) = Vorgangsnummer
             parameters(6) = Caption
             parameters(7) = sParam
@@ -394,9 +394,9 @@ Public Class clsbnnetTextBausteine
             parameters(1) = sUebergabetext
             parameters(2) = CursorPos
             parameters(3) = bIsRTF
-            parameters(4) = vorgangsart
+            parameters(4) = CInt(vorgangsart)
             parameters(5) = Vorgangsnummer
-            parameters(6) = Wartungsart
+            parameters(6) = CInt(Wartungsart)
             parameters(7) = Wartungsvorgangsnummer
             parameters(8) = Caption
             parameters(9) = sParam
@@ -490,7 +490,7 @@ Public Class clsbnnetTextBausteine
             parameters(0) = bModal
             parameters(1) = sUebergabetext
             parameters(2) = bIsRTF
-            parameters(3) = vorgangsart
+            parameters(3) = CInt(vorgangsart)
             parameters(4) = Vorgangsnummer
             parameters(5) = Caption
             parameters(6) = bReadonly
@@ -554,9 +554,9 @@ Public Class clsbnnetTextBausteine
             parameters(0) = bModal
             parameters(1) = sUebergabetext
             parameters(2) = bIsRTF
-            parameters(3) = vorgangsart
+            parameters(3) = CInt(vorgangsart)
             parameters(4) = Vorgangsnummer
-            parameters(5) = Wartungsart
+            parameters(5) = CInt(Wartungsart)
             parameters(6) = Wartungsvorgangsnummer
             parameters(7) = Caption
             parameters(8) = bReadonly
@@ -616,7 +616,7 @@ Public Class clsbnnetTextBausteine
             parameters(0) = bModal1
             parameters(1) = sUebergabetext1
             parameters(2) = bIsRTF1
-            parameters(3) = vorgangsart1
+            parameters(3) = CInt(vorgangsart1)
             parameters(4) = Vorgangsnummer1
             parameters(5) = Caption1
             parameters(6) = bReadonly1
@@ -683,9 +683,9 @@ Public Class clsbnnetTextBausteine
             parameters(0) = bModal1
             parameters(1) = sUebergabetext1
             parameters(2) = bIsRTF1
-            parameters(3) = vorgangsart1
+            parameters(3) = CInt(vorgangsart1)
             parameters(4) = Vorgangsnummer1
-            parameters(5) = Wartungsart1
+            parameters(5) = CInt(Wartungsart1)
             parameters(6) = Wartungsvorgangsnummer1
             parameters(7) = Caption1
             parameters(8) = bReadonly1
@@ -731,7 +731,7 @@ Public Class clsbnnetTextBausteine
 
             Dim parameters = New Object(oFunction.GetParameters.Length - 1) {}
             parameters(0) = bModal
-            parameters(1) = vorgangsart
+            parameters(1) = CInt(vorgangsart)
             parameters(2) = Vorgangsnummer
             parameters(3) = Caption
             parameters(4) = Texbausteinnummer

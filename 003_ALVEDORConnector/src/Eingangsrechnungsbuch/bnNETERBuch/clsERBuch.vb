@@ -495,7 +495,7 @@ Namespace Eingangsrechnungsbuch.bnNETERBuch
                 pInfo = oTypeERBuch.GetMethod("callEinRechBuch", ptypes)
                 Dim pParam(pInfo.GetParameters.Length - 1) As Object
 
-                pParam(0) = SuchParam
+                pParam(0) = CInt(SuchParam)
                 pParam(1) = Wert
                 pParam(2) = Modal
                 pParam(3) = Fehler
@@ -657,7 +657,7 @@ Namespace Eingangsrechnungsbuch.bnNETERBuch
                 Dim pParam(pInfo.GetParameters.Length - 1) As Object
 
                 pParam(0) = ERBuchNr
-                pParam(1) = Zahlstatus
+                pParam(1) = CInt(Zahlstatus)
                 pParam(2) = Fehler
                 pParam(3) = sParam
 
@@ -735,7 +735,7 @@ Namespace Eingangsrechnungsbuch.bnNETERBuch
                 pParam(16) = iKontoNr
                 pParam(17) = KstKtr
                 pParam(18) = KoArt
-                pParam(19) = Rechnungsstatus
+                pParam(19) = CInt(Rechnungsstatus)
 
                 Dim retValue As Object = pInfo.Invoke(oERBuch, pParam)
 
@@ -855,7 +855,7 @@ Namespace Eingangsrechnungsbuch.bnNETERBuch
                 pInfo = oTypeERBuch.GetMethod("callEinRechBuch", ptypes)
                 Dim pParam(pInfo.GetParameters.Length - 1) As Object
 
-                pParam(0) = iVorgangsArt
+                pParam(0) = CInt(iVorgangsArt)
                 pParam(1) = sVorgang
                 pParam(2) = Modal
                 pParam(3) = Fehler
@@ -895,7 +895,7 @@ Namespace Eingangsrechnungsbuch.bnNETERBuch
                 pInfo = oTypeERBuch.GetMethod("callEinRechBuch", ptypes)
                 Dim pParam(pInfo.GetParameters.Length - 1) As Object
 
-                pParam(0) = iVorgangsArt
+                pParam(0) = CInt(iVorgangsArt)
                 pParam(1) = sVorgang
 
                 Dim retValue As Object = pInfo.Invoke(oERBuch, pParam)

@@ -285,7 +285,7 @@ Public Class clsbnnetBedarfsmeldung : Implements IDisposable
             oTypeArray.SetValue(GetType(String).MakeByRefType(), 3)
             Dim oMethodInfoInit As System.Reflection.MethodInfo = oTypeBnnetBedarfsmeldung.GetMethod("ShowBedarfsmeldung", oTypeArray)
             Dim oParObjects(oMethodInfoInit.GetParameters.Length - 1) As Object
-            oParObjects(0) = Vorgangsart
+            oParObjects(0) = CInt(Vorgangsart)
             oParObjects(1) = Vorgangsnummer
             oParObjects(2) = sWartanlagennummer
             oParObjects(3) = sParam
@@ -336,7 +336,7 @@ Public Class clsbnnetBedarfsmeldung : Implements IDisposable
             oParObjects(1) = sNummer
             oParObjects(2) = sBezeichnung
             oParObjects(3) = sSachbearbeiter
-            oParObjects(4) = Vorgangsart
+            oParObjects(4) = CInt(Vorgangsart)
             oParObjects(5) = sVorgangsnummer
             oParObjects(6) = sWartauftragsNr
             oParObjects(7) = sParam
@@ -422,7 +422,7 @@ Public Class clsbnnetBedarfsmeldung : Implements IDisposable
             Dim oMethodInfoInit As System.Reflection.MethodInfo = oTypeBnnetBedarfsmeldung.GetMethod("BedarfsmeldungPositionenUebergebenExtern", oTypeArray)
             Dim oParObjects(oMethodInfoInit.GetParameters.Length - 1) As Object
             oParObjects(0) = IDBedarfsmeldung
-            oParObjects(1) = Vorgangsart
+            oParObjects(1) = CInt(Vorgangsart)
             oParObjects(2) = sVorgangsnummer
             oParObjects(3) = sWartauftragsNr
             oParObjects(4) = sKatalog
@@ -435,7 +435,7 @@ Public Class clsbnnetBedarfsmeldung : Implements IDisposable
             oParObjects(11) = dBedarf
             oParObjects(12) = sBestellKatalog
             oParObjects(13) = sBestellArtNr
-            oParObjects(14) = ART
+            oParObjects(14) = CInt(ART)
             oParObjects(15) = bDirekt
             oParObjects(16) = sLieferant
             oParObjects(17) = sLiefertermin

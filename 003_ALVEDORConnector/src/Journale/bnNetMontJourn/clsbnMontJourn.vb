@@ -215,12 +215,12 @@ Namespace Journale.bnNetMontJourn
                     ' the indexes below must follow the same order.
                     Dim aParams(meth.GetParameters.Length - 1) As Object
                     aParams(0) = MontageAuftragsJournalID
-                    aParams(1) = VorgangsartMontJourn
+                    aParams(1) = CInt(VorgangsartMontJourn)
                     aParams(2) = Vorgangsnummer
                     aParams(3) = WartAuftragsNr
                     aParams(4) = Montageauftragsnummer
                     aParams(5) = TerminIDMontJourn
-                    aParams(6) = MontageVorgangsart
+                    aParams(6) = CInt(MontageVorgangsart)
                     aParams(7) = sUebergabeBetreff
                     aParams(8) = PlanStunden
                     aParams(9) = sparam
@@ -276,7 +276,7 @@ Namespace Journale.bnNetMontJourn
                     Dim meth As MethodInfo = oTypeBnMontJourn.GetMethod("AuftragAbschliessen", aTypes)
                     Dim aParams(meth.GetParameters.Length - 1) As Object
                     aParams(0) = Vorgangsnummer
-                    aParams(1) = VorgangsartMontJourn
+                    aParams(1) = CInt(VorgangsartMontJourn)
                     aParams(2) = WartauftragsNr
                     aParams(3) = sParam
 
@@ -318,7 +318,7 @@ Namespace Journale.bnNetMontJourn
 
                     Dim meth As MethodInfo = oTypeBnMontJourn.GetMethod("CountVorgang", aTypes)
                     Dim aParams(meth.GetParameters.Length - 1) As Object
-                    aParams(0) = Vorgangsart
+                    aParams(0) = CInt(Vorgangsart)
                     aParams(1) = Vorgangsnummer
                     aParams(2) = WartAuftragsNr
                     aParams(3) = sParam
@@ -371,7 +371,7 @@ Namespace Journale.bnNetMontJourn
                     Dim meth As MethodInfo = oTypeBnMontJourn.GetMethod("showMontageauftraege", aTypes)
                     Dim aParams(meth.GetParameters.Length - 1) As Object
                     aParams(0) = bModal
-                    aParams(1) = Vorgangsart
+                    aParams(1) = CInt(Vorgangsart)
                     aParams(2) = Vorgangsnummer
                     aParams(3) = WartAuftragsNr
                     aParams(4) = Adresskuerzel
@@ -457,7 +457,7 @@ Namespace Journale.bnNetMontJourn
                     Dim aParams(meth.GetParameters.Length - 1) As Object
                     aParams(0) = MontageauftragsNr
                     aParams(1) = WartAuftragsNr
-                    aParams(2) = Status
+                    aParams(2) = CInt(Status)
                     aParams(3) = sParam
 
                     Dim oRet As Object = meth.Invoke(oBnMontJourn, aParams)
@@ -556,7 +556,7 @@ Namespace Journale.bnNetMontJourn
                     aParams(0) = sMontageauftragsnummer
                     aParams(1) = sVorgangsnummer
                     aParams(2) = sWartAuftragsNr
-                    aParams(3) = VorgangsartMontJourn
+                    aParams(3) = CInt(VorgangsartMontJourn)
                     aParams(4) = oTermin
                     aParams(5) = sBetreff
                     aParams(6) = sAdrUebergabeKuerzel
@@ -602,7 +602,7 @@ Namespace Journale.bnNetMontJourn
                     Dim meth As MethodInfo = oTypeBnMontJourn.GetMethod("DeleteMontageauftraege", aTypes)
                     Dim aParams(meth.GetParameters.Length - 1) As Object
                     aParams(0) = Vorgangsnummer
-                    aParams(1) = LoeschArt
+                    aParams(1) = CInt(LoeschArt)
                     aParams(2) = sOffeneMontageauftraege
 
                     Dim oRet As Object = meth.Invoke(oBnMontJourn, aParams)
@@ -858,8 +858,8 @@ Namespace Journale.bnNetMontJourn
                     Dim meth As MethodInfo = oTypeBnMontJourn.GetMethod("showBuchungen", aTypes)
                     Dim aParams(meth.GetParameters.Length - 1) As Object
                     aParams(0) = bModal
-                    aParams(1) = IVorgangsart
-                    aParams(2) = iVerarbeitungsart
+                    aParams(1) = CInt(IVorgangsart)
+                    aParams(2) = CInt(iVerarbeitungsart)
                     aParams(3) = sAuftragsnummer
                     ' sParam is ByVal, so the module's changes to it are not returned.
                     aParams(4) = sParam

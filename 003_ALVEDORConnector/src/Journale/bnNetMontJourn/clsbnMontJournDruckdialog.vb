@@ -163,11 +163,11 @@ Public Class clsbnMontJournDruckdialog
             ' indices 0 to 6.
             ReDim paramInfoArray(MthInf.GetParameters().Length - 1)
             paramInfoArray(0) = bModal
-            paramInfoArray(1) = Vorgangsart
+            paramInfoArray(1) = CInt(Vorgangsart)
             paramInfoArray(2) = Vorgangsnummer
             paramInfoArray(3) = WartungaauftragsNr
             paramInfoArray(4) = bNurErzeugen
-            paramInfoArray(5) = Montageauftragsart
+            paramInfoArray(5) = CInt(Montageauftragsart)
             paramInfoArray(6) = sParam
 
             ' Invoke writes the values that the called method assigns to ByRef parameters back

@@ -303,7 +303,7 @@ Namespace Journale.bnnetRechnungsjournal
                 ReDim methodParam(method.GetParameters.Length - 1)
                 methodParam(0) = bModal
                 methodParam(1) = bUebernahme
-                methodParam(2) = Vorgangsart
+                methodParam(2) = CInt(Vorgangsart)
                 methodParam(3) = Vorgangsnummer
                 methodParam(4) = WartAuftragsNr
                 methodParam(5) = Adresskuerzel

@@ -245,7 +245,7 @@ Namespace Lager.bnNetBstLager
                 ' AusProg is this class's own enum, but the target parameter has the module's
                 ' nested enum type, so the member numbers of enumKommeVonProgram below have to
                 ' match that enum member for member.
-                args(23) = AusProg
+                args(23) = CInt(AusProg)
                 args(24) = sHerkunftPoskey
 
                 ' Invoke writes ByRef results back into args, not into the caller's variables,
@@ -511,7 +511,7 @@ Namespace Lager.bnNetBstLager
                 args(11) = sHerkunft
                 args(12) = sBezugsNr
                 args(13) = sFremdbeleg
-                args(14) = AusProg
+                args(14) = CInt(AusProg)
 
                 ret = element.Invoke(oDatenToBstlSchreiben, args)
                 Return DirectCast(ret, String)
@@ -607,7 +607,7 @@ Namespace Lager.bnNetBstLager
                 args(20) = iBuchungsId
                 args(21) = dtAendOrErfassDatum
                 args(22) = sPosLagerort
-                args(23) = AusProg
+                args(23) = CInt(AusProg)
                 args(24) = sHerkunftPoskey
                 args(25) = bLagerbuchung
 
@@ -871,7 +871,7 @@ Namespace Lager.bnNetBstLager
                 args(20) = iBuchungsId
                 args(21) = dtAendOrErfassDatum
                 args(22) = sPosLagerort
-                args(23) = AusProg
+                args(23) = CInt(AusProg)
                 args(24) = sHerkunftPoskey
                 args(25) = bLagerbuchung
                 args(26) = dtBuchungsDatum
@@ -975,7 +975,7 @@ Namespace Lager.bnNetBstLager
                 args(20) = iBuchungsId
                 args(21) = dtAendOrErfassDatum
                 args(22) = sPosLagerort
-                args(23) = AusProg
+                args(23) = CInt(AusProg)
                 args(24) = sHerkunftPoskey
                 args(25) = bLagerbuchung
                 args(26) = dtBuchungsDatum

@@ -140,7 +140,7 @@ Namespace Monteursteuerung.bnNetGantt
                 ' the match is exact.
                 Dim Args(MethIfc.GetParameters().Length - 1) As Object
                 Args(0) = bModal
-                Args(1) = Vorgang
+                Args(1) = CInt(Vorgang)
                 Args(2) = VorgangsNummer
                 ' Invoke writes ByRef results back into Args only, never into the caller's
                 ' variables, so every ByRef argument has to be read back from Args after this
@@ -243,7 +243,7 @@ Namespace Monteursteuerung.bnNetGantt
                 Dim MethIfc As System.Reflection.MethodInfo = oTypeGantt.GetMethod("ShowKalender", oAnyParams)
                 Dim Args(MethIfc.GetParameters().Length - 1) As Object
                 Args(0) = bModal
-                Args(1) = Art
+                Args(1) = CInt(Art)
                 Dim objRet As Object = MethIfc.Invoke(oGantt, Args)
                 Return DirectCast(objRet, Boolean)
 
@@ -272,7 +272,7 @@ Namespace Monteursteuerung.bnNetGantt
                 Dim Args(MethIfc.GetParameters().Length - 1) As Object
                 Args(0) = bModal
                 Args(1) = BenutzerKuerzel
-                Args(2) = Art
+                Args(2) = CInt(Art)
                 Dim objRet As Object = MethIfc.Invoke(oGantt, Args)
                 Return DirectCast(objRet, Boolean)
 
@@ -299,7 +299,7 @@ Namespace Monteursteuerung.bnNetGantt
                 Dim MethIfc As System.Reflection.MethodInfo = oTypeGantt.GetMethod("ShowKalenderEXE", oAnyParams)
                 Dim Args(MethIfc.GetParameters().Length - 1) As Object
                 Args(0) = bModal
-                Args(1) = Art
+                Args(1) = CInt(Art)
                 Dim objRet As Object = MethIfc.Invoke(oGantt, Args)
                 Return DirectCast(objRet, Boolean)
 
@@ -462,7 +462,7 @@ Namespace Monteursteuerung.bnNetGantt
                 Dim MethIfc As System.Reflection.MethodInfo = oTypeGantt.GetMethod("NeuerTermin", oAnyParams)
                 Dim Args(MethIfc.GetParameters().Length - 1) As Object
                 Args(0) = ObjTermin
-                Args(1) = Art
+                Args(1) = CInt(Art)
                 Dim objRet As Object = MethIfc.Invoke(oGantt, Args)
 
                 ' The module may fill in or replace the appointment, and copying Args(0) back is
@@ -494,7 +494,7 @@ Namespace Monteursteuerung.bnNetGantt
                 Dim MethIfc As System.Reflection.MethodInfo = oTypeGantt.GetMethod("NeuerTerminMitTeilnehmer", oAnyParams)
                 Dim Args(MethIfc.GetParameters().Length - 1) As Object
                 Args(0) = ObjTermin
-                Args(1) = Art
+                Args(1) = CInt(Art)
                 Args(2) = sTeilnehmer
                 Dim objRet As Object = MethIfc.Invoke(oGantt, Args)
 
@@ -526,7 +526,7 @@ Namespace Monteursteuerung.bnNetGantt
                 Dim MethIfc As System.Reflection.MethodInfo = oTypeGantt.GetMethod("OeffneTermin", oAnyParams)
                 Dim Args(MethIfc.GetParameters().Length - 1) As Object
                 Args(0) = ObjTermin
-                Args(1) = Art
+                Args(1) = CInt(Art)
                 Dim objRet As Object = MethIfc.Invoke(oGantt, Args)
 
                 ObjTermin = DirectCast(Args(0), ALVEDOR.Monteursteuerung.bnNetGanttSrv.clsTermin)
@@ -557,7 +557,7 @@ Namespace Monteursteuerung.bnNetGantt
                 Dim Args(MethIfc.GetParameters().Length - 1) As Object
                 Args(0) = ObjTermin
                 Args(1) = Vorgangsnummer
-                Args(2) = Art
+                Args(2) = CInt(Art)
                 Dim objRet As Object = MethIfc.Invoke(oGantt, Args)
 
                 ObjTermin = DirectCast(Args(0), ALVEDOR.Monteursteuerung.bnNetGanttSrv.clsTermin)

@@ -334,7 +334,7 @@ Public Class clsBnNETPosition
             Dim oMethodInfo As MethodInfo = Me.oTypeBnNETPosition.GetMethod("ShowPostionserfassung", oParamTypes)
             Dim oMethodParameters(oMethodInfo.GetParameters.Length - 1) As Object
             oMethodParameters(0) = bModal
-            oMethodParameters(1) = nProgrammTeil
+            oMethodParameters(1) = CInt(nProgrammTeil)
             oMethodParameters(2) = sVorgangsNummer
 
             Dim oResult As Object = oMethodInfo.Invoke(Me.oBnNETPosition, oMethodParameters)
@@ -370,7 +370,7 @@ Public Class clsBnNETPosition
             Dim oMethodInfo As MethodInfo = Me.oTypeBnNETPosition.GetMethod("ShowPostionserfassungMDI", oParamTypes)
             Dim oMethodParameters(oMethodInfo.GetParameters.Length - 1) As Object
             oMethodParameters(0) = oParentForm
-            oMethodParameters(1) = nProgrammTeil
+            oMethodParameters(1) = CInt(nProgrammTeil)
             oMethodParameters(2) = sVorgangsNummer
 
             Dim oResult As Object = oMethodInfo.Invoke(Me.oBnNETPosition, oMethodParameters)
@@ -409,7 +409,7 @@ Public Class clsBnNETPosition
             Dim oMethodInfo As MethodInfo = Me.oTypeBnNETPosition.GetMethod("ShowGaebSchnellerfassung", oParamTypes)
             Dim oMethodParameters(oMethodInfo.GetParameters.Length - 1) As Object
             oMethodParameters(0) = bModal
-            oMethodParameters(1) = nProgrammTeil
+            oMethodParameters(1) = CInt(nProgrammTeil)
             oMethodParameters(2) = sVorgangsNummer
 
             Dim oResult As Object = oMethodInfo.Invoke(Me.oBnNETPosition, oMethodParameters)
@@ -442,7 +442,7 @@ Public Class clsBnNETPosition
             Dim oMethodInfo As MethodInfo = Me.oTypeBnNETPosition.GetMethod("ShowGaebSchnellerfassung", oParamTypes)
             Dim oMethodParameters(oMethodInfo.GetParameters.Length - 1) As Object
             oMethodParameters(0) = bModal
-            oMethodParameters(1) = nProgrammTeil
+            oMethodParameters(1) = CInt(nProgrammTeil)
             oMethodParameters(2) = sVorgangsNummer
             oMethodParameters(3) = sPosKeys
 
@@ -480,7 +480,7 @@ Public Class clsBnNETPosition
             Dim oMethodInfo As MethodInfo = Me.oTypeBnNETPosition.GetMethod("ShowGaebSchnellerfassung", oParamTypes)
             Dim oMethodParameters(oMethodInfo.GetParameters.Length - 1) As Object
             oMethodParameters(0) = bModal
-            oMethodParameters(1) = nProgrammTeil
+            oMethodParameters(1) = CInt(nProgrammTeil)
             oMethodParameters(2) = sVorgangsNummer
             oMethodParameters(3) = sPosKeys
 

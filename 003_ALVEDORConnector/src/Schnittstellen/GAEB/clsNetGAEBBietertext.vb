@@ -356,7 +356,7 @@ Public Class clsNETGAEBBietertext
                 Dim oMethodInfo As System.Reflection.MethodInfo = Me.oTypeNETGAEBBietertext.GetMethod("EditGAEPBietertextByPosition", oSubtypeArray)
                 Dim oRetObject(oMethodInfo.GetParameters.Length - 1) As Object
                 oRetObject(0) = sVorgangsNr
-                oRetObject(1) = enuVorgangsart
+                oRetObject(1) = CInt(enuVorgangsart)
                 oRetObject(2) = sVorgangsBezeichnung
                 oRetObject(3) = sVorgangsadresse
                 oRetObject(4) = sPosKey
@@ -400,7 +400,7 @@ Public Class clsNETGAEBBietertext
                 Dim oMethodInfo As System.Reflection.MethodInfo = Me.oTypeNETGAEBBietertext.GetMethod("EditGAEPBietertextByProjekt", oSubtypeArray)
                 Dim oRetObject(oMethodInfo.GetParameters.Length - 1) As Object
                 oRetObject(0) = sVorgangsnr
-                oRetObject(1) = enuVorgangsart
+                oRetObject(1) = CInt(enuVorgangsart)
                 oRetObject(2) = sVorgangsBezeichnung
                 oRetObject(3) = sVorgangsadresse
                 oRetObject(4) = bOENORM

@@ -366,7 +366,7 @@ Public Class clsbnnetEPost
             oArgs(3) = BenutzerID
             oArgs(4) = dVerabeitungsDatum
             oArgs(5) = ADRKuerzel
-            oArgs(6) = Art
+            oArgs(6) = CInt(Art)
             oArgs(7) = sError
             oArgs(8) = sParam
             Dim oReturn As Object = oMethod.Invoke(oBnnetEPost, oArgs)

@@ -318,7 +318,7 @@ Namespace Journale.Auftragsjournal.bnNETAuftragsjournal
 
                 Dim oParams(oMethod.GetParameters.Length - 1) As Object
                 oParams(0) = Modal
-                oParams(1) = VorgangsArt
+                oParams(1) = CInt(VorgangsArt)
                 oParams(2) = VorgangsNummer
                 Dim oResult As Object = oMethod.Invoke(oAuftragsjournal, oParams)
 
@@ -387,13 +387,13 @@ Namespace Journale.Auftragsjournal.bnNETAuftragsjournal
                 Dim oParams(oMethod.GetParameters.Length - 1) As Object
                 oParams(0) = Modal
                 oParams(1) = AbteilungsNr
-                oParams(2) = Status
+                oParams(2) = CInt(Status)
                 oParams(3) = Kategorie
                 oParams(4) = Sachbearbeiter
                 oParams(5) = VorgangsNrVon
                 oParams(6) = VorgangsNrBis
                 oParams(7) = Adresskürzel
-                oParams(8) = Adressbereich
+                oParams(8) = CInt(Adressbereich)
                 oParams(9) = AnlageDatumVon
                 oParams(10) = AnlageDatumBis
                 Dim oResult As Object = oMethod.Invoke(oAuftragsjournal, oParams)
@@ -436,13 +436,13 @@ Namespace Journale.Auftragsjournal.bnNETAuftragsjournal
                 Dim oParams(oMethod.GetParameters.Length - 1) As Object
                 oParams(0) = Modal
                 oParams(1) = AbteilungsNr
-                oParams(2) = Status
+                oParams(2) = CInt(Status)
                 oParams(3) = Kategorie
                 oParams(4) = Sachbearbeiter
                 oParams(5) = VorgangsNrVon
                 oParams(6) = VorgangsNrBis
                 oParams(7) = Adresskürzel
-                oParams(8) = Adressbereich
+                oParams(8) = CInt(Adressbereich)
                 oParams(9) = AnlageDatumVon
                 oParams(10) = AnlageDatumBis
                 Dim oResult As Object = oMethod.Invoke(oAuftragsjournal, oParams)
@@ -494,13 +494,13 @@ Namespace Journale.Auftragsjournal.bnNETAuftragsjournal
                 Dim oParams(oMethod.GetParameters.Length - 1) As Object
                 oParams(0) = Modal
                 oParams(1) = AbteilungsNr
-                oParams(2) = Status
+                oParams(2) = CInt(Status)
                 oParams(3) = Kategorie
                 oParams(4) = Sachbearbeiter
                 oParams(5) = VorgangsNrVon
                 oParams(6) = VorgangsNrBis
                 oParams(7) = Adresskürzel
-                oParams(8) = Adressbereich
+                oParams(8) = CInt(Adressbereich)
                 oParams(9) = AnlageDatumVon
                 oParams(10) = AnlageDatumBis
                 oParams(11) = ProjektBeginnVon
@@ -597,7 +597,7 @@ Namespace Journale.Auftragsjournal.bnNETAuftragsjournal
                 Dim oMethod As System.Reflection.MethodInfo = Me.oTypeAuftragsjournal.GetMethod("Auftragszahlen", aParams)
 
                 Dim oParams(oMethod.GetParameters.Length - 1) As Object
-                oParams(0) = VorgangsArt
+                oParams(0) = CInt(VorgangsArt)
                 oParams(1) = VorgangsNummer
                 Dim oResult As Object = oMethod.Invoke(oAuftragsjournal, oParams)
 
@@ -627,7 +627,7 @@ Namespace Journale.Auftragsjournal.bnNETAuftragsjournal
                 Dim oMethod As System.Reflection.MethodInfo = Me.oTypeAuftragsjournal.GetMethod("Auftragszahlen", aParams)
 
                 Dim oParams(oMethod.GetParameters.Length - 1) As Object
-                oParams(0) = VorgangsArt
+                oParams(0) = CInt(VorgangsArt)
                 oParams(1) = VorgangsNummer
                 oParams(2) = MonatlicheAbgrenzungVon
                 oParams(3) = MonatlicheAbgrenzungBis
@@ -830,9 +830,9 @@ Namespace Journale.Auftragsjournal.bnNETAuftragsjournal
                 End If
 
                 Dim aParams(0) As Type
-                Dim aInit(0) As Type
+                Dim aInit(0) As Object
 
-                aInit.SetValue(Me.assmAuftragsjournal.GetType("ALVEDOR.Journale.Auftragsjournal.bnNETAuftragsjournal.clsAuftragsjournal.clsSelektionskriterien+eVorgangsart"), 0)
+                aInit.SetValue([Enum].ToObject(Me.assmAuftragsjournal.GetType("ALVEDOR.Journale.Auftragsjournal.bnNETAuftragsjournal.clsAuftragsjournal+clsSelektionskriterien+eVorgangsart"), CInt(objSelekt.Vorgangsart)), 0)
                 Dim oSelection As Object = Me.assmAuftragsjournal.CreateInstance("ALVEDOR.Journale.Auftragsjournal.bnNETAuftragsjournal.clsAuftragsjournal+clsSelektionskriterien",
                                                                                   False, Reflection.BindingFlags.CreateInstance, Nothing, aInit, Nothing, Nothing)
                 Dim oTypeSelektionskriterien As Type = Me.assmAuftragsjournal.GetType("ALVEDOR.Journale.Auftragsjournal.bnNETAuftragsjournal.clsAuftragsjournal+clsSelektionskriterien")
@@ -892,7 +892,7 @@ Namespace Journale.Auftragsjournal.bnNETAuftragsjournal
 
                 Dim oParams(oMethod.GetParameters.Length - 1) As Object
                 oParams(0) = Modal
-                oParams(1) = VorgangsArt
+                oParams(1) = CInt(VorgangsArt)
                 oParams(2) = VorgangsNummern
                 Dim oResult As Object = oMethod.Invoke(oAuftragsjournal, oParams)
 

@@ -188,7 +188,7 @@ Public Class clsBnNETGeraete
             ' Sized from the found method, e.g. three parameters give indexes 0 to 2.
             Dim oMethodParams(oSetHomePage.GetParameters.Length - 1) As Object
             oMethodParams(0) = bModal
-            oMethodParams(1) = Vorgang
+            oMethodParams(1) = CInt(Vorgang)
             oMethodParams(2) = Vorgangsnummer
             Dim oResult As Object = oSetHomePage.Invoke(oBnNETGeraete, oMethodParams)
             Return DirectCast(oResult, Boolean)
@@ -229,7 +229,7 @@ Public Class clsBnNETGeraete
 
             Dim oMethodParams(oSetHomePage.GetParameters.Length - 1) As Object
             oMethodParams(0) = bModal
-            oMethodParams(1) = Vorgang
+            oMethodParams(1) = CInt(Vorgang)
             oMethodParams(2) = Vorgangsnummer
             oMethodParams(3) = Geraetenummer
             Dim oResult As Object = oSetHomePage.Invoke(oBnNETGeraete, oMethodParams)

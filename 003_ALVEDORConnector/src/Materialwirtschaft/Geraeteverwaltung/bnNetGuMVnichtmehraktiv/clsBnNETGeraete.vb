@@ -200,7 +200,7 @@ Public Class clsBnNETGeraete
             ' method has parameters.
             Dim oParamArray(oMethode.GetParameters.Length - 1) As Object
             oParamArray(0) = bModal
-            oParamArray(1) = Vorgang
+            oParamArray(1) = CInt(Vorgang)
             oParamArray(2) = Vorgangsnummer
 
             '-----------------------------------------------------------------
@@ -249,7 +249,7 @@ Public Class clsBnNETGeraete
             Dim oMethode As Reflection.MethodInfo = oTypeBnNETGeraete.GetMethod("ShowGeraeteVerwaltungUebernahme", oTypeArray)
             Dim oParamArray(oMethode.GetParameters.Length - 1) As Object
             oParamArray(0) = bModal
-            oParamArray(1) = Vorgang
+            oParamArray(1) = CInt(Vorgang)
             oParamArray(2) = Vorgangsnummer
             ' Slot 3 carries the caller's value in. Invoke replaces it with the module's output,
             ' which is read back after the call. If the call throws, Geraetenummer keeps its old

@@ -772,7 +772,7 @@ Public Class clsStdBuchung
             oParameter(16) = sBisHHdpMM
             ' Boxes this connector's enum value for the module's enumHerkunft parameter declared
             ' in slot 17.
-            oParameter(17) = Herkunft
+            oParameter(17) = CInt(Herkunft)
             oParameter(18) = HerkunftKey
             objReturn = oMethod.Invoke(oStdBuchung, oParameter)
 
@@ -939,7 +939,7 @@ Public Class clsStdBuchung
             oTypeArray.SetValue(GetType(String), 20)
             Dim oMethod As MethodInfo = oTypeStdBuchung.GetMethod("bucheStdGemCtrlIni", oTypeArray)
             Dim oParameter(oMethod.GetParameters.Length - 1) As Object
-            oParameter(0) = AusProg
+            oParameter(0) = CInt(AusProg)
             oParameter(1) = sAdrKuerzelFuerBemerkung
             oParameter(2) = sBelegNr
             oParameter(3) = iPersNr
@@ -1041,7 +1041,7 @@ Public Class clsStdBuchung
             oTypeArray.SetValue(GetType(String), 22)
             Dim oMethod As MethodInfo = oTypeStdBuchung.GetMethod("bucheStdGemCtrlIni", oTypeArray)
             Dim oParameter(oMethod.GetParameters.Length - 1) As Object
-            oParameter(0) = AusProg
+            oParameter(0) = CInt(AusProg)
             oParameter(1) = sAdrKuerzelFuerBemerkung
             oParameter(2) = sBelegNr
             oParameter(3) = iPersNr
@@ -1062,7 +1062,7 @@ Public Class clsStdBuchung
             oParameter(18) = sRueckgabeStdID
             oParameter(19) = sVonHHdpMM
             oParameter(20) = sBisHHdpMM
-            oParameter(21) = Herkunft
+            oParameter(21) = CInt(Herkunft)
             oParameter(22) = HerkunftKey
             objReturn = oMethod.Invoke(oStdBuchung, oParameter)
 

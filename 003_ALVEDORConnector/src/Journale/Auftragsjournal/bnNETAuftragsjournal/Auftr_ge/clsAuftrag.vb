@@ -122,7 +122,7 @@ Public Class clsAuftrag
         Set(ByVal value As enumVorgangsArt)
             If IsNothing(oAuftrag) Then Throw New Exception("Object Auftrag Connector is nothing.")
             Dim oField As Reflection.FieldInfo = oTypeAuftrag.GetField("Auftragsart")
-            oField.SetValue(oAuftrag, value)
+            oField.SetValue(oAuftrag, CInt(value))
         End Set
     End Property
 #End Region
