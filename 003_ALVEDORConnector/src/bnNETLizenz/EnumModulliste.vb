@@ -16,7 +16,7 @@ Public Enum EnumModulliste As Long
     Monteursteurung = 2048
     SqlConnect = 4096
     ÖnormSchnittstelle = 8192
-    Adresskonvertierung = 2147483648
+    Adresskonvertierung = 16384
     MobilerService = 32768
     OCRErkennung = 65536
     GAEB_Erzeugen = 131072
@@ -34,11 +34,11 @@ Public Enum EnumModulliste As Long
     MobilesAufmass = &H20000000     'Darf auch noch nicht implementiert werden, da AV 6.9.5038.23195 läuft
     SyncDienste = &H40000000
     ''' <summary>
-    ''' The numbers are those of 014's EnumModulliste, which the licensing component reads: 2 ^ 14.
-    ''' UNBEKANNT adds bit 0 (Regie) to it, and UpdateModul adds bit 1 (Kalkulation).
+    ''' The L suffix keeps bit 31 positive, 2147483648. UNBEKANNT adds bit 0 (Regie) to it, and
+    ''' UpdateModul adds bit 1 (Kalkulation).
     ''' </summary>
-    RevisionssicheresArchiv = 16384
-    UNBEKANNT = 16385
-    UpdateModul = 16386
+    RevisionssicheresArchiv = &H80000000L
+    UNBEKANNT = &H80000001L
+    UpdateModul = &H80000002L        '(hex 80000002)
 End Enum
 End Namespace
