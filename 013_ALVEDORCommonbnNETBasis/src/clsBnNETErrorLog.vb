@@ -168,7 +168,7 @@ Friend Class clsBnNETErrorLog
         m_oInit = Nothing
     End Sub
 
-    Public Shared Sub ErrorLog(ByVal oError As Exception, ByVal sCaption As String, ByVal sMessage As String, ByVal nMessageIcon As MessageBoxIcon)
+    Public Shared Sub ErrorLog(ByVal oError As Exception, ByVal sCaption As String, Optional ByVal sMessage As String = "", Optional ByVal nMessageIcon As MessageBoxIcon = MessageBoxIcon.Error)
 
         Dim iTry As Integer
         Dim ioEx As IOException
