@@ -5,7 +5,6 @@ Imports System.Text
 Imports ALVEDOR.Common.bnNETBasis
 Imports ALVEDOR.Basics.bnNETBasis
 Imports ALVEDOR.Basics.bnNETDBConnect
-Imports clsBnNETRessources = ALVEDOR.Common.bnNETBasis.clsBnNETRessources
 ''' <summary>
 ''' Alle nicht exportierten Funktionen werden hier abgelegt um innerhalb des Connector jederzeit zur Verfügung zu stehen.
 ''' </summary>

@@ -1,5 +1,8 @@
 ' Stand-in for bnNETAdress.dll, a component of the ALVEDOR suite that is not in this repository: the
-' members ALVEDOR.Connector binds to by reflection, each doing the plain work its name says.
+' members ALVEDOR.Connector binds to by reflection, each doing the plain work its name says. Its events carry
+' the connector's own enums, as the connector's relays take them.
+Imports ALVEDOR.Adressverwaltung.bnNETAdrSrv
+Imports ALVEDOR.Connector.Adressverwaltung.bnNETAdress.clsBnNETAdress
 
 Namespace Global.ALVEDOR.Adressverwaltung.bnNETAdress
 
@@ -67,7 +70,8 @@ Namespace Global.ALVEDOR.Adressverwaltung.bnNETAdress
 
         Public Function AdressUebernahme(ByVal sAdressen As String) As Global.ALVEDOR.Adressverwaltung.bnNETAdrSrv.Adresse
             Komponente.Aufruf(Me, "AdressUebernahme", "sAdressen", sAdressen)
-            Return Nothing
+            RaiseEvent AdrÜbernahme(sAdressen)
+            Return New Adresse With {.AdrNrGes = sAdressen}
         End Function
 
         Public Function AdressVerwaltungImport(ByVal bModal As Boolean, ByVal sAdressen As String, ByVal bÜbernahme As Boolean) As Boolean
@@ -82,17 +86,17 @@ Namespace Global.ALVEDOR.Adressverwaltung.bnNETAdress
 
         Public Function ShowKonditionen(ByVal nKonditionsNr As Integer) As Boolean
             Dim bOk As Boolean = Komponente.Fenster(Me, "ShowKonditionen", False, AddressOf Me.Geschlossen, "nKonditionsNr", nKonditionsNr)
+            RaiseEvent KonditionsNrChanged(nKonditionsNr)
             Return bOk
         End Function
 
         Public Function GetDate() As String
-            Komponente.Aufruf(Me, "GetDate")
-            Return Nothing
+            Return GetDate(Date.Today)
         End Function
 
         Public Function GetDate(ByVal dtInitDate As Date) As String
             Komponente.Aufruf(Me, "GetDate", "dtInitDate", dtInitDate)
-            Return Nothing
+            Return dtInitDate.ToShortDateString
         End Function
 
         Public Sub SchliesseProgramm()
