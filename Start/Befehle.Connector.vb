@@ -57,4 +57,230 @@ Partial Public Class Befehle
         Return 0
     End Function
 
+    Private Shared Function Neu(Of T As New)() As T
+        Dim o As New T
+        ZeigeEreignisse(o)
+        Zeige(GetType(T).Name & ".Init(clsBnNETInit)", CallByName(o, "Init", CallType.Method, New clsBnNETInit))
+        Return o
+    End Function
+
+    <Description("Artikelauswahl [Katalog]: Artikelauswahl öffnen, Positionsart setzen (bnnetArtikelAuswahl)")>
+    Public Shared Function Artikelauswahl(args() As String) As Integer
+        Dim o = Neu(Of Connector.Artikel.bnNetArtikelAuswahl.clsArtAusw)()
+        Dim sKatalog As String = Arg(args, 0, "DATANORM")
+        Zeige("show(False, Katalog)", o.show(False, sKatalog))
+        o.PositionsArt = Global.bnArtDetails.enuPositionsArt.Alternativ
+        Zeige("PositionsArt", o.PositionsArt)
+        o._Dispose()
+        Return 0
+    End Function
+
+    <Description("Artikeldruck [Katalog]: Artikeldruck-Maske öffnen (bnNetArtikelDruck)")>
+    Public Shared Function Artikeldruck(args() As String) As Integer
+        Dim o = Neu(Of Connector.Artikel.bnNetArtikelDruck.clsArtikeldruckNEU)()
+        o.showArtdruckMaske(False, Arg(args, 0, "DATANORM"))
+        o._Dispose()
+        Return 0
+    End Function
+
+    <Description("Artikelverwaltung [Katalog] [ArtNr]: Artikelverwaltung öffnen (bnNetArtikelVerwaltung)")>
+    Public Shared Function Artikelverwaltung(args() As String) As Integer
+        Dim o = Neu(Of Connector.Artikel.bnNetArtikelVerwaltung.clsArtikelverwaltung)()
+        Zeige("ShowArtikelverwaltung", o.ShowArtikelverwaltung(False, Arg(args, 0, "DATANORM"), Arg(args, 1, "4711"), CType(1, Connector.Artikel.bnNetArtikelVerwaltung.clsArtikelverwaltung.Vorgangsart), "P-1", "F01-10001", ""))
+        o._Dispose()
+        Return 0
+    End Function
+
+    <Description("Katalogverwaltung: Katalogverwaltung und Katalogauswahl öffnen (bnnetKatVerwaltung)")>
+    Public Shared Function Katalogverwaltung(args() As String) As Integer
+        Dim o = Neu(Of Connector.Artikelverwaltung.Katalogverwaltung.Verwaltung.clsKatVerwaltung)()
+        Zeige("showKatverwaltung(False)", o.showKatverwaltung(False))
+        Dim oKatalog As New ALVEDOR.Artikelverwaltung.Katalogverwaltung.Srv.clsKatverwaltungSrvItem
+        Zeige("Katalogauswahl(False)", o.Katalogauswahl(False, oKatalog, ""))
+        o._Dispose()
+        Return 0
+    End Function
+
+    <Description("Textbausteine [Schlüssel]: Text eines Textbausteins holen, Platzhalter füllen (bnNetTextBausteine)")>
+    Public Shared Function Textbausteine(args() As String) As Integer
+        Dim o = Neu(Of Connector.Common.bnNetTextBausteine.clsbnnetTextBausteine)()
+        Zeige("GetTexte(Schlüssel, False)", o.GetTexte(Arg(args, 0, "GRUSS"), False, ""))
+        Dim sText As String = "Sehr geehrte Damen und Herren"
+        Zeige("Platzhalterfuellen(False, Text)", o.Platzhalterfuellen(False, sText))
+        o._Dispose()
+        Return 0
+    End Function
+
+    <Description("Eingangsrechnungsbuch [ERBuchNr]: Rechnungsbuch öffnen, Zahlstatus setzen (bnNETERBuch)")>
+    Public Shared Function Eingangsrechnungsbuch(args() As String) As Integer
+        Dim o = Neu(Of Connector.Eingangsrechnungsbuch.bnNETERBuch.clsERBuch)()
+        o.callEinRechBuch(False, "")
+        Zeige("setZahlstatus(ERBuchNr, 1)", o.setZahlstatus(Arg(args, 0, "ER-1"), CType(1, Connector.Eingangsrechnungsbuch.bnNETERBuch.enuEinReStatus), "", ""))
+        o._Dispose()
+        Return 0
+    End Function
+
+    <Description("Rechnungseingang [ERNr]: neues Eingangsrechnungsbuch öffnen, Rechnung aufrufen (bnNETERBuch.UI)")>
+    Public Shared Function Rechnungseingang(args() As String) As Integer
+        Dim o As New Connector.Eingangsrechnungsbuch.bnNETERBuch72.ErBuch
+        ZeigeEreignisse(o)
+        o.AufrufEingangsrechnung(Arg(args, 0, "ER-1"))
+        Zeige("AufrufÜbernahme()", o.AufrufÜbernahme())
+        Return 0
+    End Function
+
+    <Description("Auftragsjournal: Journal öffnen, Unternehmenszahlen der Projekte (bnNETAuftragsJournal)")>
+    Public Shared Function Auftragsjournal(args() As String) As Integer
+        Dim o = Neu(Of Connector.Journale.Auftragsjournal.bnNETAuftragsjournal.clsAuftragsjournal)()
+        o.show(False)
+        Dim oAuswahl As New Connector.Journale.Auftragsjournal.bnNETAuftragsjournal.clsAuftragsjournal.clsSelektionskriterien(Connector.Journale.Auftragsjournal.bnNETAuftragsjournal.clsAuftragsjournal.clsSelektionskriterien.eVorgangsart.Projekt)
+        Zeige("Unternehmenszahlen(Projekt)", o.Unternehmenszahlen(oAuswahl))
+        o.Close()
+        o.Dispose()
+        Return 0
+    End Function
+
+    <Description("Bedarfsmeldung: Bedarfsmeldungen öffnen, alte und neue (bnnetBedarfsmeldung, bnNETBedarf2)")>
+    Public Shared Function Bedarfsmeldung(args() As String) As Integer
+        Dim o = Neu(Of Connector.Journale.Bedarfsmeldung.clsbnnetBedarfsmeldung)()
+        Zeige("ShowBedarfsmeldung(Projekt, P-1)", o.ShowBedarfsmeldung(Connector.Journale.Bedarfsmeldung.clsbnnetBedarfsmeldung.EnuVorgangsart.Projekt, Arg(args, 0, "P-1"), "", ""))
+        Dim o2 = Neu(Of Connector.Journale.Bedarfsmeldung2.clsbnnetBedarf2)()
+        Zeige("ShowBedarfsmeldung(Projekt, P-1)", o2.ShowBedarfsmeldung(ALVEDOR.Journale.bnNETBedarfSrv.EnuVorgangsart.Projekt, Arg(args, 0, "P-1"), "", ""))
+        Return 0
+    End Function
+
+    <Description("Kassenbuch: Kassenbuch öffnen und schließen (bnNETKassenbuch)")>
+    Public Shared Function Kassenbuch(args() As String) As Integer
+        Dim o = Neu(Of Connector.Journale.Kasse.bnNETKassenbuch.GUI.Kassenbuch)()
+        o.showKassenbuch(False)
+        o.Dispose()
+        Return 0
+    End Function
+
+    <Description("Montagejournal [VorgangsNr]: Montageaufträge zählen und zeigen, Druckdialog (bnNetMontJourn)")>
+    Public Shared Function Montagejournal(args() As String) As Integer
+        Dim o = Neu(Of Connector.Journale.bnNetMontJourn.clsbnMontJourn)()
+        Dim eArt = CType(1, Connector.Journale.bnNetMontJourn.VorgangsartMontJourn)
+        Zeige("CountVorgang", o.CountVorgang(eArt, Arg(args, 0, "P-1"), "", ""))
+        Zeige("showMontageauftraege", o.showMontageauftraege(False, eArt, Arg(args, 0, "P-1"), "", "", "", ""))
+        Dim o2 = Neu(Of Connector.Journale.bnNetMontJourn.clsbnMontJournDruckdialog)()
+        Zeige("showDruckdialog", o2.showDruckdialog(False, eArt, Arg(args, 0, "P-1"), "", False, CType(0, Connector.Journale.bnNetMontJourn.clsbnMontJournDruckdialog.Montageauftragsart), ""))
+        Return 0
+    End Function
+
+    <Description("Rechnungsjournal [VorgangsNr]: Rechnungsjournal öffnen (bnnetRechnungsjournal)")>
+    Public Shared Function Rechnungsjournal(args() As String) As Integer
+        Dim o = Neu(Of Connector.Journale.bnnetRechnungsjournal.clsbnnetRechnungsjournal)()
+        Dim sRechnung As String = ""
+        Zeige("SHOW(Projekt)", o.SHOW(False, False, Connector.Journale.bnnetRechnungsjournal.clsbnnetRechnungsjournal.VorgangsartRechJourn.Projekt, Arg(args, 0, "P-1"), "", "", sRechnung, ""))
+        o._Dispose()
+        Return 0
+    End Function
+
+    <Description("Lager [ProjNr]: Bestandslager öffnen, nächste Lagernummer, Komplettkonvertierung (bnNetBstLager)")>
+    Public Shared Function Lager(args() As String) As Integer
+        Dim o = Neu(Of Connector.Lager.bnNetBstLager.clsBstLgVerwaltung)()
+        o.showLagerVerwaltung(False, Arg(args, 0, "P-1"), "P")
+        Zeige("getNextBstlgNr()", o.getNextBstlgNr())
+        Dim o2 = Neu(Of Connector.Lager.bnNetBstLager.clsBstlgKomplettKonvert)()
+        Zeige("bstlAltToNeuKonvert()", o2.bstlAltToNeuKonvert())
+        Return 0
+    End Function
+
+    <Description("Geraete [VorgangsNr]: Geräteverwaltung öffnen (bnNetGuMVV2, bnNetGuMV)")>
+    Public Shared Function Geraete(args() As String) As Integer
+        Dim o = Neu(Of Connector.Materialwirtschaft.Geraeteverwaltung.bnNetGuMVV2.clsBnNETGeraete)()
+        Zeige("ShowGeraeteVerwaltung", o.ShowGeraeteVerwaltung(False, CType(1, Connector.Materialwirtschaft.Geraeteverwaltung.bnNetGuMVV2.clsBnNETGeraete.enuGeraeteVorgang), Arg(args, 0, "P-1")))
+        Dim o2 = Neu(Of Connector.Materialwirtschaft.Geraeteverwaltung.bnNetGuMVnichtmehraktiv.clsBnNETGeraete)()
+        Zeige("ShowGeraeteVerwaltung", o2.ShowGeraeteVerwaltung(False, CType(1, Connector.Materialwirtschaft.Geraeteverwaltung.bnNetGuMVnichtmehraktiv.clsBnNETGeraete.enuGeraeteVorgang), Arg(args, 0, "P-1")))
+        Return 0
+    End Function
+
+    <Description("Stunden [PersNr]: Stunden buchen, Soll-RAZ ermitteln, Stundenverwaltung öffnen (bnNETStdErfassung, bnNetStdErfassungTab)")>
+    Public Shared Function Stunden(args() As String) As Integer
+        Dim oBuchung = Neu(Of Connector.Materialwirtschaft.Stundenerfassung.bnNetStdErfassung.clsStdBuchung)()
+        Zeige("bucheStunden", oBuchung.bucheStunden("B-1", CInt(Arg(args, 0, "7")), "Monteur", 1, "", "P-1", Date.Today, 7.5F, "", 0, 1, "", "", 1))
+        Dim oRAZ = Neu(Of Connector.Materialwirtschaft.Stundenerfassung.bnNetStdErfassung.clsSollRAZermitteln)()
+        Dim siStunden As Single, sFehler As String = ""
+        Zeige("ermittleRAZ", oRAZ.ermittleRAZ(Date.Today, Date.Today.AddDays(7), CInt(Arg(args, 0, "7")), siStunden, sFehler))
+        Dim oVerw = Neu(Of Connector.Materialwirtschaft.Stundenerfassung.bnNetStdErfassung.clsStdVerwaltung)()
+        oVerw.showStdVerw(False)
+        Dim oTab = Neu(Of Connector.Materialwirtschaft.Stundenerfassung.bnNetStdErfassungTab.clsStdTabErfassung)()
+        oTab.showTabStdVerwaltung(False, "P-1")
+        Return 0
+    End Function
+
+    <Description("Monteursteuerung [Benutzer]: Kalender öffnen, neuer Termin (bnNetGantt)")>
+    Public Shared Function Monteursteuerung(args() As String) As Integer
+        Dim o = Neu(Of Connector.Monteursteuerung.bnNetGantt.clsGantt)()
+        Dim eArt = CType(0, Connector.Monteursteuerung.bnNetGantt.clsGantt.enuBenMonstrg)
+        Zeige("ShowKalender(False, Benutzer)", o.ShowKalender(False, Arg(args, 0, "ADMIN"), eArt))
+        Dim oTermin As New ALVEDOR.Monteursteuerung.bnNetGanttSrv.clsTermin With {.Betreff = "Wartung", .TerminVon = Date.Today}
+        Zeige("NeuerTermin", o.NeuerTermin(oTermin, eArt))
+        Return 0
+    End Function
+
+    <Description("Positionen [VorgangsNr]: Positionserfassung öffnen (bnNETPosition)")>
+    Public Shared Function Positionen(args() As String) As Integer
+        Dim o = Neu(Of Connector.Positionserfassung.bnNETPosition.clsBnNETPosition)()
+        Zeige("ShowPostionserfassung", o.ShowPostionserfassung(False, CType(1, Connector.Positionserfassung.bnNETPosition.clsBnNETPosition.enuProgrammTeil), Arg(args, 0, "P-1")))
+        Return 0
+    End Function
+
+    <Description("Projekte [ProjNr]: Projekt- und Regieverwaltung öffnen (bnnetProjektverwaltung, bnNetRegie)")>
+    Public Shared Function Projekte(args() As String) As Integer
+        Dim frm As Form = Nothing, bModal As Boolean = False
+        Dim o = Neu(Of Connector.Projekt.clsbnNetProjekt.clsbnNetProjektverwaltung.clsbnNetProjektverwaltung)()
+        Zeige("show(Projekt)", o.show(False, frm, bModal, Arg(args, 0, "P-1"), ""))
+        Zeige("CloseProjekt()", o.CloseProjekt())
+        Dim o2 = Neu(Of Connector.Regie.clsbnNetRegie.clsbnNetRegieverwaltung)()
+        Zeige("show(Regie)", o2.show(False, frm, bModal, Arg(args, 0, "R-1"), ""))
+        Zeige("CloseRegie()", o2.CloseRegie())
+        Return 0
+    End Function
+
+    <Description("Bietertext <Langtext>: enthält der Langtext Bieterergänzungen? (bnNETGAEBBietertext)")>
+    Public Shared Function Bietertext(args() As String) As Integer
+        Dim o = Neu(Of Connector.Schnittstellen.GAEB.clsNETGAEBBietertext)()
+        Zeige("EnthaeltLangTextBieterergaenzungen", o.EnthaeltLangTextBieterergaenzungen(Arg(args, 0, "Fabrikat: ....")))
+        Return 0
+    End Function
+
+    <Description("SMS <Nummer> <Text>: SMS senden (bnNETSMS)")>
+    Public Shared Function SMS(args() As String) As Integer
+        Dim o = Neu(Of Connector.Schnittstellen.SMS.bnNetSMS.clsSMS)()
+        Zeige("SendSMS", o.SendSMS(Arg(args, 1, "Termin morgen 8 Uhr"), Arg(args, 0, "0170 1234567"), False, ""))
+        Return 0
+    End Function
+
+    <Description("EPost [RevisionsID]: E-Post-Fenster öffnen (bnNetEPost)")>
+    Public Shared Function EPost(args() As String) As Integer
+        Dim o = Neu(Of Connector.Schnittstellen.bnNetEPost.clsbnnetEPost)()
+        Zeige("ShowEPost", o.ShowEPost(CInt(Arg(args, 0, "1"))))
+        Return 0
+    End Function
+
+    <Description("Personal [PersNr]: Urlaubstage, Personalverwaltung öffnen (bnNetPersonal)")>
+    Public Shared Function Personal(args() As String) As Integer
+        Dim o = Neu(Of Connector.Verwaltung.Personal.clsPersVerwaltung)()
+        Zeige("getUrlaubstage", o.getUrlaubstage(Arg(args, 0, "7")))
+        o.showPersverwaltung(False)
+        Return 0
+    End Function
+
+    <Description("Ordnerbeschriftung: Dialog der Ordnerbeschriftung öffnen (BnNetOrdnerBeschriftung)")>
+    Public Shared Function Ordnerbeschriftung(args() As String) As Integer
+        Dim o As New Connector.Verwaltung.bnNETOrdnerBeschriftung.clsBnNetOrdnerBeschriftung
+        Zeige("Init", o.Init(clsBnNETInit.AppPath, clsBnNETInit.LoginInfo, clsBnNETInit.EigeneGrundDaten))
+        o.showDialog()
+        Return 0
+    End Function
+
+    <Description("Bankverbindungen: Bankverwaltung öffnen (bnNetBankVerb)")>
+    Public Shared Function Bankverbindungen(args() As String) As Integer
+        Dim o = Neu(Of Connector.Verwaltung.bnNetBankVerbindungen.clsBankVerb)()
+        o.showBankverw(False)
+        Return 0
+    End Function
+
 End Class

@@ -132,7 +132,10 @@ Friend Class clsConnectorBasis
                 Dim iCopy As Integer = i \ j
 
                 If oInfoField.Name = oInfoFieldsOutput(i Mod j).Name Then
-                    oInfoFieldsOutput(i Mod j).SetValue(oOutput, oInfoField.GetValue(oInput))
+                    Dim oWert As Object = oInfoField.GetValue(oInput)
+                    ' An enum field takes the value by its number (the two sides have enums of their own).
+                    If oInfoFieldsOutput(i Mod j).FieldType.IsEnum Then oWert = [Enum].ToObject(oInfoFieldsOutput(i Mod j).FieldType, oWert)
+                    oInfoFieldsOutput(i Mod j).SetValue(oOutput, oWert)
                     Exit For
                 End If
             Next
