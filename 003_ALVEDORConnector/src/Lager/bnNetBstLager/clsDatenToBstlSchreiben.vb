@@ -1,6 +1,7 @@
 Imports ALVEDOR.Basics.bnNETBasis
 Imports ALVEDOR.Common.bnNETBasis
 Imports System.Reflection
+Imports clsBnNETErrorLog = ALVEDOR.Basics.bnNETBasis.clsBnNETErrorLog
 
 Namespace Lager.bnNetBstLager
 
@@ -244,7 +245,7 @@ Namespace Lager.bnNetBstLager
                 ' AusProg is this class's own enum, but the target parameter has the module's
                 ' nested enum type, so the member numbers of enumKommeVonProgram below have to
                 ' match that enum member for member.
-                args(23) = AusProg
+                args(23) = CInt(AusProg)
                 args(24) = sHerkunftPoskey
 
                 ' Invoke writes ByRef results back into args, not into the caller's variables,
@@ -510,7 +511,7 @@ Namespace Lager.bnNetBstLager
                 args(11) = sHerkunft
                 args(12) = sBezugsNr
                 args(13) = sFremdbeleg
-                args(14) = AusProg
+                args(14) = CInt(AusProg)
 
                 ret = element.Invoke(oDatenToBstlSchreiben, args)
                 Return DirectCast(ret, String)
@@ -606,7 +607,7 @@ Namespace Lager.bnNetBstLager
                 args(20) = iBuchungsId
                 args(21) = dtAendOrErfassDatum
                 args(22) = sPosLagerort
-                args(23) = AusProg
+                args(23) = CInt(AusProg)
                 args(24) = sHerkunftPoskey
                 args(25) = bLagerbuchung
 
@@ -870,7 +871,7 @@ Namespace Lager.bnNetBstLager
                 args(20) = iBuchungsId
                 args(21) = dtAendOrErfassDatum
                 args(22) = sPosLagerort
-                args(23) = AusProg
+                args(23) = CInt(AusProg)
                 args(24) = sHerkunftPoskey
                 args(25) = bLagerbuchung
                 args(26) = dtBuchungsDatum
@@ -974,7 +975,7 @@ Namespace Lager.bnNetBstLager
                 args(20) = iBuchungsId
                 args(21) = dtAendOrErfassDatum
                 args(22) = sPosLagerort
-                args(23) = AusProg
+                args(23) = CInt(AusProg)
                 args(24) = sHerkunftPoskey
                 args(25) = bLagerbuchung
                 args(26) = dtBuchungsDatum
