@@ -1,7 +1,8 @@
 Imports ALVEDOR.Common.bnNETBasis
-Imports ALVEDOR.Connector.bnNETBasis
+Imports ALVEDOR.Connector.clsConnectorBasis
 Imports System.Windows.Forms
 Imports ALVEDOR.Basics.bnNETBasis
+Imports clsBnNETErrorLog = ALVEDOR.Basics.bnNETBasis.clsBnNETErrorLog
 
 
 Namespace Journale.bnnetRechnungsjournal
@@ -302,7 +303,7 @@ Namespace Journale.bnnetRechnungsjournal
                 ReDim methodParam(method.GetParameters.Length - 1)
                 methodParam(0) = bModal
                 methodParam(1) = bUebernahme
-                methodParam(2) = Vorgangsart
+                methodParam(2) = CInt(Vorgangsart)
                 methodParam(3) = Vorgangsnummer
                 methodParam(4) = WartAuftragsNr
                 methodParam(5) = Adresskuerzel
