@@ -11,12 +11,15 @@ Imports ALVEDOR.Common.Controls.bnNETControls.bnNETFilter
 ' Befehle für 004 (ALVEDOR.Common.Controls.bnNETControls).
 Partial Public Class Befehle
 
-    <Description("Steuerelemente: Adressen-Grid mit Filterleiste, Suche, Spaltenauswahl, Fortschrittsbalken und Einheiten")>
+    <Description("Steuerelemente [Feld=Wert ...]: Adressen-Grid mit Filterleiste (Feld=Wert: feste Filter), Suche, Spalten, Fortschritt, Einheiten")>
     Public Shared Function Steuerelemente(args() As String) As Integer
         ' Die Suite läuft deutsch: die Filter lesen Datumstexte wie "31.12.2024".
         Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
         Application.EnableVisualStyles()
         Using f As New frmSteuerelemente
+            For Each sArg As String In args.Where(Function(a) a.Contains("="))
+                f.oFesteFilter(sArg.Substring(0, sArg.IndexOf("="))) = sArg.Substring(sArg.IndexOf("=") + 1)
+            Next
             Application.Run(f)
         End Using
         Return 0
@@ -125,6 +128,8 @@ Public Class frmSteuerelemente
     Private WithEvents ucEinheit As New bnNETUnitInput
     Private lblEinheit As New Label
     Private iGesamt As Integer = 0
+    ''' <summary>Feste Filter (Feld, Wert), gesetzt vor dem Öffnen.</summary>
+    Friend oFesteFilter As New Dictionary(Of String, String)
 
     ''' <summary>Datei des gespeicherten Filterzustands (im Laufordner, neben bin\).</summary>
     Private ReadOnly Property sFilterDatei As String
@@ -195,7 +200,12 @@ Public Class frmSteuerelemente
     End Sub
 
     Private Sub frmSteuerelemente_Shown(sender As Object, e As EventArgs) Handles Me.Shown
-        If File.Exists(sFilterDatei) Then oFilterManager.serializeStringFromGrundDaten(File.ReadAllText(sFilterDatei))
+        Dim sGespeichert As String = If(File.Exists(sFilterDatei), File.ReadAllText(sFilterDatei), "")
+        If oFesteFilter.Count > 0 Then
+            oFilterManager.InitFixedFilters(oFesteFilter, sGespeichert)
+        Else
+            oFilterManager.serializeStringFromGrundDaten(sGespeichert)
+        End If
     End Sub
 
     Private Sub frmSteuerelemente_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
