@@ -16,4 +16,8 @@ for sql in "$ROOT"/data/*.sql; do
   db="${sql%.sql}.db"
   [ -f "$db" ] || sqlite3 "$db" < "$sql"
 done
+# Die Lizenzprüfung zeigt ihre Dialoge (ohne Kopierschutz: Willkommen/Demoversion); ohne Bildschirm unter Xvfb,
+# und ohne Bediener wählt der Start dort "Demoversion" (ALVEDOR_DIALOGANTWORT= leer: selbst wählen).
+export ALVEDOR_DIALOGANTWORT="${ALVEDOR_DIALOGANTWORT-btnDemo}"
+if [ -z "$DISPLAY" ] && command -v xvfb-run >/dev/null; then exec xvfb-run -a mono "$EXE" "$@"; fi
 exec mono "$EXE" "$@"

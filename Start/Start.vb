@@ -44,11 +44,15 @@ Public Module Start
             Console.Error.WriteLine("Unbekannter Befehl: " & args(0))
             Return 2
         End If
+        ' Die Lizenzprüfung läuft vor jedem Befehl; verweigert sie die Lizenz, endet der Start.
+        If Not Lizenzpruefung.Pruefen() Then Return 3
         Try
             Return CInt(befehl.Invoke(Nothing, New Object() {args.Skip(1).ToArray()}))
         Catch ex As TargetInvocationException
             Console.Error.WriteLine("Fehler: " & ex.InnerException.Message)
             Return 1
+        Finally
+            Lizenzpruefung.Beenden()
         End Try
     End Function
 

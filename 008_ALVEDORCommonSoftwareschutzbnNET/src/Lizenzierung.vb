@@ -485,7 +485,7 @@ Partial Public NotInheritable Class Lizenzierung
 
         ' Only the dongle connector can list logged-on users. Every other mode returns an
         ' empty list.
-        If Not Equals(_lizenzConnector.GetType, GetType(ALVEDORDongleConnect)) Then Return angemeldeteBenutzer
+        If Not TypeOf _lizenzConnector Is ALVEDORDongleConnect Then Return angemeldeteBenutzer
 
         Dim connector As ALVEDORDongleConnect = CType(_lizenzConnector, ALVEDORDongleConnect)
         Dim connectorBenutzer As List(Of String) = connector.LiefereAngemeldeteBenutzer

@@ -130,6 +130,9 @@ namespace combit.ListLabel19
             _projekt = projectFile;
             _vorlage = File.ReadAllText(projectFile);
             _ausgabe.Clear();
+            _variablen.Clear();
+            _felder.Clear();
+            _feldDurchlauf = false;
         }
 
         public void LlDefineVariableStart() { _variablen.Clear(); }
