@@ -443,7 +443,7 @@ Namespace Datenobjekte
                             If String.IsNullOrEmpty(strWildCards) Then
                                 strWildCards = strWildCards & "(" & arWildCards(i)
                             Else
-                                strWildCards = strWildCards & "OR " & arWildCards(i)
+                                strWildCards = strWildCards & " OR " & arWildCards(i)
                             End If
 
                         End If
