@@ -63,7 +63,7 @@ Public Class clsConnRS
     Private Sub Laden(ByVal sSQL As String, ByVal sName As String, ByVal nModus As Integer, ByVal oWerte As List(Of Object))
         m_bLeerwerte = (nModus = 1)
         m_nBearbeitung = enumBearbeitung.Keine
-        m_oDataSet = New DataSet
+        m_oDataSet = New DataSet With {.EnforceConstraints = False}
         m_oTabelle = New DataTable(If(String.IsNullOrEmpty(sName), "Tabelle", sName))
         m_oDataSet.Tables.Add(m_oTabelle)
         m_nPosition = 0
@@ -89,7 +89,8 @@ Public Class clsConnRS
 
     Public ReadOnly Property RecordCount() As Integer
         Get
-            Return If(m_oTabelle Is Nothing, 0, m_oTabelle.Rows.Count)
+            ' Eine mit AddNew begonnene Zeile zählt mit, wie im ADO-Recordset.
+            Return If(m_oTabelle Is Nothing, 0, m_oTabelle.Rows.Count + If(m_nBearbeitung = enumBearbeitung.Neu, 1, 0))
         End Get
     End Property
 
@@ -148,6 +149,8 @@ Public Class clsConnRS
 
     ''' <summary>Beginnt eine neue Zeile; Update schreibt sie.</summary>
     Public Sub AddNew()
+        ' Wie im ADO-Recordset: eine noch nicht geschriebene neue oder geänderte Zeile wird zuerst gespeichert.
+        If m_nBearbeitung <> enumBearbeitung.Keine Then Update()
         m_oZeile = m_oTabelle.NewRow()
         m_nBearbeitung = enumBearbeitung.Neu
     End Sub

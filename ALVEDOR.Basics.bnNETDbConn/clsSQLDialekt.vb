@@ -44,8 +44,18 @@ Friend NotInheritable Class clsSQLDialekt
         s = Vereinigung(s)
         s = Top(s)
         s = Ddl(s)
+        s = UpdateSpalten(s)
         ' Zeichenketten zurück.
         Return Regex.Replace(s, ChrW(1) & "(\d+)" & ChrW(2), Function(m) oLiterale(CInt(m.Groups(1).Value)))
+    End Function
+
+    ''' <summary>Access: UPDATE T SET T.a = 1 WHERE ...; SQLite nennt die Spalten vor dem "=" ohne Tabelle.</summary>
+    Private Shared Function UpdateSpalten(ByVal s As String) As String
+        Dim m As Match = Regex.Match(s, "^\s*UPDATE\s+\[?(\w+)\]?\s+SET\s", OPTIONEN)
+        If Not m.Success Then Return s
+        Dim mWhere As Match = Regex.Match(s, "\bWHERE\b", OPTIONEN)
+        Dim iEnde As Integer = If(mWhere.Success, mWhere.Index, s.Length)
+        Return Regex.Replace(s.Substring(0, iEnde), "\b" & m.Groups(1).Value & "\.(\[?\w+\]?\s*=)", "$1", OPTIONEN) & s.Substring(iEnde)
     End Function
 
     Private Shared Function JetDatum(ByVal m As Match) As String
