@@ -222,8 +222,8 @@ Friend Class clsSettingsManager
             Try
                 ' A read failure is swallowed. Any value still empty afterwards falls back to
                 ' defaults below, so a missing or unreadable record is not reported as an error.
-                sSettings = objGrdManager.Lesen(SettingsArchivKey, bnNETGrdSrv.enumFeldtyp.t1_Memo, SettingsArchivKey)
-                sSettingsPerson = objGrdManager.Lesen(SettingsArchivPersKey & _sBenutzerId, bnNETGrdSrv.enumFeldtyp.t1_Memo, SettingsArchivPersKey & _sBenutzerId)
+                sSettings = objGrdManager.Lesen(SettingsArchivKey, bnNETGrdSrv.enumFeldtyp.t1_Memo, "")
+                sSettingsPerson = objGrdManager.Lesen(SettingsArchivPersKey & _sBenutzerId, bnNETGrdSrv.enumFeldtyp.t1_Memo, "")
             Catch
             End Try
 

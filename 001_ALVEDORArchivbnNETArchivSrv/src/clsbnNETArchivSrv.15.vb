@@ -3,7 +3,6 @@ Imports ALVEDOR.Basics.bnNETDbConn
 Imports ALVEDOR.Common.bnNETBasis
 Imports ALVEDOR.Common.bnNETBasis.clsBnNETInit
 Imports System.Web.Hosting
-Imports clsBnNETErrorLog = ALVEDOR.Basics.bnNETBasis.clsBnNETErrorLog
 
 Partial Public Class clsbnNETArchivSrv
     Implements IBnInit

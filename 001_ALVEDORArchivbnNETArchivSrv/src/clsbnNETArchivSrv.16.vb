@@ -4,7 +4,6 @@ Imports ALVEDOR.Common.bnNETBasis
 Imports ALVEDOR.Basics.bnNETBasis
 
 Imports bnNET = ALVEDOR.Basics.bnNETDbConn
-Imports clsBnNETErrorLog = ALVEDOR.Basics.bnNETBasis.clsBnNETErrorLog
 
 #End Region
 

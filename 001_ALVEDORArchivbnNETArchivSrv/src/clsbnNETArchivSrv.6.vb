@@ -6,7 +6,6 @@ Imports ALVEDOR.Basics.bnNETBasis
 Imports ALVEDOR.Common.bnNETBasis
 Imports Microsoft.VisualBasic
 Imports combit.ListLabel19
-Imports clsBnNETErrorLog = ALVEDOR.Basics.bnNETBasis.clsBnNETErrorLog
 
 
 Partial Public Class clsbnNETArchivSrv

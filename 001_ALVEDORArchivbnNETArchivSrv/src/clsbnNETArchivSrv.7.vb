@@ -13,7 +13,6 @@ Imports ALVEDOR.Adressen.bnNETAdrSrv
 Imports ALVEDOR.Administration.bnNETBenVerwSrv
 
 Imports Independentsoft.Msg
-Imports clsBnNETErrorLog = ALVEDOR.Basics.bnNETBasis.clsBnNETErrorLog
 
 
 ''' <summary>

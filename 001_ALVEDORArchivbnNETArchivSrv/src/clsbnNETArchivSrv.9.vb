@@ -3,7 +3,6 @@ Imports ALVEDOR.Basics.bnNETDbConn
 Imports ALVEDOR.Basics.bnNETBasis
 Imports ALVEDOR.Common.bnNETBasis
 Imports ALVEDOR.Archiv.bnNETArchivSrv.clsArchivSrvData
-Imports clsBnNETErrorLog = ALVEDOR.Basics.bnNETBasis.clsBnNETErrorLog
 
 Partial Public Class clsbnNETArchivSrv : Implements clsBnNETInit.IBnInit
 

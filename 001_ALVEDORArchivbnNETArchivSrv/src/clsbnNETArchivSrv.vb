@@ -659,10 +659,10 @@ Partial Public Class clsbnNETArchivSrv
                 sAppPath = objDBconnect.GetDBPfad(Basics.bnNETDBConnect.DBArten.ExterneZuweisung)
 
                 _Path2ArchiveDB = objDBconnect.GetDBPfad(Basics.bnNETDBConnect.DBArten.ArchivSrv)
-                _Path2GrunddatenDB = objDBconnect.GetDBPfad(Basics.bnNETDBConnect.DBArten.ExterneZuweisung)
-                _Path2RegieDB = objDBconnect.GetDBPfad(Basics.bnNETDBConnect.DBArten.LizenzSrvDB)
-                _Path2ProjektDB = objDBconnect.GetDBPfad(Basics.bnNETDBConnect.DBArten.CommonDB)
-                _Path2WartungDB = objDBconnect.GetDBPfad(Basics.bnNETDBConnect.DBArten.ProfilDB)
+                _Path2GrunddatenDB = objDBconnect.GetDBPfad(Basics.bnNETDBConnect.DBArten.Grunddaten)
+                _Path2RegieDB = objDBconnect.GetDBPfad(Basics.bnNETDBConnect.DBArten.RegieDB)
+                _Path2ProjektDB = objDBconnect.GetDBPfad(Basics.bnNETDBConnect.DBArten.ProjektDB)
+                _Path2WartungDB = objDBconnect.GetDBPfad(Basics.bnNETDBConnect.DBArten.Wartungsbasis)
                 _Path2ERBuchDB = objDBconnect.GetDBPfad(Basics.bnNETDBConnect.DBArten.ERBuchSrv)
 
             End Using
