@@ -99,7 +99,7 @@ Namespace Global.ALVEDOR.Journale.Auftragsjournal.bnNETAuftragsjournal
 
         Public Function Unternehmenszahlen(ByVal objSelekt As Global.ALVEDOR.Journale.Auftragsjournal.bnNETAuftragsjournal.clsAuftragsjournal.clsSelektionskriterien) As Global.ALVEDOR.Journale.Auftragsjournal.bnNETAuftragsjournal.Aufträge.clsAuftrag()
             ' Ohne Auftragsdaten gibt es keine Aufträge, die der Auswahl entsprechen.
-            Komponente.Aufruf(Me, "Unternehmenszahlen", "Vorgangsart", objSelekt.Vorgangsart, "AbteilungsNr", objSelekt.AbteilungsNr)
+            Komponente.Aufruf(Me, "Unternehmenszahlen", "Vorgangsart", objSelekt.Vorgangsart, "AbteilungsNr", objSelekt.AbteilungsNr, "StautsWartung", objSelekt.StautsWartung)
             Return New Aufträge.clsAuftrag() {}
         End Function
 

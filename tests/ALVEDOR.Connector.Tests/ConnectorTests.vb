@@ -1,0 +1,161 @@
+Imports ALVEDOR.Basics.bnNETDbConn
+Imports ALVEDOR.Connector.Adressverwaltung.bnNETAdress
+Imports ALVEDOR.Connector.Journale.Auftragsjournal.bnNETAuftragsjournal
+
+''' <summary>Je Connector-Klasse ein Durchlauf: Komponente laden, anlegen, Aufruf mit Argumenten weiterreichen, Ereignis zurück.</summary>
+Public Class ConnectorTests
+
+    Public Sub New()
+        Assert.NotEmpty(Datenordner)
+    End Sub
+
+    <Fact>
+    Public Sub Adressverwaltung_uebernimmt_Adresse_und_meldet_Ereignisse()
+        Dim sUebernommen As String = Nothing, nKondition As Integer
+        Using o As New clsBnNETAdress(clsBnNETInit.AppPath, clsBnNETInit.LoginInfo, False, False, "", False)
+            AddHandler o.AdrÜbernahme, Sub(sAdrNrGes) sUebernommen = sAdrNrGes
+            AddHandler o.KonditionsNrChanged, Sub(n) nKondition = n
+            Assert.Equal("F01-4711", o.AdressUebernahme("F01-4711").AdrNrGes)
+            Assert.True(o.ShowKonditionen(3))
+            Assert.Equal(New Date(2026, 12, 24).ToShortDateString, o.GetDate(New Date(2026, 12, 24)))
+        End Using
+        Assert.Equal("F01-4711", sUebernommen)
+        Assert.Equal(3, nKondition)
+    End Sub
+
+    <Fact>
+    Public Sub Rechner_berechnet_den_Ausdruck()
+        Using o As New Servers.clsRechner
+            Assert.Equal(300D, o.Berechne("(120 + 30) * 2"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Auftragsjournal_reicht_Auswahl_mit_Aufzaehlungen_weiter_und_meldet_Schliessen()
+        Dim bGeschlossen As Boolean
+        Dim o = Neu(Of clsAuftragsjournal)()
+        AddHandler o.JournalGeschlossen, Sub() bGeschlossen = True
+        Dim oAuswahl As New clsAuftragsjournal.clsSelektionskriterien(clsAuftragsjournal.clsSelektionskriterien.eVorgangsart.Wartung)
+        oAuswahl.AbteilungsNr = 5
+        oAuswahl.StautsWartung = Aufträge.enumStatiWartung.Freigegeben
+        Dim aAuftraege() As Aufträge.clsAuftrag = Nothing
+        Dim sKonsole As String = Konsole(Sub() aAuftraege = o.Unternehmenszahlen(oAuswahl))
+        Assert.Contains("Unternehmenszahlen(Vorgangsart=Wartung, AbteilungsNr=5, StautsWartung=Freigegeben)", sKonsole)
+        Assert.Empty(aAuftraege)
+        o.show(False)
+        o.Close()
+        Assert.True(bGeschlossen)
+        o.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub Artikelauswahl_nimmt_die_Positionsart_des_Connectors()
+        Dim o = Neu(Of Artikel.bnNetArtikelAuswahl.clsArtAusw)()
+        Assert.True(o.show(False, "DATANORM"))
+        o.PositionsArt = Global.bnArtDetails.enuPositionsArt.TextPos
+        Assert.Equal(CInt(Global.bnArtDetails.enuPositionsArt.TextPos), CInt(o.PositionsArt))
+        o._Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub Artikelverwaltung_reicht_Vorgangsart_als_Zahl_weiter()
+        Dim o = Neu(Of Artikel.bnNetArtikelVerwaltung.clsArtikelverwaltung)()
+        Dim bOk As Boolean
+        Dim sKonsole As String = Konsole(Sub() bOk = o.ShowArtikelverwaltung(False, "DATANORM", "4711", Artikel.bnNetArtikelVerwaltung.clsArtikelverwaltung.Vorgangsart.Regie, "R-1", "F01-1", ""))
+        Assert.True(bOk)
+        Assert.Contains("sArtikelNr=4711, Vorgangsart=Regie", sKonsole)
+        o._Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub Eingangsrechnungsbuch_setzt_Zahlstatus_und_meldet_Schliessen()
+        Dim bGeschlossen As Boolean
+        Dim o = Neu(Of Eingangsrechnungsbuch.bnNETERBuch.clsERBuch)()
+        AddHandler o.Closed, Sub() bGeschlossen = True
+        Dim sKonsole As String = Konsole(Sub() Assert.True(o.setZahlstatus("ER-7", Eingangsrechnungsbuch.bnNETERBuch.enuEinReStatus.bezahlt, "", "")))
+        Assert.Contains("ERBuchNr=ER-7, Zahlstatus=bezahlt", sKonsole)
+        o.callEinRechBuch(False, "")
+        o._Dispose()
+        Assert.True(bGeschlossen)
+    End Sub
+
+    <Fact>
+    Public Sub Kassenbuch_meldet_geschlossenes_Fenster_mit_Absender()
+        Dim oAbsender As Object = Nothing
+        Dim o = Neu(Of Journale.Kasse.bnNETKassenbuch.GUI.Kassenbuch)()
+        AddHandler o.KassenbuchGeschlossen, Sub(sender, e) oAbsender = sender
+        o.showKassenbuch(False)
+        Application.OpenForms.Cast(Of Form).Last.Close()
+        Assert.NotNull(oAbsender)
+        o.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub Projekt_und_Regie_melden_Schliessen()
+        Dim nGeschlossen As Integer
+        Dim frm As Form = Nothing, bModal As Boolean = False
+        Dim oProjekt = Neu(Of Projekt.clsbnNetProjekt.clsbnNetProjektverwaltung.clsbnNetProjektverwaltung)()
+        AddHandler oProjekt.Close, Sub() nGeschlossen += 1
+        Assert.True(oProjekt.show(False, frm, bModal, "P-1", ""))
+        Assert.True(oProjekt.CloseProjekt())
+        Dim oRegie = Neu(Of Regie.clsbnNetRegie.clsbnNetRegieverwaltung)()
+        AddHandler oRegie.Close, Sub() nGeschlossen += 1
+        Assert.True(oRegie.show(False, frm, bModal, "R-1", ""))
+        Assert.True(oRegie.CloseRegie())
+        Assert.Equal(2, nGeschlossen)
+    End Sub
+
+    <Fact>
+    Public Sub Journale_reichen_ihre_Vorgangsarten_weiter()
+        Dim oMont = Neu(Of Journale.bnNetMontJourn.clsbnMontJourn)()
+        Dim sKonsole As String = Konsole(Sub() Assert.True(oMont.showMontageauftraege(False, Journale.bnNetMontJourn.VorgangsartMontJourn.Wartung, "W-1", "", "", "", "")))
+        Assert.Contains("Vorgangsart=Wartung, Vorgangsnummer=W-1", sKonsole)
+        Dim oRech = Neu(Of Journale.bnnetRechnungsjournal.clsbnnetRechnungsjournal)()
+        sKonsole = Konsole(Sub() Assert.True(oRech.SHOW(False, False, Journale.bnnetRechnungsjournal.clsbnnetRechnungsjournal.VorgangsartRechJourn.Vorgangslos, "", "", "", "", "")))
+        Assert.Contains("Vorgangsart=Vorgangslos", sKonsole)
+        Dim oBedarf = Neu(Of Journale.Bedarfsmeldung.clsbnnetBedarfsmeldung)()
+        sKonsole = Konsole(Sub() Assert.True(oBedarf.ShowBedarfsmeldung(Journale.Bedarfsmeldung.clsbnnetBedarfsmeldung.EnuVorgangsart.Lager, "L-1", "", "")))
+        Assert.Contains("Vorgangsart=Lager, Vorgangsnummer=L-1", sKonsole)
+    End Sub
+
+    <Fact>
+    Public Sub Monteursteuerung_Position_und_Geraete_nehmen_ihre_Aufzaehlungen()
+        Dim oGantt = Neu(Of Monteursteuerung.bnNetGantt.clsGantt)()
+        Assert.True(oGantt.ShowKalender(False, "ADMIN", Monteursteuerung.bnNetGantt.clsGantt.enuBenMonstrg.Benutzerkalender))
+        Dim oPos = Neu(Of Positionserfassung.bnNETPosition.clsBnNETPosition)()
+        Assert.True(oPos.ShowPostionserfassung(False, Positionserfassung.bnNETPosition.clsBnNETPosition.enuProgrammTeil.Projekt, "P-1"))
+        Dim oGeraete = Neu(Of Materialwirtschaft.Geraeteverwaltung.bnNetGuMVV2.clsBnNETGeraete)()
+        Assert.True(oGeraete.ShowGeraeteVerwaltung(False, Materialwirtschaft.Geraeteverwaltung.bnNetGuMVV2.clsBnNETGeraete.enuGeraeteVorgang.Projektverwaltung, "P-1"))
+    End Sub
+
+    <Fact>
+    Public Sub Stundenbuchung_meldet_Erfolg()
+        Dim o = Neu(Of Materialwirtschaft.Stundenerfassung.bnNetStdErfassung.clsStdBuchung)()
+        Assert.True(o.bucheStunden("B-1", 7, "Monteur", 1, "", "P-1", Date.Today, 7.5F, "", 0, 1, "", "", 1))
+    End Sub
+
+    <Fact>
+    Public Sub SMS_wird_mit_Text_und_Nummer_gesendet()
+        Dim o = Neu(Of Schnittstellen.SMS.bnNetSMS.clsSMS)()
+        Dim sKonsole As String = Konsole(Sub() Assert.True(o.SendSMS("Termin morgen", "0170 1234567", False, "")))
+        Assert.Contains("sText=Termin morgen, sEmpfängerHandynummer=0170 1234567", sKonsole)
+    End Sub
+
+    <Fact>
+    Public Sub Jeder_Aufruf_wird_im_ConnectorLog_gezaehlt()
+        Using o As New Servers.clsRechner
+            o.Berechne("1")
+            o.Berechne("2")
+        End Using
+        Using oDB As New clsConnDB, oRS As New clsConnRS
+            oDB.OpenDatabase(Datenordner & "Standard.db")
+            oRS.Database = oDB
+            oRS.SQL("SELECT * FROM ConnectorLog WHERE ConnectorFunction = 'System.Decimal Berechne(System.String)' AND CallingFunction = 'Void Jeder_Aufruf_wird_im_ConnectorLog_gezaehlt()'", "ConnectorLog")
+            Assert.False(oRS.EOF)
+            Assert.Equal(2, CInt(oRS.Field("Count")))
+            Assert.Equal("ALVEDOR.Connector.Tests.ConnectorTests", CStr(oRS.Field("CallingType")))
+            oDB.CloseDatabase()
+        End Using
+    End Sub
+
+End Class
