@@ -64,7 +64,7 @@ Public Module Lizenzpruefung
                                               Dim treffer() As Control = formular.Controls.Find(knopf.Trim, True)
                                               If treffer.Length > 0 AndAlso treffer(0).Visible AndAlso treffer(0).Enabled AndAlso TypeOf treffer(0) Is IButtonControl Then
                                                   Console.Error.WriteLine("Dialog """ & formular.Text & """: " & treffer(0).Text.Replace("&", "") & " gedrückt")
-                                                  CType(treffer(0), IButtonControl).PerformClick()
+                                                  formular.BeginInvoke(New MethodInvoker(AddressOf CType(treffer(0), IButtonControl).PerformClick))
                                                   Exit Sub
                                               End If
                                           Next
