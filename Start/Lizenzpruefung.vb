@@ -19,6 +19,9 @@ Public Module Lizenzpruefung
 
     Private _antwort As Timer
 
+    ''' <summary>Der Connector (003), über den die Prüfung die Lizenzierung aufruft.</summary>
+    Private _connector As Connector.bnNETLizenz.Lizenzierung
+
     ''' <summary>
     ''' Prüft die Lizenz und meldet das Ergebnis. False: die Lizenz wurde verweigert, der Start endet.
     ''' </summary>
@@ -26,10 +29,12 @@ Public Module Lizenzpruefung
         DialogeBeantworten()
         Lizenz = New Lizenzierung
         AddHandler Lizenz.DongleNichtGefunden, Sub(sender, e) Console.Error.WriteLine("Dongle nicht gefunden: " & If(e Is Nothing, "Verbindung zum Lizenzdienst verloren", e.Meldung))
+        ' Wie das Hauptprogramm: die Prüfung läuft über den Connector (003), der diese Lizenzierung aufruft.
+        _connector = New Connector.bnNETLizenz.Lizenzierung(Lizenz, Connector.enumDummy.dummy)
         Try
-            If Not Lizenz.Init(clsBnNETInit.AppPath, clsBnNETInit.LoginInfo, clsBnNETInit.EigeneGrundDaten) Then Throw New InvalidOperationException("Lizenzierung.Init fehlgeschlagen")
-            Lizenz.InitialisiereLizenz(New InitLizenzParams With {.Hauptversion = HAUPTVERSION, .Nebenversion = NEBENVERSION})
-            Lizenz.LogOnLizenz(clsBnNETInit.BenutzerID)
+            If Not _connector.Init(clsBnNETInit.AppPath, clsBnNETInit.LoginInfo, clsBnNETInit.EigeneGrundDaten) Then Throw New InvalidOperationException("Lizenzierung.Init fehlgeschlagen")
+            _connector.InitialisiereLizenz(New Connector.bnNETLizenz.InitLizenzParams With {.Hauptversion = HAUPTVERSION, .Nebenversion = NEBENVERSION})
+            _connector.LogOnLizenz(clsBnNETInit.BenutzerID)
         Catch ex As Exception
             Console.Error.WriteLine("Lizenz verweigert (" & ex.GetType.Name & "): " & ex.Message)
             Lizenz.Dispose()
@@ -46,7 +51,7 @@ Public Module Lizenzpruefung
     Public Sub Beenden()
         If Lizenz Is Nothing Then Exit Sub
         Try
-            Lizenz.LogOffLizenz(clsBnNETInit.BenutzerID)
+            _connector.LogOffLizenz(clsBnNETInit.BenutzerID)
         Finally
             Lizenz.Dispose()
             Lizenz = Nothing

@@ -146,7 +146,7 @@ Public Class Lizenzierung
             ' and skips binding.
             _lizenzierung = oObject
             Dim b As Type
-            b = _typeLizenzierung
+            b = TypeLizenzierung
 
         Catch ex As Exception
             clsBnNETErrorLog.ErrorLog(ex, "Fehler in der Selektionskriterien-New-WrapObject.", "", MessageBoxIcon.Hand)
