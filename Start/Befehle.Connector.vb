@@ -101,6 +101,16 @@ Partial Public Class Befehle
         Return 0
     End Function
 
+    <Description("Benutzerverwaltung [Gruppe]: Benutzerverwaltung und Gruppenauswahl öffnen (bnNETBenVerw)")>
+    Public Shared Function Benutzerverwaltung(args() As String) As Integer
+        Dim o = Neu(Of Connector.Common.Benutzerverwaltung.clsUserVerw)()
+        o.ZeigeBenuterverwaltung()
+        Dim aGruppen As New List(Of ALVEDOR.Common.Benutzerverwaltung.bnNETBenVerwSrv.Datenobjekte.clsGruppe) From {New ALVEDOR.Common.Benutzerverwaltung.bnNETBenVerwSrv.Datenobjekte.clsGruppe(1, Arg(args, 0, "Monteure"), "")}
+        Zeige("ZeigeGruppenauswahl(True, Gruppen)", o.ZeigeGruppenauswahl(True, aGruppen).Select(Function(g) g.Name).ToArray)
+        o._Dispose()
+        Return 0
+    End Function
+
     <Description("Textbausteine [Schlüssel]: Text eines Textbausteins holen, Platzhalter füllen (bnNetTextBausteine)")>
     Public Shared Function Textbausteine(args() As String) As Integer
         Dim o = Neu(Of Connector.Common.bnNetTextBausteine.clsbnnetTextBausteine)()

@@ -129,6 +129,14 @@ Public Class ConnectorTests
     End Sub
 
     <Fact>
+    Public Sub Benutzerverwaltung_gibt_die_Gruppenauswahl_zurueck()
+        Dim o = Neu(Of Common.Benutzerverwaltung.clsUserVerw)()
+        Dim aGruppen As New List(Of ALVEDOR.Common.Benutzerverwaltung.bnNETBenVerwSrv.Datenobjekte.clsGruppe) From {New ALVEDOR.Common.Benutzerverwaltung.bnNETBenVerwSrv.Datenobjekte.clsGruppe(4, "Monteure", "")}
+        Assert.Equal("Monteure", o.ZeigeGruppenauswahl(True, aGruppen).Single.Name)
+        o._Dispose()
+    End Sub
+
+    <Fact>
     Public Sub Stundenbuchung_meldet_Erfolg()
         Dim o = Neu(Of Materialwirtschaft.Stundenerfassung.bnNetStdErfassung.clsStdBuchung)()
         Assert.True(o.bucheStunden("B-1", 7, "Monteur", 1, "", "P-1", Date.Today, 7.5F, "", 0, 1, "", "", 1))

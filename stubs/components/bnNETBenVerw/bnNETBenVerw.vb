@@ -40,13 +40,13 @@ Namespace Global.ALVEDOR.Common.Benutzerverwaltung
         End Sub
 
         Public Function ZeigeGruppenauswahl(ByVal Mehrfachselektion As Boolean) As System.Collections.Generic.List(Of Global.ALVEDOR.Common.Benutzerverwaltung.bnNETBenVerwSrv.Datenobjekte.clsGruppe)
-            Dim bOk As Boolean = Komponente.Fenster(Me, "ZeigeGruppenauswahl", False, Nothing, "Mehrfachselektion", Mehrfachselektion)
-            Return Nothing
+            Return ZeigeGruppenauswahl(Mehrfachselektion, New System.Collections.Generic.List(Of Global.ALVEDOR.Common.Benutzerverwaltung.bnNETBenVerwSrv.Datenobjekte.clsGruppe))
         End Function
 
         Public Function ZeigeGruppenauswahl(ByVal Mehrfachselektion As Boolean, ByVal Gruppen As System.Collections.Generic.List(Of Global.ALVEDOR.Common.Benutzerverwaltung.bnNETBenVerwSrv.Datenobjekte.clsGruppe)) As System.Collections.Generic.List(Of Global.ALVEDOR.Common.Benutzerverwaltung.bnNETBenVerwSrv.Datenobjekte.clsGruppe)
-            Dim bOk As Boolean = Komponente.Fenster(Me, "ZeigeGruppenauswahl", False, Nothing, "Mehrfachselektion", Mehrfachselektion, "Gruppen", Gruppen)
-            Return Nothing
+            ' Die Auswahl beginnt mit den übergebenen Gruppen; übernommen wird, was ausgewählt ist.
+            Komponente.Fenster(Me, "ZeigeGruppenauswahl", False, Nothing, "Mehrfachselektion", Mehrfachselektion, "Gruppen", Gruppen.Select(Function(g) g.Name).ToArray)
+            Return Gruppen
         End Function
 
     End Class
