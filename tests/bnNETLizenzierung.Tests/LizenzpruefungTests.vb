@@ -7,6 +7,9 @@
 Public Class LizenzpruefungTests
 
     Private Shared Function Starten(datenordner As String, ParamArray argumente() As String) As (Rückgabe As Integer, Ausgabe As String)
+        ' Der Start prüft über den Connector (003), der bnNETLizenzierung.dll aus bnwinlocal\bin lädt: dort liegt der Ordner des Starts.
+        Directory.CreateDirectory(datenordner & "bnwinlocal")
+        Process.Start("ln", "-sfn """ & AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c) & """ """ & datenordner & "bnwinlocal/bin""").WaitForExit()
         Dim info As New ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Start.exe") & """ " & String.Join(" ", argumente)) With {
             .UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True}
         info.EnvironmentVariables("ALVEDOR_DATA") = datenordner
