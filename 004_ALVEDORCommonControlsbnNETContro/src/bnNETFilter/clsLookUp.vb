@@ -393,7 +393,6 @@ Namespace bnNETFilter
                     While Not .EOF
                         ' The text takes the form "(PersonalNr) Name", for example "(12) Name",
                         ' and sorting follows the name because of the query.
-                        _Lookup.Rows.Add(0, 0, 0, "(" & .Field("PersonalNr") & ") " & .Field("Name"), True, index)
                         ' id16 is an Int16 column, so PersonalNr is folded into its range with Mod
                         ' 32767. For example, 40000 gives 7233. Two different numbers can
                         ' therefore share an id16, while id32 and float keep the full PersonalNr.
@@ -433,9 +432,8 @@ Namespace bnNETFilter
             Try
                 With ConnRS
                     While Not .EOF
-                        ' Only id32 and float carry AbtNr; id16 is 0 for every department. The
-                        ' text takes the form "(AbtNr) AbtText", for example "(5) Service".
-                        _Lookup.Rows.Add(0, .Field("AbtNr"), .Field("AbtNr"), "(" & .Field("AbtNr") & ") " & .Field("AbtText"), True, index)
+                        ' The text takes the form "(AbtNr) AbtText", for example "(5) Service".
+                        _Lookup.Rows.Add(CShort(.Field("AbtNr")), .Field("AbtNr"), .Field("AbtNr"), "(" & .Field("AbtNr") & ") " & .Field("AbtText"), True, index)
                         .MoveNext()
                     End While
                 End With
@@ -643,7 +641,7 @@ Namespace bnNETFilter
         ''' <summary>
         ''' Expects column 0 of dt1 to hold the display value and column 1 the code. The result has
         ''' the columns Display, text and ID, and ID is renamed to SpaltenName. Column 1 must be
-        ''' Int16, Int32, Double or Boolean, because no other type gets a branch.
+        ''' Int16, Int32, Int64, Double or Boolean, because no other type gets a branch.
         ''' </summary>
         Friend Shared Function getJoinedTable(ByRef dt1 As DataTable, SpaltenName As String, LookUpId As Integer) As DataTable
             Dim dtA As DataTable = Lookup
@@ -667,6 +665,10 @@ Namespace bnNETFilter
             ElseIf dt1.Columns(1).DataType Is GetType(Int32) Then
                 Dim query = From T1 In dt1 Join T2 In dtA On T1.Item(1) Equals T2.Item(1) Where T2.Item(5) = LookUpId Select Display = CType(T1.Item(0), Object), text = T2.Item(3).ToString, ID = CType(T1.Item(1), Object)
                 '// LINQ to DataSet
+                _joined = CustomLINQtoDataSetMethods.CopyToDataTable(query)
+            ElseIf dt1.Columns(1).DataType Is GetType(Int64) Then
+                ' SQLite liefert berechnete ganze Zahlen als Int64; verglichen wird mit id32.
+                Dim query = From T1 In dt1 Join T2 In dtA On CLng(T1.Item(1)) Equals CLng(T2.Item(1)) Where T2.Item(5) = LookUpId Select Display = CType(T1.Item(0), Object), text = T2.Item(3).ToString, ID = CType(T1.Item(1), Object)
                 _joined = CustomLINQtoDataSetMethods.CopyToDataTable(query)
             ElseIf dt1.Columns(1).DataType Is GetType(System.Double) Then
                 Dim query = From T1 In dt1 Join T2 In dtA On T1.Item(1) Equals T2.Item(2) Where T2.Item(5) = LookUpId Select Display = CType(T1.Item(0), Object), text = T2.Item(3).ToString, ID = CType(T1.Item(1), Object)
