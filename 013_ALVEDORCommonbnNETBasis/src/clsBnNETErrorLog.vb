@@ -212,7 +212,7 @@ Friend Class clsBnNETErrorLog
         With oError
             sLogEntry = sLogEntry & sMessage & vbCrLf & .ToString & vbCrLf & vbCrLf & _
                         "Komponente:" & vbCrLf & .Source & vbCrLf & vbCrLf & _
-                        "Prozedur:" & vbCrLf & .TargetSite.ToString & vbCrLf & vbCrLf & _
+                        "Prozedur:" & vbCrLf & Convert.ToString(.TargetSite) & vbCrLf & vbCrLf & _
                         "Aufrufliste:" & vbCrLf & .StackTrace
         End With
 
@@ -239,7 +239,7 @@ Friend Class clsBnNETErrorLog
 
         ' The online report is sent before the silent-mode check, so silent errors are
         ' reported online as well.
-        LogToWebService(oError.GetType.FullName & ": " & oError.Message, sInnerException, sAppName, oError.StackTrace, sAppVersion, oError.Source, oError.TargetSite.ToString)
+        LogToWebService(oError.GetType.FullName & ": " & oError.Message, sInnerException, sAppName, oError.StackTrace, sAppVersion, oError.Source, Convert.ToString(oError.TargetSite))
 
         If SilentMode = True Then
             ' In silent mode the whole file entry is appended to the message and no dialog is

@@ -44,4 +44,15 @@ Public Class clsBnNETInitTests
 #Enable Warning BC40008
     End Sub
 
+    <Fact>
+    Public Sub Fehlerprotokoll_auch_fuer_eine_nie_geworfene_Ausnahme()
+        Dim sVorher As String = Environment.GetEnvironmentVariable("ProgramFiles")
+        Environment.SetEnvironmentVariable("ProgramFiles", IO.Path.Combine(IO.Path.GetTempPath(), "log013-" & Guid.NewGuid.ToString("N")))
+        clsBnNETErrorLog.SilentMode = True
+        clsBnNETErrorLog.ErrorLog(New InvalidOperationException("nie geworfen"), "Test", "Meldung", Windows.Forms.MessageBoxIcon.Error)
+        Assert.Contains("nie geworfen", clsBnNETErrorLog.SilentErrorMessage(""))
+        clsBnNETErrorLog.SilentMode = False
+        Environment.SetEnvironmentVariable("ProgramFiles", sVorher)
+    End Sub
+
 End Class
