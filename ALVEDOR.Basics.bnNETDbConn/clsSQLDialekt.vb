@@ -43,6 +43,7 @@ Friend NotInheritable Class clsSQLDialekt
         s = Funktionen(s)
         s = Vereinigung(s)
         s = Top(s)
+        s = Aktualisierung(s)
         s = Ddl(s)
         ' Zeichenketten zurück.
         Return Regex.Replace(s, ChrW(1) & "(\d+)" & ChrW(2), Function(m) oLiterale(CInt(m.Groups(1).Value)))
@@ -146,6 +147,13 @@ Friend NotInheritable Class clsSQLDialekt
     End Function
 
     ''' <summary>Access- und SQL-Server-DDL → SQLite.</summary>
+    ''' <summary>UPDATE t SET t.a = ...: SQLite nennt die Zielspalten ohne Tabelle (Jet erlaubt t.a).</summary>
+    Private Shared Function Aktualisierung(ByVal s As String) As String
+        Dim m As Match = Regex.Match(s, "^\s*UPDATE\s+\[?(\w+)\]?\s+SET\s", OPTIONEN)
+        If Not m.Success Then Return s
+        Return Regex.Replace(s, "(?<=[\s,])\[?" & m.Groups(1).Value & "\]?\.(\[?\w+\]?\s*=)", "$1", OPTIONEN)
+    End Function
+
     Private Shared Function Ddl(ByVal s As String) As String
         If Not Regex.IsMatch(s, "^\s*(CREATE|ALTER)\s+TABLE\b", OPTIONEN) Then Return s
         Dim bSchluessel As Boolean = False
