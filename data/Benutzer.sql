@@ -2,7 +2,6 @@
 -- INT-Spalten kommen als Int32 zurück (die Rechte werden per DirectCast in enumRechte gewandelt),
 -- Ja/Nein-Felder sind 0/1. Felder mit Vorgabe erhalten sie auch, wenn NULL geschrieben wird (ON CONFLICT
 -- REPLACE): die Klassen lesen sie ohne DBNull-Prüfung in String-, Integer- und Boolean-Eigenschaften.
--- Bild ohne Bild ist 0 (BildLaden prüft auf "0").
 CREATE TABLE logBenutzer (
   id INTEGER PRIMARY KEY AUTOINCREMENT,
   Anmeldekuerzel TEXT NOT NULL,
@@ -26,7 +25,7 @@ CREATE TABLE logBenutzer (
   syncAdresseSQL TEXT NOT NULL ON CONFLICT REPLACE DEFAULT '',
   syncAdresseSQLExpert INT NOT NULL ON CONFLICT REPLACE DEFAULT 0,
   Aktiv INT NOT NULL ON CONFLICT REPLACE DEFAULT 1,
-  Bild BLOB NOT NULL ON CONFLICT REPLACE DEFAULT 0
+  Bild BLOB
 );
 CREATE TABLE logGruppen (
   ID INTEGER PRIMARY KEY AUTOINCREMENT,

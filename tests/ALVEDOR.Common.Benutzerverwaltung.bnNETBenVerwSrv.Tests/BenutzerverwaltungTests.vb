@@ -107,6 +107,12 @@ Public Class BenutzerverwaltungTests
         Assert.Equal("U-Gruppe", oGeladen.Gruppen.Single.Name)
         Assert.Equal("1*", oGeladen.BeschränkterZurgriffAdressen)
 
+        Assert.Null(oGeladen.Bild)
+        oGeladen.BildSpeichern(New Byte() {1, 2, 3})
+        Assert.Equal(New Byte() {1, 2, 3}, New clsSrvUser().Benutzer("U1").Bild)
+        oGeladen.BildLöschen()
+        Assert.Null(New clsSrvUser().Benutzer("U1").Bild)
+
         oGeladen.Nachname = "Ulmer"
         oGeladen.speichern()
         Assert.Equal("(U1) Ulmer, Uta", New clsSrvUser().Benutzer("U1").ToString)

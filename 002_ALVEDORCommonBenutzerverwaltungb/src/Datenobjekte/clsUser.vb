@@ -588,7 +588,7 @@ Namespace Datenobjekte
                 rs.SQL("SELECT logBenutzer.Bild FROM logBenutzer WHERE Anmeldekuerzel = '" & Replace(Me.myKürzel, "'", "''") & "';", "BildLaden")
                 rs.MoveFirst()
                 Do While Not rs.EOF
-                    If rs.Field(0).ToString <> 0.ToString Then
+                    If Not IsDBNull(rs.Field(0)) Then
                         Me.myBild = CType(rs.Field(0), Byte())
                     Else
                         Me.myBild = Nothing
