@@ -35,6 +35,7 @@ Partial Public Class Befehle
         Console.WriteLine("Gruppen:  " & String.Join(", ", oSrv.getUserGroups(args(0)).Select(Function(g) g.Name)))
         Console.WriteLine("Firmen:   " & String.Join(", ", oUser.Firmen.Values.Select(Function(f) f.Kürzel)))
         Console.WriteLine("Rechte:   " & String.Join(", ", oUser.Rechte.Select(Function(r) r.Key & "=" & r.Value.ToString)))
+        Console.WriteLine("Adressabgleich: " & oUser.SyncAdressen.ToString & If(oUser.SyncAdressenExpertenModus, ", SQL: " & oUser.SyncAdressenSQL, ""))
         Return 0
     End Function
 
@@ -47,7 +48,7 @@ Partial Public Class Befehle
         Return 0
     End Function
 
-    <Description("BenutzerAnlegen <Kürzel> [Vorname= Nachname= Passwort= EigeneRechte= Aktiv= Recht=<ID>:<Stufe> Gruppen= Firmen= Adressen= Projekte= Aufmass= Online=]: Benutzer anlegen")>
+    <Description("BenutzerAnlegen <Kürzel> [Vorname= Nachname= Passwort= EigeneRechte= Aktiv= Recht=<ID>:<Stufe> Gruppen= Firmen= Adressen= Projekte= Aufmass= Online= Abgleich=Keine|Export|Synchronisation AbgleichSQL=]: Benutzer anlegen")>
     Public Shared Function BenutzerAnlegen(args() As String) As Integer
         Dim oUser As New clsUser With {.Anmeldekürzel = args(0), .EigeneRechte = True}
         BenutzerSpeichern(oUser, args.Skip(1))
@@ -70,7 +71,7 @@ Partial Public Class Befehle
     End Function
 
     Private Shared Sub BenutzerSpeichern(oUser As clsUser, felder As IEnumerable(Of String))
-        Dim sPasswort As String = Nothing, sFirmen As String = Nothing, sGruppen As String = Nothing
+        Dim sPasswort As String = Nothing, sFirmen As String = Nothing, sGruppen As String = Nothing, bAbgleich As Boolean
         ' Wie die Maske: die Zugriffe erst lesen, sonst speichert speichern() sie leer.
         If oUser.ID <> -1 Then oUser.BeschränkterZurgriffAdressen.ToString()
         For Each sFeld As String In felder
@@ -91,10 +92,13 @@ Partial Public Class Befehle
                 Case "projekte" : oUser.BeschränkterZurgriffProjekte = sWert
                 Case "aufmass" : oUser.BeschränkterZurgriffAufmass = sWert
                 Case "online" : oUser.BeschränkterZugriffOnline = sWert
+                Case "abgleich" : oUser.SyncAdressen = CType([Enum].Parse(GetType(clsUser.enumAdressenSync), sWert, True), clsUser.enumAdressenSync) : bAbgleich = True
+                Case "abgleichsql" : oUser.SyncAdressenSQL = sWert : oUser.SyncAdressenExpertenModus = sWert <> "" : bAbgleich = True
                 Case Else : Throw New ArgumentException("unbekanntes Feld: " & sFeld)
             End Select
         Next
         oUser.speichern()
+        If bAbgleich Then oUser.AdressSyncEinstellungenSpreichern()
         If sPasswort IsNot Nothing Then
             oUser.Passwort = SrvGrd.clsSrvUser.ConvertPasswort(sPasswort)
             oUser.PwdSpeichern()
