@@ -1,3 +1,6 @@
+' Fenster und Umgebungsvariablen (ProgramFiles) vertragen keine parallelen Tests.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 Public Class clsBnNETInitTests
 
     <Fact>
@@ -53,6 +56,34 @@ Public Class clsBnNETInitTests
         Assert.Contains("nie geworfen", clsBnNETErrorLog.SilentErrorMessage(""))
         clsBnNETErrorLog.SilentMode = False
         Environment.SetEnvironmentVariable("ProgramFiles", sVorher)
+    End Sub
+
+    <Fact>
+    Public Sub Fehlerfenster_zeigt_Meldung_und_Details()
+        Dim sVorher As String = Environment.GetEnvironmentVariable("ProgramFiles")
+        Environment.SetEnvironmentVariable("ProgramFiles", IO.Path.Combine(IO.Path.GetTempPath(), "log013-" & Guid.NewGuid.ToString("N")))
+        Dim sTitel As String = "", sMeldung As String = "", sDetails As String = ""
+        Dim tmr As New Windows.Forms.Timer With {.Interval = 200}
+        AddHandler tmr.Tick, Sub()
+                                 For Each frm As Windows.Forms.Form In Windows.Forms.Application.OpenForms
+                                     If frm.Name = "frmErrorMessage" Then
+                                         tmr.Stop()
+                                         sTitel = frm.Text
+                                         sMeldung = frm.Controls.Find("lblMessage", True)(0).Text
+                                         CType(frm.Controls.Find("btnDetails", True)(0), Windows.Forms.Button).PerformClick()
+                                         sDetails = frm.Controls.Find("txtDetails", True)(0).Text
+                                         CType(frm.Controls.Find("btnClose", True)(0), Windows.Forms.Button).PerformClick()
+                                         Exit For
+                                     End If
+                                 Next
+                             End Sub
+        tmr.Start()
+        clsBnNETErrorLog.ErrorLog(New IO.FileNotFoundException("kwpvb001.dat fehlt"), "Vorlagen", "Die Vorlage fehlt.", Windows.Forms.MessageBoxIcon.Error)
+        tmr.Dispose()
+        Environment.SetEnvironmentVariable("ProgramFiles", sVorher)
+        Assert.Equal("Vorlagen", sTitel)
+        Assert.Equal("Die Vorlage fehlt.", sMeldung)
+        Assert.Contains("kwpvb001.dat fehlt", sDetails)
     End Sub
 
 End Class
