@@ -231,6 +231,13 @@ Partial Public Class Befehle
         Return 0
     End Function
 
+    <Description("Abgleichsliste <Kürzel> [Datenbank]: die Adressnummern, die die gespeicherte Abfrage (AbgleichSQL) des Benutzers in der Adressdatenbank findet")>
+    Public Shared Function Abgleichsliste(args() As String) As Integer
+        Dim oUser As clsUser = BenSrv().getUserInfo(args(0))
+        Console.WriteLine(String.Join(", ", oUser.ListeAdresseZurSynchronisation(If(args.Length > 1, IO.Path.GetFullPath(args(1)), ""))))
+        Return 0
+    End Function
+
     <Description("Anmeldeoptionen [AnmeldungEinmalig= AnmeldungWin= AbmeldungBenutzerEigen= BenutzerVerwenden=]: globale Anmeldeoptionen setzen und lesen")>
     Public Shared Function Anmeldeoptionen(args() As String) As Integer
         For Each sFeld As String In args
