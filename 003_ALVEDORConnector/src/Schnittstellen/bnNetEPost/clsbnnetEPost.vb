@@ -1,6 +1,7 @@
 Imports ALVEDOR.Common.bnNETBasis
 Imports ALVEDOR.Basics.bnNETBasis
 Imports System.Reflection
+Imports clsBnNETErrorLog = ALVEDOR.Basics.bnNETBasis.clsBnNETErrorLog
 
 
 Namespace Schnittstellen.bnNetEPost
@@ -365,7 +366,7 @@ Public Class clsbnnetEPost
             oArgs(3) = BenutzerID
             oArgs(4) = dVerabeitungsDatum
             oArgs(5) = ADRKuerzel
-            oArgs(6) = Art
+            oArgs(6) = CInt(Art)
             oArgs(7) = sError
             oArgs(8) = sParam
             Dim oReturn As Object = oMethod.Invoke(oBnnetEPost, oArgs)
