@@ -126,6 +126,23 @@ Partial Public Class Befehle
         Return 0
     End Function
 
+    <Description("Aktivierungsafenet: Aktivierung des Safenet-Schlüssels mit einer Aktivierungsdatei (*.v2c)")>
+    Public Shared Function Aktivierungsafenet(args() As String) As Integer
+        Using connector As New bnNETHasp.HaspConnect, formular As New frmAktivierungSafenet(connector)
+            formular.ShowDialog()
+            Console.WriteLine("Aktivierung durchgeführt: " & formular.AktivierungDurchgeführt)
+        End Using
+        Return 0
+    End Function
+
+    <Description("Emsaktivierung <Produktschlüssel>: Safenet-Lizenz beim Aktivierungsdienst (EMS, Adresse aus den Einstellungen) anfordern")>
+    Public Shared Function Emsaktivierung(args() As String) As Integer
+        Using connector As New bnNETHasp.HaspConnect
+            Console.WriteLine(connector.AktiviereLizenz(args(0)))
+        End Using
+        Return 0
+    End Function
+
     <Description("Dongleauswahl: den Safenet-Schlüssel wählen, für den die Updateinformation (C2V) entsteht")>
     Public Shared Function Dongleauswahl(args() As String) As Integer
         Using connector As New bnNETHasp.HaspConnect
