@@ -1,4 +1,4 @@
-Imports ALVEDOR.Basics.fenlaVioDbConn
+Imports ALVEDOR.Basics.bnNETDbConn
 ''' <summary>
 ''' These three GUIDs must stay equal to ClassId, InterfaceId and EventsId below. COM clients bind
 ''' to them, so changing any of them breaks registered clients.

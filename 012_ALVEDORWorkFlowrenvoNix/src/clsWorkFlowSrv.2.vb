@@ -1,4 +1,4 @@
-Imports ALVEDOR.Basics.fenlaVioDbConn
+Imports ALVEDOR.Basics.bnNETDbConn
 
 #Region "objAktivitäten"
 
