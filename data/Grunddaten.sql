@@ -1,2 +1,6 @@
--- Grunddaten der Firma (clsBnNETGrdSrv): je Feld ein Eintrag, z.B. KWPINTERN.
-CREATE TABLE Grunddaten (GrdFeld TEXT PRIMARY KEY, GrdTyp INTEGER DEFAULT 0, GrdInhalt TEXT);
+-- Grunddaten: Felder (Schlüssel → Text) der Firma, gelesen und geschrieben von clsBnNETGrdSrv.
+CREATE TABLE Grunddaten (
+    GrdFeld   TEXT PRIMARY KEY,
+    GrdTyp    INT NOT NULL DEFAULT 0,
+    GrdInhalt TEXT
+);

@@ -443,7 +443,7 @@ Namespace Datenobjekte
                             If String.IsNullOrEmpty(strWildCards) Then
                                 strWildCards = strWildCards & "(" & arWildCards(i)
                             Else
-                                strWildCards = strWildCards & "OR " & arWildCards(i)
+                                strWildCards = strWildCards & " OR " & arWildCards(i)
                             End If
 
                         End If
@@ -588,7 +588,7 @@ Namespace Datenobjekte
                 rs.SQL("SELECT logBenutzer.Bild FROM logBenutzer WHERE Anmeldekuerzel = '" & Replace(Me.myKürzel, "'", "''") & "';", "BildLaden")
                 rs.MoveFirst()
                 Do While Not rs.EOF
-                    If rs.Field(0).ToString <> 0.ToString Then
+                    If Not IsDBNull(rs.Field(0)) Then
                         Me.myBild = CType(rs.Field(0), Byte())
                     Else
                         Me.myBild = Nothing
@@ -695,6 +695,8 @@ Namespace Datenobjekte
                 myDB.OpenDatabase(Servers.clsSrvGrunddaten.SrvGrdDaten.clsSrvDB(Servers.clsSrvDB.enumDBType.Benutzerdaten))
                 rs.Database = myDB
                 rs.SQL(strSQL, "UserSpeichern")
+                rs.MoveFirst()
+                rs.Edit()
 
                 rs.Field("syncAdresse") = CInt(CByte(Me.SyncAdressen))
                 rs.Field("syncAdresseSQLExpert") = Me.SyncAdressenExpertenModus
@@ -934,7 +936,7 @@ Namespace Datenobjekte
                 rs.SQL("DELETE FROM logRechte WHERE BenutzerID = " & Me.ID & " AND (Gruppenrecht = 0 OR Gruppenrecht IS NULL);", "delUser")
                 rs.SQL("DELETE FROM logGruppenZugang WHERE BenutzerID = " & Me.ID & ";", "delUser")
                 rs.SQL("DELETE FROM logFirmenZugang WHERE BenutzerID = " & Me.ID & ";", "delUser")
-                rs.SQL("DELETE FROM logGruppenZugang WHERE BenutzerID = " & Me.ID & ";", "delUser")
+                rs.SQL("DELETE FROM logZugriffe WHERE BenutzerID = " & Me.ID & " AND Gruppenzugang = 0;", "delUser")
                 rs.SQL("DELETE FROM logBenutzer WHERE logBenutzer.ID = " & Me.ID & ";", "delUser")
 
                 myDB.CommitTrans()
@@ -990,7 +992,7 @@ Namespace Datenobjekte
                 rs.SQL("SELECT FirmenID FROM logFirmenZugang WHERE BenutzerID = " & Me.ID, "FirmenZugang")
                 rs.MoveFirst()
                 While Not rs.EOF
-                    Me.myFirmen.Add(CInt(rs.Field("FirmenID")), Servers.clsSrvGrunddaten.SrvGrdDaten.clsSrvFirmen(CInt(rs.Field("FirmenID"))))
+                    Me.myFirmen.Add(CInt(rs.Field("FirmenID")), Servers.clsSrvGrunddaten.SrvGrdDaten.clsSrvFirmen.Firmen(CInt(rs.Field("FirmenID"))))
                     rs.MoveNext()
                 End While
             Catch ex As Exception
@@ -1514,7 +1516,7 @@ Namespace Datenobjekte
             Using objDBPfad As New DBConnect
 
                 objDBPfad.Init(clsBnNETInit.AppPath, clsBnNETInit.LoginInfo, clsBnNETInit.EigeneGrundDaten)
-                Dim DBPfad As String = objDBPfad.GetDBPfad(DBArten.General)
+                Dim DBPfad As String = objDBPfad.GetDBPfad(DBArten.Benutzerdaten)
 
                 Using objDBConn As New clsConnDB(DBPfad)
                     Using rs As New clsConnRS
