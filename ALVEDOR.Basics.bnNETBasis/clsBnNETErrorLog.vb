@@ -2,7 +2,7 @@ Imports System.IO
 Imports System.Windows.Forms
 
 ''' <summary>
-''' Die Formen des Fehlerprotokolls, die die Teile außer ErrorLog(ex, Titel, Meldung, Icon) aufrufen.
+''' Was die Teile am Fehlerprotokoll außer ErrorLog(ex, Titel[, Meldung][, Icon]) aufrufen.
 ''' Der Rest der Klasse steht in 013 (clsBnNETErrorLog.vb).
 ''' </summary>
 Partial Public Class clsBnNETErrorLog
@@ -18,16 +18,6 @@ Partial Public Class clsBnNETErrorLog
             m_bBubbleUp = value
         End Set
     End Property
-
-    ''' <summary>Protokolliert einen Fehler ohne eigene Meldung; angezeigt wird die Meldung der Ausnahme.</summary>
-    Public Shared Sub ErrorLog(ByVal oError As Exception, ByVal sCaption As String)
-        ErrorLog(oError, sCaption, oError.Message, MessageBoxIcon.Error)
-    End Sub
-
-    ''' <summary>Protokolliert einen Fehler mit Meldung und dem Fehlersymbol.</summary>
-    Public Shared Sub ErrorLog(ByVal oError As Exception, ByVal sCaption As String, ByVal sMessage As String)
-        ErrorLog(oError, sCaption, sMessage, MessageBoxIcon.Error)
-    End Sub
 
     ''' <summary>
     ''' Meldet, dass ein revisionssicheres Archiv verändert wurde: Eintrag in das Ereignisprotokoll
