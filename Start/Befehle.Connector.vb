@@ -111,6 +111,14 @@ Partial Public Class Befehle
         Return 0
     End Function
 
+    <Description("Workflow [AktivitätenId]: Aktivitätenverwaltung öffnen, Aktivität übernehmen (bnNETWorkFlow)")>
+    Public Shared Function Workflow(args() As String) As Integer
+        Dim o As New Connector.WorkFlow.bnNETWorkFlow.clsNETWorkFlow(clsBnNETInit.AppPath, clsBnNETInit.LoginInfo, clsBnNETInit.EigeneGrundDaten, False)
+        Zeige("WorkFlowManagement(False, Projekt, P-1)", o.WorkFlowManagement(False, ALVEDOR.WorkFlow.renvoNix.clsWorkFlowSrv.enuVorgang.Projekt, "P-1"))
+        Zeige("AktivitaetenUebernahme(Id).AktivitaetenId", o.AktivitaetenUebernahme(CInt(Arg(args, 0, "12"))).AktivitaetenId)
+        Return 0
+    End Function
+
     <Description("Textbausteine [Schlüssel]: Text eines Textbausteins holen, Platzhalter füllen (bnNetTextBausteine)")>
     Public Shared Function Textbausteine(args() As String) As Integer
         Dim o = Neu(Of Connector.Common.bnNetTextBausteine.clsbnnetTextBausteine)()

@@ -137,6 +137,13 @@ Public Class ConnectorTests
     End Sub
 
     <Fact>
+    Public Sub Workflow_legt_die_Komponente_mit_dem_Konstruktor_der_Sitzung_an()
+        Dim o As New WorkFlow.bnNETWorkFlow.clsNETWorkFlow(clsBnNETInit.AppPath, clsBnNETInit.LoginInfo, False, False)
+        Assert.True(o.WorkFlowManagement(False, ALVEDOR.WorkFlow.renvoNix.clsWorkFlowSrv.enuVorgang.Projekt, "P-1"))
+        Assert.Equal(12, o.AktivitaetenUebernahme(12).AktivitaetenId)
+    End Sub
+
+    <Fact>
     Public Sub Stundenbuchung_meldet_Erfolg()
         Dim o = Neu(Of Materialwirtschaft.Stundenerfassung.bnNetStdErfassung.clsStdBuchung)()
         Assert.True(o.bucheStunden("B-1", 7, "Monteur", 1, "", "P-1", Date.Today, 7.5F, "", 0, 1, "", "", 1))

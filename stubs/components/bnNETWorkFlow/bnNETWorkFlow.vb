@@ -45,12 +45,12 @@ Namespace Global.ALVEDOR.WorkFlow.bnNETWorkFlow
 
         Public Function AktivitaetenUebernahme(ByVal nAktivitaetenId As Integer) As Global.ALVEDOR.WorkFlow.renvoNix.Aktivitaet
             Komponente.Aufruf(Me, "AktivitaetenUebernahme", "nAktivitaetenId", nAktivitaetenId)
-            Return Nothing
+            Return New Global.ALVEDOR.WorkFlow.renvoNix.Aktivitaet With {.AktivitaetenId = nAktivitaetenId}
         End Function
 
         Public Function AktivitaetenUebernahme(ByVal nAktivitaetenId As Integer, ByVal bThreadSafe As Boolean) As Global.ALVEDOR.WorkFlow.renvoNix.Aktivitaet
             Komponente.Aufruf(Me, "AktivitaetenUebernahme", "nAktivitaetenId", nAktivitaetenId, "bThreadSafe", bThreadSafe)
-            Return Nothing
+            Return New Global.ALVEDOR.WorkFlow.renvoNix.Aktivitaet With {.AktivitaetenId = nAktivitaetenId}
         End Function
 
         Public Function Init(ByVal AppPath As String, ByVal sLoginInfo As String, ByVal bBenutztEigeneGrdDaten As Boolean, ByVal bDemoVersion As Boolean) As Boolean
