@@ -126,6 +126,11 @@ Partial Public Class Befehle
         Dim sText As String = "Sehr geehrte Damen und Herren"
         Zeige("Platzhalterfuellen(False, Text)", o.Platzhalterfuellen(False, sText))
         o._Dispose()
+        Dim oEditor = Neu(Of Connector.Common.bnNetTextBausteine.clsTXControl)()
+        Zeige("SETTEXT(False, Text)", oEditor.SETTEXT(False, sText))
+        Dim sZurueck As String = ""
+        Zeige("GETTEXT(True, Text)", oEditor.GETTEXT(True, sZurueck))
+        Console.WriteLine(sZurueck)
         Return 0
     End Function
 

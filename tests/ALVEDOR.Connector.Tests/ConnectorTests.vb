@@ -144,6 +144,17 @@ Public Class ConnectorTests
     End Sub
 
     <Fact>
+    Public Sub Texteditor_gibt_den_gesetzten_Text_zurueck()
+        Dim o = Neu(Of Common.bnNetTextBausteine.clsTXControl)()
+        Dim sText As String = "Sehr geehrte Damen und Herren,"
+        Assert.True(o.SETTEXT(False, sText))
+        Dim sZurueck As String = ""
+        Assert.True(o.GETTEXT(False, sZurueck))
+        Assert.Equal(sText, sZurueck)
+        Assert.IsType(Of TXTextControl.TextControl)(o.TextControl1)
+    End Sub
+
+    <Fact>
     Public Sub Stundenbuchung_meldet_Erfolg()
         Dim o = Neu(Of Materialwirtschaft.Stundenerfassung.bnNetStdErfassung.clsStdBuchung)()
         Assert.True(o.bucheStunden("B-1", 7, "Monteur", 1, "", "P-1", Date.Today, 7.5F, "", 0, 1, "", "", 1))

@@ -12,7 +12,12 @@ Namespace Global.ALVEDOR.Common.bnNetTextBausteine
         Public Property ButtonBar1 As Global.TXTextControl.ButtonBar
         Public Property menuStrip1 As System.Windows.Forms.MenuStrip
 
+        ''' <summary>Der Editor: die Knopfleiste über dem Textfeld.</summary>
         Public Sub New()
+            TextControl1 = New Global.TXTextControl.TextControl With {.Dock = DockStyle.Fill}
+            ButtonBar1 = New Global.TXTextControl.ButtonBar With {.Dock = DockStyle.Top}
+            Controls.Add(TextControl1)
+            Controls.Add(ButtonBar1)
         End Sub
 
         Public Sub FileSave()
@@ -21,6 +26,7 @@ Namespace Global.ALVEDOR.Common.bnNetTextBausteine
 
         Public Sub FileNew()
             Komponente.Aufruf(Me, "FileNew")
+            TextControl1.Clear()
         End Sub
 
         Public Sub FileOpen()
@@ -68,17 +74,20 @@ Namespace Global.ALVEDOR.Common.bnNetTextBausteine
         End Function
 
         Public Function GETTEXT(ByVal BRTF As Boolean, ByRef sUebergabeText As String) As Boolean
-            Komponente.Aufruf(Me, "GETTEXT", "BRTF", BRTF, "sUebergabeText", sUebergabeText)
+            Komponente.Aufruf(Me, "GETTEXT", "BRTF", BRTF)
+            sUebergabeText = If(BRTF, TextControl1.Rtf, TextControl1.Text)
             Return True
         End Function
 
         Public Function SETTEXT(ByVal BRTF As Boolean, ByRef sUebergabeText As String) As Boolean
             Komponente.Aufruf(Me, "SETTEXT", "BRTF", BRTF, "sUebergabeText", sUebergabeText)
+            If BRTF Then TextControl1.Rtf = sUebergabeText Else TextControl1.Text = sUebergabeText
             Return True
         End Function
 
         Public Function SETENABLE(ByVal bEnable As Boolean) As Boolean
             Komponente.Aufruf(Me, "SETENABLE", "bEnable", bEnable)
+            TextControl1.Enabled = bEnable
             Return True
         End Function
 
@@ -88,22 +97,27 @@ Namespace Global.ALVEDOR.Common.bnNetTextBausteine
 
         Public Sub Cut()
             Komponente.Aufruf(Me, "Cut")
+            TextControl1.Cut()
         End Sub
 
         Public Sub Copy()
             Komponente.Aufruf(Me, "Copy")
+            TextControl1.Copy()
         End Sub
 
         Public Sub Paste()
             Komponente.Aufruf(Me, "Paste")
+            TextControl1.Paste()
         End Sub
 
         Public Sub Undo()
             Komponente.Aufruf(Me, "Undo")
+            TextControl1.Undo()
         End Sub
 
         Public Sub Redo()
             Komponente.Aufruf(Me, "Redo")
+            TextControl1.Redo()
         End Sub
 
         Public Sub Find()
