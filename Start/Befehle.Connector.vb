@@ -172,10 +172,10 @@ Partial Public Class Befehle
         Return 0
     End Function
 
-    <Description("Kassenbuch: Kassenbuch öffnen und schließen (bnNETKassenbuch)")>
+    <Description("Kassenbuch [modal]: Kassenbuch öffnen und schließen; modal wartet es auf OK (bnNETKassenbuch)")>
     Public Shared Function Kassenbuch(args() As String) As Integer
         Dim o = Neu(Of Connector.Journale.Kasse.bnNETKassenbuch.GUI.Kassenbuch)()
-        o.showKassenbuch(False)
+        o.showKassenbuch(Arg(args, 0, "") = "modal")
         o.Dispose()
         Return 0
     End Function

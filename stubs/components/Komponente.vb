@@ -31,8 +31,8 @@ Friend Module Komponente
         Dim frm As New Form With {.Text = oKomponente.GetType.Name & " - " & sTitel, .Size = New Size(420, 300), .StartPosition = FormStartPosition.CenterScreen}
         Dim txt As New TextBox With {.Multiline = True, .ReadOnly = True, .Dock = DockStyle.Fill, .Text = Text(aWerte, vbCrLf)}
         Dim pnl As New FlowLayoutPanel With {.Dock = DockStyle.Bottom, .Height = 36, .FlowDirection = FlowDirection.RightToLeft}
-        Dim btnAbbrechen As New Button With {.Text = "Abbrechen", .DialogResult = DialogResult.Cancel}
-        Dim btnOk As New Button With {.Text = "OK", .DialogResult = DialogResult.OK}
+        Dim btnAbbrechen As New Button With {.Name = "btnAbbrechen", .Text = "Abbrechen", .DialogResult = DialogResult.Cancel}
+        Dim btnOk As New Button With {.Name = "btnOK", .Text = "OK", .DialogResult = DialogResult.OK}
         pnl.Controls.AddRange(New Control() {btnAbbrechen, btnOk})
         frm.Controls.Add(txt)
         frm.Controls.Add(pnl)
