@@ -65,12 +65,7 @@ Namespace Global.ALVEDOR.Archiv.bnNETArchiv
         Public Event ArchivNeuaufnahme_VorUebernahme()
         Public Event ArchivFileUebernahme(ByVal sPfadZuDatei As String, iArchivFileRevisionId As Integer)
 
-
         Public Sub New()
-        End Sub
-
-        Public Sub New(ByVal p0 As Global.ALVEDOR.Archiv.bnNETArchivSrv.clsbnNETArchivSrv)
-            Me.Init(p0)
         End Sub
 
         Public Sub New(ByVal p0 As Global.ALVEDOR.Archiv.bnNETArchivSrv.clsbnNETArchivSrv)
@@ -215,12 +210,7 @@ Namespace Global.ALVEDOR.Archiv.bnNETArchiv
     Public Class ucArchiveExt
         Inherits System.Windows.Forms.UserControl
 
-
         Public Sub New()
-        End Sub
-
-        Public Sub New(ByVal p0 As Global.ALVEDOR.Archiv.bnNETArchivSrv.clsbnNETArchivSrv)
-            Me.Init(p0)
         End Sub
 
         Public Sub New(ByVal p0 As Global.ALVEDOR.Archiv.bnNETArchivSrv.clsbnNETArchivSrv)
