@@ -101,6 +101,24 @@ Partial Public Class Befehle
         Return 0
     End Function
 
+    <Description("Benutzerverwaltung [Gruppe]: Benutzerverwaltung und Gruppenauswahl öffnen (bnNETBenVerw)")>
+    Public Shared Function Benutzerverwaltung(args() As String) As Integer
+        Dim o = Neu(Of Connector.Common.Benutzerverwaltung.clsUserVerw)()
+        o.ZeigeBenuterverwaltung()
+        Dim aGruppen As New List(Of ALVEDOR.Common.Benutzerverwaltung.bnNETBenVerwSrv.Datenobjekte.clsGruppe) From {New ALVEDOR.Common.Benutzerverwaltung.bnNETBenVerwSrv.Datenobjekte.clsGruppe(1, Arg(args, 0, "Monteure"), "")}
+        Zeige("ZeigeGruppenauswahl(True, Gruppen)", o.ZeigeGruppenauswahl(True, aGruppen).Select(Function(g) g.Name).ToArray)
+        o._Dispose()
+        Return 0
+    End Function
+
+    <Description("Workflow [AktivitätenId]: Aktivitätenverwaltung öffnen, Aktivität übernehmen (bnNETWorkFlow)")>
+    Public Shared Function Workflow(args() As String) As Integer
+        Dim o As New Connector.WorkFlow.bnNETWorkFlow.clsNETWorkFlow(clsBnNETInit.AppPath, clsBnNETInit.LoginInfo, clsBnNETInit.EigeneGrundDaten, False)
+        Zeige("WorkFlowManagement(False, Projekt, P-1)", o.WorkFlowManagement(False, ALVEDOR.WorkFlow.renvoNix.clsWorkFlowSrv.enuVorgang.Projekt, "P-1"))
+        Zeige("AktivitaetenUebernahme(Id).AktivitaetenId", o.AktivitaetenUebernahme(CInt(Arg(args, 0, "12"))).AktivitaetenId)
+        Return 0
+    End Function
+
     <Description("Textbausteine [Schlüssel]: Text eines Textbausteins holen, Platzhalter füllen (bnNetTextBausteine)")>
     Public Shared Function Textbausteine(args() As String) As Integer
         Dim o = Neu(Of Connector.Common.bnNetTextBausteine.clsbnnetTextBausteine)()
@@ -108,6 +126,11 @@ Partial Public Class Befehle
         Dim sText As String = "Sehr geehrte Damen und Herren"
         Zeige("Platzhalterfuellen(False, Text)", o.Platzhalterfuellen(False, sText))
         o._Dispose()
+        Dim oEditor = Neu(Of Connector.Common.bnNetTextBausteine.clsTXControl)()
+        Zeige("SETTEXT(False, Text)", oEditor.SETTEXT(False, sText))
+        Dim sZurueck As String = ""
+        Zeige("GETTEXT(True, Text)", oEditor.GETTEXT(True, sZurueck))
+        Console.WriteLine(sZurueck)
         Return 0
     End Function
 
@@ -149,10 +172,10 @@ Partial Public Class Befehle
         Return 0
     End Function
 
-    <Description("Kassenbuch: Kassenbuch öffnen und schließen (bnNETKassenbuch)")>
+    <Description("Kassenbuch [modal]: Kassenbuch öffnen und schließen; modal wartet es auf OK (bnNETKassenbuch)")>
     Public Shared Function Kassenbuch(args() As String) As Integer
         Dim o = Neu(Of Connector.Journale.Kasse.bnNETKassenbuch.GUI.Kassenbuch)()
-        o.showKassenbuch(False)
+        o.showKassenbuch(Arg(args, 0, "") = "modal")
         o.Dispose()
         Return 0
     End Function
