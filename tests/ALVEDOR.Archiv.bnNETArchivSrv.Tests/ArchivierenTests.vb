@@ -179,4 +179,25 @@ Public Class ArchivierenTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub Ohne_Schreibrecht_wird_nicht_von_Hand_archiviert()
+        clsBnNETErrorLog.SilentMode = True
+        ' Ein Benutzer, den die Benutzerverwaltung nicht kennt, hat kein Recht am Archiv.
+        clsBnNETInit.LoginInfo = "Firma" & vbTab & "GAST"
+        Try
+            Using oSrv = oUmgebung.Server()
+                Assert.Equal(0, oSrv.RechtAllgArchiv)
+                Dim r = oSrv.archiveFilesExt(New clsNeuanlageInfos With {.Betreff = "Gast"}, {oUmgebung.Datei("gast.txt", "x")}, False, True, True, "")
+                Assert.False(r.state)
+                Assert.Contains("Berechtigung", r.sMessage)
+                ' Kassenbelege archiviert das Programm auch für Benutzer ohne Archivrecht.
+                oSrv.objSettings.auto_Kassenbeleg = True
+                r = oSrv.archiveFilesExt(New clsNeuanlageInfos With {.Betreff = "Kasse", .HBezugsArt1 = clsEnums.enuBezugsArt._n200_Kassenbeleg, .HVorgangsNr = "KASSE-1"}, {oUmgebung.Datei("kasse.txt", "x")}, False, True, True, "")
+                Assert.True(r.state, r.sMessage)
+            End Using
+        Finally
+            oUmgebung.Aktivieren()
+        End Try
+    End Sub
+
 End Class

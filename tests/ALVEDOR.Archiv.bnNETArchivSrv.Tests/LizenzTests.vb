@@ -3,7 +3,7 @@ Public Class DemoSammlung
     Implements ICollectionFixture(Of Archivumgebung)
 End Class
 
-' Lizenz und Rechte: ohne Lizenz läuft das Archiv als Demoversion. Eigene Umgebung, da sie das
+' Lizenz: ohne Lizenz läuft das Archiv als Demoversion. Eigene Umgebung, da sie das
 ' Archiv über die Demogrenze füllt.
 <Collection("Demo")>
 Public Class LizenzTests
