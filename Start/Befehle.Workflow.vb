@@ -1,5 +1,9 @@
 Imports System.ComponentModel
+Imports System.IO
+Imports System.Reflection
 Imports ALVEDOR.WorkFlow.renvoNix
+Imports ALVEDOR.WorkFlow.bnNETWFlowEreignis
+Imports ALVEDOR.Common.bnNETServerDienst.bnNETServiceBasis
 
 ' Befehle für den Workflow: 012 (Aktivitäten-Management renvoNix), 010 (Ereignis melden) und 011 (WorkFlow-Service).
 Partial Public Class Befehle
@@ -219,6 +223,73 @@ Partial Public Class Befehle
         For i As Integer = 0 To aAdressen.Count - 1
             Console.WriteLine(aAdressen(i).AdressId & vbTab & aAdressen(i).AdrNrGes & vbTab & aAdressen(i).Bemerkung)
         Next
+        Return 0
+    End Function
+
+    <Description("WorkflowEreignis <Ereignis> [Vorgang VorgangsNr Adresse BenutzerId ""K1=W1|K2=W2""]: Ereignis melden, legt die Aktivitäten an (010)")>
+    Public Shared Function WorkflowEreignis(args() As String) As Integer
+        Dim oParams As New clsBnNETWFlowEreignisParams
+        oParams.Ereignis = args(0)
+        If args.Length > 1 Then oParams.Vorgang = CType([Enum].Parse(GetType(clsBnNETWFlowEreignisParams.enuVorgang), args(1), True), clsBnNETWFlowEreignisParams.enuVorgang)
+        If args.Length > 2 Then oParams.VorgangsNr = args(2)
+        If args.Length > 3 Then oParams.Adresse = args(3)
+        If args.Length > 4 Then oParams.BenutzerId = args(4)
+        Using oEreignis As New clsBnNETWFlowEreignis
+            oEreignis.Init(clsBnNETInit.AppPath, clsBnNETInit.LoginInfo, clsBnNETInit.EigeneGrundDaten)
+            oEreignis.SilentMode = True
+            oEreignis.EreignisMelden(oParams, If(args.Length > 5, args(5), ""))
+        End Using
+        Dim aAkt As New Aktivitaeten(WorkFlowSrv())
+        Return AktivitaetenZeigen(aAkt, aAkt.Find(CType(oParams.Vorgang, clsWorkFlowSrv.enuVorgang), oParams.VorgangsNr))
+    End Function
+
+    ''' <summary>
+    ''' Der Teil des Diensthosts: schreibt EDIServerConfig.ini neben die Plug-ins (dort liest sie der Dienst) und lädt
+    ''' das Plug-in bnNETWFlowService.dll aus bin\ über seine Schnittstelle IServiceDll.
+    ''' </summary>
+    Private Shared Function ServicePlugin(sOrdner As String) As IServiceDll
+        Dim sBin As String = AppDomain.CurrentDomain.BaseDirectory
+        If sOrdner <> "" Then
+            Directory.CreateDirectory(sOrdner)
+            File.WriteAllText(Path.Combine(sBin, "EDIServerConfig.ini"),
+                              "[EDIServer]" & vbLf & "AppPath=" & clsBnNETInit.AppPath & vbLf & "DbOutputPath=" & Path.GetFullPath(sOrdner) & vbLf &
+                              "LoginFirma=" & clsBnNETInit.FirmenID & vbLf & "LoginBenutzer=" & clsBnNETInit.BenutzerID & vbLf &
+                              "Intervall=5" & vbLf & "Log=1" & vbLf & "LogFull=1" & vbLf)
+        End If
+        ' Der Dienst läuft wie in seinem eigenen Host-Prozess, in dem noch kein AppPath gesetzt ist.
+        clsBnNETInit.ResetAppPath()
+        Dim oAssembly As [Assembly] = [Assembly].LoadFrom(Path.Combine(sBin, "bnNETWFlowService.dll"))
+        Dim oTyp As Type = oAssembly.GetTypes().First(Function(t) GetType(IServiceDll).IsAssignableFrom(t))
+        Dim oDienst As IServiceDll = CType(Activator.CreateInstance(oTyp), IServiceDll)
+        oDienst.init(Path.Combine(sBin, "EDIServerConfig.ini"))
+        Console.WriteLine(oDienst.getName() & ": " & oDienst.getDescription())
+        Return oDienst
+    End Function
+
+    <Description("WorkflowService <Ordner> [Sekunden]: WorkFlow-Service (011) als Plug-in starten; er macht aus den Ereignis-XML-Dateien im Ordner Aktivitäten")>
+    Public Shared Function WorkflowService(args() As String) As Integer
+        Dim sAppPath As String = clsBnNETInit.AppPath
+        Dim oDienst As IServiceDll = ServicePlugin(args(0))
+        If Not oDienst.testConfig() Then Console.WriteLine("Einstellungen unvollständig") : Return 1
+        Console.WriteLine("Dateien vorher: " & Directory.GetFiles(args(0)).Length)
+        oDienst.startService()
+        Threading.Thread.Sleep(1000 * If(args.Length > 1, CInt(args(1)), 3))
+        oDienst.stopService(Nothing, 0)
+        CType(oDienst, IDisposable).Dispose()
+        For Each sDatei In Directory.GetFiles(args(0))
+            Console.WriteLine("übrig: " & Path.GetFileName(sDatei))
+        Next
+        Console.WriteLine("Dateien nachher: " & Directory.GetFiles(args(0)).Length)
+        If clsBnNETInit.AppPath = "" Then clsBnNETInit.AppPath = sAppPath
+        Dim aAkt As New Aktivitaeten(WorkFlowSrv())
+        Return AktivitaetenZeigen(aAkt, aAkt.Find())
+    End Function
+
+    <Description("WorkflowServiceEinstellungen [Ordner]: den Einstellungsdialog des WorkFlow-Service (011) öffnen")>
+    Public Shared Function WorkflowServiceEinstellungen(args() As String) As Integer
+        Dim oDienst As IServiceDll = ServicePlugin(If(args.Length > 0, args(0), ""))
+        oDienst.setupService()
+        Console.WriteLine("Einstellungen gültig: " & oDienst.testConfig())
         Return 0
     End Function
 

@@ -91,7 +91,8 @@ Public Class clsBnNETWFlowService
 			AddHandler MyFileSystemWatcher.Error, AddressOf FileSystemWatcherXML_Error
 
 			With MyFileSystemWatcher
-				.Path = _MeineEinstellungen.DbOutputPath
+				' Without the appended "\" the folder is the same on every system; Mono's watcher takes none.
+				.Path = _MeineEinstellungen.DbOutputPath.TrimEnd("\"c)
 				.Filter = "*.xml"
 				.EnableRaisingEvents = True
 			End With
