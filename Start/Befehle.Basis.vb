@@ -79,12 +79,16 @@ Partial Public Class Befehle
     End Function
 
     <Obsolete("bnNETBasics.dll benutzen", True)>
-    <Description("Formlayout [Links Oben Breite Höhe Spaltenbreite]: Lage, Größe und Listenspalten eines Fensters speichern (mit Werten) und wiederherstellen")>
+    <Description("Formlayout [Links Oben Breite Höhe Spaltenbreite]: Lage, Größe, Listen- und Grid-Spalten eines Fensters speichern (mit Werten) und wiederherstellen")>
     Public Shared Function Formlayout(args() As String) As Integer
         If args.Length >= 5 Then
             Using frm As Form = LayoutFenster()
                 frm.SetBounds(CInt(args(0)), CInt(args(1)), CInt(args(2)), CInt(args(3)))
                 CType(frm.Controls(0), ListView).Columns(1).Width = CInt(args(4))
+                With CType(frm.Controls(1), C1.Win.C1FlexGrid.C1FlexGrid)
+                    .Cols("Name").Width = CInt(args(4))
+                    .Cols("Name").Move(1)
+                End With
                 Console.WriteLine("gespeichert:       " & clsBnNETRegistry.FormToRegistry(frm, clsBnNETRegistry.KEY_BASISTEST))
             End Using
         End If
@@ -92,6 +96,9 @@ Partial Public Class Befehle
         Console.WriteLine("wiederhergestellt: " & clsBnNETRegistry.FormFromRegistry(frmNeu, clsBnNETRegistry.KEY_BASISTEST))
         Console.WriteLine("Lage, Größe:       " & frmNeu.Left & ";" & frmNeu.Top & ";" & frmNeu.Width & ";" & frmNeu.Height)
         Console.WriteLine("Spalte Name:       " & CType(frmNeu.Controls(0), ListView).Columns(1).Width)
+        With CType(frmNeu.Controls(1), C1.Win.C1FlexGrid.C1FlexGrid)
+            Console.WriteLine("Grid-Spalten:      " & .Cols(1).Name & ", " & .Cols(2).Name & "; Name " & .Cols("Name").Width)
+        End With
         frmNeu.Dispose()
         Return 0
     End Function
@@ -102,6 +109,11 @@ Partial Public Class Befehle
         lv.Columns.Add("Kürzel", 60)
         lv.Columns.Add("Name", 120)
         frm.Controls.Add(lv)
+        Dim fg As New C1.Win.C1FlexGrid.C1FlexGrid With {.Name = "fgListe"}
+        fg.Cols.Count = 3
+        fg.Cols(1).Name = "Kuerzel"
+        fg.Cols(2).Name = "Name"
+        frm.Controls.Add(fg)
         Return frm
     End Function
 

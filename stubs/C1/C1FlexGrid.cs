@@ -107,6 +107,8 @@ namespace C1.Win.C1FlexGrid
         public string StyleInfo { get; set; } = "";
         public RowCollection Rows { get; }
         public ColumnCollection Cols { get; }
+        public CellStyleCollection Styles { get { return _styles ?? (_styles = new CellStyleCollection(this)); } }
+        private CellStyleCollection _styles;
         public GridTree Tree { get; }
         public GridGlyphs Glyphs { get; }
         public int MouseRow { get; private set; } = -1;
@@ -544,13 +546,15 @@ namespace C1.Win.C1FlexGrid
             get
             {
                 object v;
-                if (DataRow != null && col >= Grid.Cols.Fixed && col - Grid.Cols.Fixed < DataRow.Table.Columns.Count) return DataRow[col - Grid.Cols.Fixed];
+                int d = Grid.Cols.DataIndex(col);
+                if (DataRow != null && d >= 0 && d < DataRow.Table.Columns.Count) return DataRow[d];
                 if (Cells.TryGetValue(col, out v)) return v;
                 return Index < Grid.Rows.Fixed && col < Grid.Cols.Count ? (object)Grid.Cols[col].Caption : null;
             }
             set
             {
-                if (DataRow != null && col >= Grid.Cols.Fixed && col - Grid.Cols.Fixed < DataRow.Table.Columns.Count) DataRow[col - Grid.Cols.Fixed] = value ?? DBNull.Value;
+                int d = Grid.Cols.DataIndex(col);
+                if (DataRow != null && d >= 0 && d < DataRow.Table.Columns.Count) DataRow[d] = value ?? DBNull.Value;
                 else Cells[col] = value;
                 Grid.Invalidate();
             }
@@ -571,6 +575,12 @@ namespace C1.Win.C1FlexGrid
         public int WidthDisplay { get { return Visible ? Width : 0; } }
         /// <summary>Left edge of the column in the unscrolled grid.</summary>
         public int Left { get { int x = 0; foreach (Column c in Grid.Cols) { if (c == this) break; x += c.WidthDisplay; } return x; } }
+        public bool AllowResizing { get; set; } = true;
+        public bool AllowDragging { get; set; } = true;
+        /// <summary>Position in the bound data table, fixed at the first move (-1: the column's own position).</summary>
+        internal int DataPosition = -1;
+        /// <summary>Moves the column, with its cells, to another position.</summary>
+        public void Move(int index) { Grid.Cols.MoveColumn(this, index); }
         public AllowFiltering AllowFiltering { get; set; } = AllowFiltering.Default;
         public IC1ColumnFilter Filter { get { return _filter; } set { _filter = value; Grid.Invalidate(); } }
         private IC1ColumnFilter _filter;
@@ -721,6 +731,26 @@ namespace C1.Win.C1FlexGrid
         public IEnumerator GetEnumerator() { return _rows.ToArray().GetEnumerator(); }
     }
 
+    /// <summary>A named cell style; its font falls back to the grid's font.</summary>
+    public class CellStyle
+    {
+        private readonly C1FlexGrid _grid;
+        private Font _font;
+        internal CellStyle(C1FlexGrid grid, string name) { _grid = grid; Name = name; }
+        public string Name { get; }
+        public Font Font { get { return _font ?? _grid.Font; } set { _font = value; _grid.Invalidate(); } }
+    }
+
+    /// <summary>The grid's styles: Normal for the cells, Fixed for the fixed rows and columns.</summary>
+    public class CellStyleCollection
+    {
+        private readonly List<CellStyle> _styles = new List<CellStyle>();
+        internal CellStyleCollection(C1FlexGrid grid) { _styles.Add(new CellStyle(grid, "Normal")); _styles.Add(new CellStyle(grid, "Fixed")); }
+        public int Count { get { return _styles.Count; } }
+        public CellStyle this[int index] { get { return _styles[index]; } }
+        public CellStyle this[string name] { get { return _styles.Find(c => c.Name == name); } }
+    }
+
     public class ColumnCollection : IEnumerable
     {
         private readonly C1FlexGrid _grid;
@@ -752,6 +782,35 @@ namespace C1.Win.C1FlexGrid
 
         internal void Clear(int keep) { if (_cols.Count > keep) _cols.RemoveRange(keep, _cols.Count - keep); while (_cols.Count < keep) Count = keep; }
         internal void AddColumn(Column col) { col.Index = _cols.Count; _cols.Add(col); }
+
+        /// <summary>The data-table position of a column, or -1 for a fixed or unbound one.</summary>
+        internal int DataIndex(int col)
+        {
+            if (col < Fixed || col >= _cols.Count) return col - Fixed;
+            return _cols[col].DataPosition >= 0 ? _cols[col].DataPosition : col - Fixed;
+        }
+
+        internal void MoveColumn(Column col, int index)
+        {
+            int from = col.Index;
+            foreach (Column c in _cols) if (c.DataPosition < 0 && c.Index >= Fixed) c.DataPosition = c.Index - Fixed;
+            _cols.RemoveAt(from);
+            _cols.Insert(index, col);
+            for (int i = 0; i < _cols.Count; i++) _cols[i].Index = i;
+            foreach (Row r in _grid.Rows)
+            {
+                var alt = new Dictionary<int, object>(r.Cells);
+                r.Cells.Clear();
+                foreach (var kv in alt)
+                {
+                    int k = kv.Key == from ? index : kv.Key;
+                    if (kv.Key != from && from < index && kv.Key > from && kv.Key <= index) k = kv.Key - 1;
+                    if (kv.Key != from && from > index && kv.Key >= index && kv.Key < from) k = kv.Key + 1;
+                    r.Cells[k] = kv.Value;
+                }
+            }
+            _grid.Invalidate();
+        }
 
         public IEnumerator GetEnumerator() { return _cols.ToArray().GetEnumerator(); }
     }

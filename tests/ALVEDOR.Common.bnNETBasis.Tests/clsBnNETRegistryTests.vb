@@ -20,16 +20,22 @@ Public Class clsBnNETRegistryTests
     End Sub
 
     <Fact>
-    Public Sub Fensterlage_und_Listenspalten_kommen_zurueck()
+    Public Sub Fensterlage_Listen_und_Gridspalten_kommen_zurueck()
         Using frm As Form = Fenster()
             frm.SetBounds(30, 40, 500, 300)
             CType(frm.Controls(0), ListView).Columns(1).Width = 77
+            CType(frm.Controls(1), C1.Win.C1FlexGrid.C1FlexGrid).Cols("B").Width = 66
+            CType(frm.Controls(1), C1.Win.C1FlexGrid.C1FlexGrid).Cols("B").Move(1)
             Assert.True(clsBnNETRegistry.FormToRegistry(frm, clsBnNETRegistry.KEY_BASISTEST))
         End Using
         Dim frmNeu As Form = Fenster()
         Assert.True(clsBnNETRegistry.FormFromRegistry(frmNeu, clsBnNETRegistry.KEY_BASISTEST))
         Assert.Equal(New Drawing.Rectangle(30, 40, 500, 300), frmNeu.Bounds)
         Assert.Equal(77, CType(frmNeu.Controls(0), ListView).Columns(1).Width)
+        With CType(frmNeu.Controls(1), C1.Win.C1FlexGrid.C1FlexGrid)
+            Assert.Equal({"B", "A"}, {.Cols(1).Name, .Cols(2).Name})
+            Assert.Equal(66, .Cols("B").Width)
+        End With
         frmNeu.Dispose()
     End Sub
 
@@ -39,6 +45,11 @@ Public Class clsBnNETRegistryTests
         lv.Columns.Add("A", 50)
         lv.Columns.Add("B", 60)
         frm.Controls.Add(lv)
+        Dim fg As New C1.Win.C1FlexGrid.C1FlexGrid With {.Name = "fgListe"}
+        fg.Cols.Count = 3
+        fg.Cols(1).Name = "A"
+        fg.Cols(2).Name = "B"
+        frm.Controls.Add(fg)
         Return frm
     End Function
 
