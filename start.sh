@@ -1,5 +1,6 @@
 #!/usr/bin/env bash
-# Startet die Suite: baut bei Bedarf, legt die SQLite-Dateien aus data/*.sql an und führt Start.exe aus.
+# Startet die Suite: baut bei Bedarf, legt die fehlenden SQLite-Dateien aus data/*.sql (in data/ und ALVEDOR_DATA) an
+# und führt Start.exe aus.
 # Aufruf: ./start.sh <Befehl> [Argumente]   (ohne Befehl: Liste der Befehle)
 set -e
 ROOT="$(cd "$(dirname "$0")" && pwd)"
@@ -13,8 +14,10 @@ fi
 mkdir -p "$ROOT/run/bnwinlocal/log"
 for sql in "$ROOT"/data/*.sql; do
   [ -e "$sql" ] || continue
-  db="${sql%.sql}.db"
-  [ -f "$db" ] || sqlite3 "$db" < "$sql"
+  for dir in "$ROOT/data" "${ALVEDOR_DATA%/}"; do
+    db="$dir/$(basename "${sql%.sql}").db"
+    [ -f "$db" ] || sqlite3 "$db" < "$sql"
+  done
 done
 # Die Lizenzprüfung zeigt ihre Dialoge (ohne Kopierschutz: Willkommen/Demoversion); ohne Bildschirm unter Xvfb,
 # und ohne Bediener wählt der Start dort "Demoversion" (ALVEDOR_DIALOGANTWORT= leer: selbst wählen).

@@ -9,12 +9,17 @@ Imports System.Reflection
 ''' </summary>
 Public Module Start
 
-    ''' <summary>Ordner mit bnContrl.ini und den Datenbanken (ALVEDOR_DATA, sonst data\ im Projektordner).</summary>
+    ''' <summary>
+    ''' Ordner mit bnContrl.ini und den Datenbanken (ALVEDOR_DATA, sonst data\ im Projektordner), stets absolut:
+    ''' Mono findet AppPath &amp; "\Datei" (etwa bnNETMCust.lic) nur unter einem absoluten Pfad.
+    ''' </summary>
     Public ReadOnly Property DatenPfad As String
         Get
             Dim sPfad As String = Environment.GetEnvironmentVariable("ALVEDOR_DATA")
             If String.IsNullOrEmpty(sPfad) Then
                 sPfad = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "data"))
+            Else
+                sPfad = Path.GetFullPath(sPfad)
             End If
             If Not sPfad.EndsWith(Path.DirectorySeparatorChar) Then sPfad &= Path.DirectorySeparatorChar
             Return sPfad

@@ -149,8 +149,9 @@ Class frmAktivierung
         bnStatusProgress = enuStatusProgress.Aus
         Cursor = Cursors.Default
 
-        ' An error of the download (of any exception type) left in e.Result is rethrown here.
-        If TypeOf e.Result Is Exception Then Throw CType(e.Result, Exception)
+        ' Only an object of exactly type Exception is rethrown here. A derived type left in
+        ' e.Result falls through to the SchlüsselVorhanden check.
+        If Not e.Result Is Nothing AndAlso e.Result.GetType Is GetType(Exception) Then Throw CType(e.Result, Exception)
 
         If SchlüsselVorhanden Then
             MessageBox.Show("Es wurden Aktivierungsschlüssel eingelesen." & vbNewLine & "Starten Sie das Programm erneut.", Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly)

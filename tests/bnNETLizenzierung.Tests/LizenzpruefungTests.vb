@@ -14,7 +14,7 @@ Public Class LizenzpruefungTests
             .UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True}
         info.EnvironmentVariables("ALVEDOR_DATA") = datenordner
         info.EnvironmentVariables("ALVEDOR_DIALOGANTWORT") = "btnDemo"
-        info.EnvironmentVariables("ProgramFiles") = datenordner
+        info.EnvironmentVariables("ProgramFiles") = Path.GetFullPath(datenordner)
         info.EnvironmentVariables("MONO_IOMAP") = "all"
         Using prozess As Process = Process.Start(info)
             Dim fehler = prozess.StandardError.ReadToEndAsync()
@@ -44,6 +44,22 @@ Public Class LizenzpruefungTests
         Assert.Equal(3, ergebnis.Rückgabe)
         Assert.Contains(meldung, ergebnis.Ausgabe)
         Assert.DoesNotContain("Seriennummer:", ergebnis.Ausgabe)
+    End Sub
+
+    <Fact>
+    Public Sub Eine_Lizenzdatei_im_relativ_genannten_Datenordner_weist_ab()
+        Dim ordner As String = Datenordner("")
+        File.WriteAllText(ordner & "bnNETMCust.lic", "Lizenz")
+        ' Derselbe Ordner als Verweis im Arbeitsordner, den der Start erbt, und so relativ genannt (ohne ./ davor).
+        Dim verweis As String = Path.GetFileName(ordner.TrimEnd("/"c))
+        Process.Start("ln", "-sfn """ & ordner & """ " & verweis).WaitForExit()
+        Try
+            Dim ergebnis = Starten(verweis & "/", "schutzart")
+            Assert.Equal(3, ergebnis.Rückgabe)
+            Assert.Contains("(MirageLizenzException): Lizenz prüfen", ergebnis.Ausgabe)
+        Finally
+            File.Delete(verweis)
+        End Try
     End Sub
 
 End Class
