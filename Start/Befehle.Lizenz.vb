@@ -33,6 +33,10 @@ Partial Public Class Befehle
 
     <Description("Modul <Name|Nummer>: Lizenz eines Moduls (EnumModulliste) und ob es gültig ist")>
     Public Shared Function Modul(args() As String) As Integer
+        If args.Length = 0 Then
+            Console.Error.WriteLine("Aufruf: modul <Name|Nummer>")
+            Return 2
+        End If
         Dim id As EnumModulliste = CType([Enum].Parse(GetType(EnumModulliste), args(0), True), EnumModulliste)
         Dim info As IModul = Lizenzpruefung.Lizenz.ModulInfo(id)
         Console.WriteLine(String.Format("{0} ({1}): {2} Lizenzen, Ablauf {3}, gültig: {4}", args(0), CLng(id), info.GesamtzahlLizenzen,
@@ -52,15 +56,18 @@ Partial Public Class Befehle
 
     <Description("Lizenzanmelden [Benutzer]: den Benutzer an der Lizenz anmelden (Platz belegen)")>
     Public Shared Function Lizenzanmelden(args() As String) As Integer
-        Lizenzpruefung.Lizenz.LogOnLizenz(If(args.Length > 0, args(0), clsBnNETInit.BenutzerID))
-        Console.WriteLine("angemeldet: " & clsBnNETInit.BenutzerID & "+++" & My.Computer.Name)
+        Dim benutzer As String = If(args.Length > 0, args(0), clsBnNETInit.BenutzerID)
+        Lizenzpruefung.Lizenz.LogOnLizenz(benutzer)
+        ' Im Demomodus meldet die Lizenzierung niemanden an.
+        Console.WriteLine(If(Lizenzpruefung.Lizenz.Demomodus, "nicht angemeldet (Demomodus): ", "angemeldet: ") & benutzer)
         Return 0
     End Function
 
     <Description("Lizenzabmelden [Benutzer]: den Benutzer von der Lizenz abmelden")>
     Public Shared Function Lizenzabmelden(args() As String) As Integer
-        Lizenzpruefung.Lizenz.LogOffLizenz(If(args.Length > 0, args(0), clsBnNETInit.BenutzerID))
-        Console.WriteLine("abgemeldet: " & clsBnNETInit.BenutzerID)
+        Dim benutzer As String = If(args.Length > 0, args(0), clsBnNETInit.BenutzerID)
+        Lizenzpruefung.Lizenz.LogOffLizenz(benutzer)
+        Console.WriteLine(If(Lizenzpruefung.Lizenz.Demomodus, "nicht abgemeldet (Demomodus): ", "abgemeldet: ") & benutzer)
         Return 0
     End Function
 
@@ -137,6 +144,10 @@ Partial Public Class Befehle
 
     <Description("Emsaktivierung <Produktschlüssel>: Safenet-Lizenz beim Aktivierungsdienst (EMS, Adresse aus den Einstellungen) anfordern")>
     Public Shared Function Emsaktivierung(args() As String) As Integer
+        If args.Length = 0 Then
+            Console.Error.WriteLine("Aufruf: emsaktivierung <Produktschlüssel>")
+            Return 2
+        End If
         Using connector As New bnNETHasp.HaspConnect
             Console.WriteLine(connector.AktiviereLizenz(args(0)))
         End Using
