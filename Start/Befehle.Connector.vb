@@ -152,12 +152,12 @@ Partial Public Class Befehle
         Return 0
     End Function
 
-    <Description("Auftragsjournal: Journal öffnen, Unternehmenszahlen der Projekte (bnNETAuftragsJournal)")>
+    <Description("Auftragsjournal [VonNr] [BisNr]: Journal öffnen, Unternehmenszahlen der Projekte VonNr bis BisNr (bnNETAuftragsJournal)")>
     Public Shared Function Auftragsjournal(args() As String) As Integer
         Dim o = Neu(Of Connector.Journale.Auftragsjournal.bnNETAuftragsjournal.clsAuftragsjournal)()
         o.show(False)
-        Dim oAuswahl As New Connector.Journale.Auftragsjournal.bnNETAuftragsjournal.clsAuftragsjournal.clsSelektionskriterien(Connector.Journale.Auftragsjournal.bnNETAuftragsjournal.clsAuftragsjournal.clsSelektionskriterien.eVorgangsart.Projekt)
-        Zeige("Unternehmenszahlen(Projekt)", o.Unternehmenszahlen(oAuswahl))
+        Dim oAuswahl As New Connector.Journale.Auftragsjournal.bnNETAuftragsjournal.clsAuftragsjournal.clsSelektionskriterien(Connector.Journale.Auftragsjournal.bnNETAuftragsjournal.clsAuftragsjournal.clsSelektionskriterien.eVorgangsart.Projekt) With {.VorgangsNrVon = Arg(args, 0, "P-1"), .VorgangsNrBis = Arg(args, 1, "P-3")}
+        Zeige("Unternehmenszahlen(Projekt, VonNr, BisNr)", o.Unternehmenszahlen(oAuswahl).Select(Function(a) a.Vorgangsnummer & " " & a.Auftragsart.ToString).ToArray)
         o.Close()
         o.Dispose()
         Return 0
@@ -180,10 +180,13 @@ Partial Public Class Befehle
         Return 0
     End Function
 
-    <Description("Montagejournal [VorgangsNr]: Montageaufträge zählen und zeigen, Druckdialog (bnNetMontJourn)")>
+    <Description("Montagejournal [VorgangsNr]: Montageauftrag erzeugen, zählen und zeigen, Druckdialog (bnNetMontJourn)")>
     Public Shared Function Montagejournal(args() As String) As Integer
         Dim o = Neu(Of Connector.Journale.bnNetMontJourn.clsbnMontJourn)()
         Dim eArt = CType(1, Connector.Journale.bnNetMontJourn.VorgangsartMontJourn)
+        Dim nID As Integer, sNummer As String = ""
+        Zeige("erzeugeMontageauftrag", o.erzeugeMontageauftrag(nID, eArt, Arg(args, 0, "P-1"), "", sNummer, 0, Connector.Journale.bnNetMontJourn.clsbnMontJourn.MontageVorgangsart.Montageauftrag, "Montage", 8, ""))
+        Zeige("  MontageAuftragsJournalID, Montageauftragsnummer", New Object() {nID, sNummer})
         Zeige("CountVorgang", o.CountVorgang(eArt, Arg(args, 0, "P-1"), "", ""))
         Zeige("showMontageauftraege", o.showMontageauftraege(False, eArt, Arg(args, 0, "P-1"), "", "", "", ""))
         Dim o2 = Neu(Of Connector.Journale.bnNetMontJourn.clsbnMontJournDruckdialog)()
@@ -225,7 +228,8 @@ Partial Public Class Befehle
         Zeige("bucheStunden", oBuchung.bucheStunden("B-1", CInt(Arg(args, 0, "7")), "Monteur", 1, "", "P-1", Date.Today, 7.5F, "", 0, 1, "", "", 1))
         Dim oRAZ = Neu(Of Connector.Materialwirtschaft.Stundenerfassung.bnNetStdErfassung.clsSollRAZermitteln)()
         Dim siStunden As Single, sFehler As String = ""
-        Zeige("ermittleRAZ", oRAZ.ermittleRAZ(Date.Today, Date.Today.AddDays(7), CInt(Arg(args, 0, "7")), siStunden, sFehler))
+        Zeige("ermittleRAZ(heute, heute + 7)", oRAZ.ermittleRAZ(Date.Today, Date.Today.AddDays(7), CInt(Arg(args, 0, "7")), siStunden, sFehler))
+        Zeige("  rueckgabeStunden, rueckgabeFehlerMeldung", New Object() {siStunden, sFehler})
         Dim oVerw = Neu(Of Connector.Materialwirtschaft.Stundenerfassung.bnNetStdErfassung.clsStdVerwaltung)()
         oVerw.showStdVerw(False)
         Dim oTab = Neu(Of Connector.Materialwirtschaft.Stundenerfassung.bnNetStdErfassungTab.clsStdTabErfassung)()
@@ -233,13 +237,16 @@ Partial Public Class Befehle
         Return 0
     End Function
 
-    <Description("Monteursteuerung [Benutzer]: Kalender öffnen, neuer Termin (bnNetGantt)")>
+    <Description("Monteursteuerung [Benutzer]: Kalender öffnen, neuer Termin, Serie im Infocenter (bnNetGantt)")>
     Public Shared Function Monteursteuerung(args() As String) As Integer
         Dim o = Neu(Of Connector.Monteursteuerung.bnNetGantt.clsGantt)()
         Dim eArt = CType(0, Connector.Monteursteuerung.bnNetGantt.clsGantt.enuBenMonstrg)
         Zeige("ShowKalender(False, Benutzer)", o.ShowKalender(False, Arg(args, 0, "ADMIN"), eArt))
         Dim oTermin As New ALVEDOR.Monteursteuerung.bnNetGanttSrv.clsTermin With {.Betreff = "Wartung", .TerminVon = Date.Today}
         Zeige("NeuerTermin", o.NeuerTermin(oTermin, eArt))
+        Dim aSerie() As Connector.Monteursteuerung.bnNetGantt.clsArraySort = {}
+        Zeige("SerieInfocenter(Benutzer, heute, heute + 7, Serie, Kategorien)", o.SerieInfocenter(Arg(args, 0, "ADMIN"), Date.Today, Date.Today.AddDays(7), aSerie, "Montage"))
+        Zeige("  Serie", aSerie.Select(Function(t) t.Kurzbezeichnung & " " & t.TerminVon.ToShortDateString & "-" & t.TerminBis.ToShortDateString & " " & t.Art).ToArray)
         Return 0
     End Function
 

@@ -49,6 +49,19 @@ Public Class ConnectorTests
     End Sub
 
     <Fact>
+    Public Sub Unternehmenszahlen_kommen_als_Auftraege_des_Connectors_zurueck()
+        Dim o = Neu(Of clsAuftragsjournal)()
+        Dim oAuswahl As New clsAuftragsjournal.clsSelektionskriterien(clsAuftragsjournal.clsSelektionskriterien.eVorgangsart.Projekt) With {.VorgangsNrVon = "P-1", .VorgangsNrBis = "P-2", .AbteilungsNr = 3}
+        Dim aAuftraege() As Aufträge.clsAuftrag = o.Unternehmenszahlen(oAuswahl)
+        Assert.Equal({"P-1", "P-2"}, aAuftraege.Select(Function(a) a.Vorgangsnummer).ToArray)
+        Assert.All(aAuftraege, Sub(a)
+                                   Assert.Equal(enumVorgangsArt.Projekt, a.Auftragsart)
+                                   Assert.Equal(3, a.Abteilungsnummer)
+                               End Sub)
+        o.Dispose()
+    End Sub
+
+    <Fact>
     Public Sub Artikelauswahl_nimmt_die_Positionsart_des_Connectors()
         Dim o = Neu(Of Artikel.bnNetArtikelAuswahl.clsArtAusw)()
         Assert.True(o.show(False, "DATANORM"))
@@ -126,6 +139,29 @@ Public Class ConnectorTests
         Assert.True(oPos.ShowPostionserfassung(False, Positionserfassung.bnNETPosition.clsBnNETPosition.enuProgrammTeil.Projekt, "P-1"))
         Dim oGeraete = Neu(Of Materialwirtschaft.Geraeteverwaltung.bnNetGuMVV2.clsBnNETGeraete)()
         Assert.True(oGeraete.ShowGeraeteVerwaltung(False, Materialwirtschaft.Geraeteverwaltung.bnNetGuMVV2.clsBnNETGeraete.enuGeraeteVorgang.Projektverwaltung, "P-1"))
+    End Sub
+
+    <Fact>
+    Public Sub Infocenter_gibt_die_Serie_der_Komponente_zurueck()
+        Dim o = Neu(Of Monteursteuerung.bnNetGantt.clsGantt)()
+        Dim aSerie() As Monteursteuerung.bnNetGantt.clsArraySort = {}
+        Assert.True(o.SerieInfocenter("MM", New Date(2026, 3, 2), New Date(2026, 3, 6), aSerie, "Montage"))
+        Dim oTermin As Monteursteuerung.bnNetGantt.clsArraySort = Assert.Single(aSerie)
+        Assert.Equal("MM", oTermin.Kurzbezeichnung)
+        Assert.Equal(New Date(2026, 3, 6), oTermin.TerminBis)
+        Assert.Equal("Montage", oTermin.Art)
+    End Sub
+
+    <Fact>
+    Public Sub Bestandslager_Komplettumstellung_meldet_jedes_Lager()
+        Dim oLager = Neu(Of Lager.bnNetBstLager.clsBstLgVerwaltung)()
+        Dim sNr As String = oLager.getNextBstlgNr()
+        Dim oKonvert = Neu(Of Lager.bnNetBstLager.clsBstlgKomplettKonvert)()
+        Dim aGemeldet As New List(Of String)
+        AddHandler oKonvert.Uebernahme, Sub(sProjNr, sZaehlung) aGemeldet.Add(sProjNr)
+        Dim sAnzahl As String = oKonvert.bstlAltToNeuKonvert()
+        Assert.Contains(sNr, aGemeldet)
+        Assert.Equal(sAnzahl, CStr(aGemeldet.Count))
     End Sub
 
     <Fact>

@@ -98,9 +98,19 @@ Namespace Global.ALVEDOR.Journale.Auftragsjournal.bnNETAuftragsjournal
         End Sub
 
         Public Function Unternehmenszahlen(ByVal objSelekt As Global.ALVEDOR.Journale.Auftragsjournal.bnNETAuftragsjournal.clsAuftragsjournal.clsSelektionskriterien) As Global.ALVEDOR.Journale.Auftragsjournal.bnNETAuftragsjournal.Aufträge.clsAuftrag()
-            ' Ohne Auftragsdaten gibt es keine Aufträge, die der Auswahl entsprechen.
+            ' Ohne Auftragsdaten: je Vorgangsnummer von VorgangsNrVon bis VorgangsNrBis (gleicher Vorspann, die
+            ' Zahl am Ende zählt hoch, z. B. P-1 bis P-3) ein Auftrag mit Vorgangsart, Abteilung, Kategorie und
+            ' Sachbearbeiter der Auswahl; ohne Bereich keiner.
             Komponente.Aufruf(Me, "Unternehmenszahlen", "Vorgangsart", objSelekt.Vorgangsart, "AbteilungsNr", objSelekt.AbteilungsNr, "StautsWartung", objSelekt.StautsWartung)
-            Return New Aufträge.clsAuftrag() {}
+            Dim aAuftraege As New System.Collections.Generic.List(Of Aufträge.clsAuftrag)
+            Dim mVon = System.Text.RegularExpressions.Regex.Match(If(objSelekt.VorgangsNrVon, ""), "^(.*?)(\d+)$")
+            Dim mBis = System.Text.RegularExpressions.Regex.Match(If(objSelekt.VorgangsNrBis, ""), "^(.*?)(\d+)$")
+            If mVon.Success AndAlso mBis.Success AndAlso mVon.Groups(1).Value = mBis.Groups(1).Value Then
+                For n As Integer = CInt(mVon.Groups(2).Value) To CInt(mBis.Groups(2).Value)
+                    aAuftraege.Add(New Aufträge.clsAuftrag With {.Vorgangsnummer = mVon.Groups(1).Value & n, .Auftragsart = CType([Enum].Parse(GetType(enumVorgangsArt), objSelekt.Vorgangsart.ToString), enumVorgangsArt), .Abteilungsnummer = objSelekt.AbteilungsNr, .Kategorie = objSelekt.Kategorie, .Sachbearbeiter = objSelekt.Sachbearbeiter})
+                Next
+            End If
+            Return aAuftraege.ToArray
         End Function
 
         Public Sub show(ByVal Modal As Boolean, ByVal VorgangsArt As Global.ALVEDOR.Journale.Auftragsjournal.bnNETAuftragsjournal.enumVorgangsArt, ByVal VorgangsNummer As String())

@@ -54,9 +54,12 @@ Namespace Global.ALVEDOR.Eingangsrechnungsbuch.bnNETERBuch
             Dim bOk As Boolean = Komponente.Fenster(Me, "AufrufAllgemein", False, AddressOf Me.Geschlossen)
         End Sub
 
+        ''' <summary>Die zuletzt aufgerufene Eingangsrechnung; die Übernahme gibt sie zurück.</summary>
+        Private m_sErNummer As String
+
         Public Function AufrufÜbernahme() As String
             Dim bOk As Boolean = Komponente.Fenster(Me, "AufrufÜbernahme", False, AddressOf Me.Geschlossen)
-            Return Nothing
+            Return m_sErNummer
         End Function
 
         Public Sub AufrufAdresse(ByVal adresskürzel As String)
@@ -65,11 +68,13 @@ Namespace Global.ALVEDOR.Eingangsrechnungsbuch.bnNETERBuch
 
         Public Sub AufrufEingangsrechnung(ByVal ernummer As String)
             Dim bOk As Boolean = Komponente.Fenster(Me, "AufrufEingangsrechnung", False, AddressOf Me.Geschlossen, "ernummer", ernummer)
+            m_sErNummer = ernummer
         End Sub
 
         Public Function AufrufEingangsrechnungMitÜbernahme(ByVal ernummer As String) As String
             Dim bOk As Boolean = Komponente.Fenster(Me, "AufrufEingangsrechnungMitÜbernahme", False, AddressOf Me.Geschlossen, "ernummer", ernummer)
-            Return Nothing
+            m_sErNummer = ernummer
+            Return m_sErNummer
         End Function
 
         Public Sub AufrufRegie(ByVal regienummer As String)

@@ -35,22 +35,27 @@ Namespace Global.ALVEDOR.Schnittstellen.GAEB
 
         Public Function EnthaeltLangTextBieterergaenzungen(ByVal sLangText As String) As Boolean
             Komponente.Aufruf(Me, "EnthaeltLangTextBieterergaenzungen", "sLangText", sLangText)
-            Return True
+            Return EnthaeltLuecke(sLangText)
         End Function
 
         Public Function EnthaeltLangTextXMLBieterergaenzungen(ByVal sLangTextXML As String) As Boolean
             Komponente.Aufruf(Me, "EnthaeltLangTextXMLBieterergaenzungen", "sLangTextXML", sLangTextXML)
-            Return True
+            Return System.Text.RegularExpressions.Regex.IsMatch(If(sLangTextXML, ""), "<TextComplement\b[^>]*\bKind=""Bidder""")
         End Function
 
         Public Function EnthaeltPositionBieterergaenzungen(ByRef oPosition As Global.ALVEDOR.Positionserfassung.bnNETPosSrv.Position) As Boolean
             Komponente.Aufruf(Me, "EnthaeltPositionBieterergaenzungen", "oPosition", oPosition)
-            Return True
+            Return EnthaeltLuecke(oPosition.Langtext)
         End Function
 
         Public Function EnthaeltTextPositionBieterergaenzungen(ByRef oPosition As Global.ALVEDOR.Positionserfassung.bnNETPosSrv.TextPosition) As Boolean
             Komponente.Aufruf(Me, "EnthaeltTextPositionBieterergaenzungen", "oPosition", oPosition)
-            Return True
+            Return EnthaeltLuecke(oPosition.Langtext)
+        End Function
+
+        ''' <summary>Eine Bieterergänzung im Langtext ist die Lücke, die der Bieter ausfüllt: eine Punktreihe (mindestens drei Punkte).</summary>
+        Private Shared Function EnthaeltLuecke(ByVal sLangText As String) As Boolean
+            Return If(sLangText, "").Contains("...")
         End Function
 
         Public Function GetLTextBieterergaenzungen(ByVal sLLangText As String, ByRef sBietertextList As System.Collections.Generic.List(Of String), ByRef sMarkLblList As System.Collections.Generic.List(Of String), ByVal bOENORM As Boolean) As Boolean

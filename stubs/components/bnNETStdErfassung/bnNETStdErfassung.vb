@@ -38,12 +38,28 @@ Namespace Global.ALVEDOR.Materialwirtschaft.Stundenerfassung.bnNetStdErfassung
 
         Public Function ermittleRAZ(ByVal vonZeit As Date, ByVal bisZeit As Date, ByVal iMonteur As Integer, ByRef rueckgabeStunden As Single, ByRef rueckgabeFehlerMeldung As String) As String
             Komponente.Aufruf(Me, "ermittleRAZ", "vonZeit", vonZeit, "bisZeit", bisZeit, "iMonteur", iMonteur, "rueckgabeStunden", rueckgabeStunden, "rueckgabeFehlerMeldung", rueckgabeFehlerMeldung)
-            Return Nothing
+            Return SollRAZ(vonZeit, bisZeit, rueckgabeStunden, rueckgabeFehlerMeldung)
         End Function
 
         Public Function ermittleRAZ(ByVal vonZeit As Date, ByVal bisZeit As Date, ByVal iMonteur As Integer, ByRef rueckgabeStunden As Single, ByRef rueckgabeFehlerMeldung As String, ByRef sParm As String) As String
             Komponente.Aufruf(Me, "ermittleRAZ", "vonZeit", vonZeit, "bisZeit", bisZeit, "iMonteur", iMonteur, "rueckgabeStunden", rueckgabeStunden, "rueckgabeFehlerMeldung", rueckgabeFehlerMeldung, "sParm", sParm)
-            Return Nothing
+            sParm = ""
+            Return SollRAZ(vonZeit, bisZeit, rueckgabeStunden, rueckgabeFehlerMeldung)
+        End Function
+
+        ''' <summary>
+        ''' Soll-RAZ ohne Arbeitszeitmodell: 8 Stunden je Werktag (Montag bis Freitag) von vonZeit bis bisZeit, beide
+        ''' Tage eingeschlossen. Das Ergebnis ist "True" oder, mit Fehlermeldung, "False".
+        ''' </summary>
+        Private Shared Function SollRAZ(ByVal vonZeit As Date, ByVal bisZeit As Date, ByRef siStunden As Single, ByRef sFehler As String) As String
+            siStunden = 0
+            sFehler = If(bisZeit.Date < vonZeit.Date, "Das Ende des Zeitraums liegt vor seinem Anfang.", "")
+            Dim dTag As Date = vonZeit.Date
+            Do While dTag <= bisZeit.Date
+                If dTag.DayOfWeek <> DayOfWeek.Saturday AndAlso dTag.DayOfWeek <> DayOfWeek.Sunday Then siStunden += 8
+                dTag = dTag.AddDays(1)
+            Loop
+            Return (sFehler = "").ToString
         End Function
 
     End Class

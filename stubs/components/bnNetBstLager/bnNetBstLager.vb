@@ -5,6 +5,8 @@ Namespace Global.ALVEDOR.Lager.bnNetBstLager
 
     Public Class clsBstLgVerwaltung
 
+        ''' <summary>Die Bestandsläger dieses Laufs, in der Reihenfolge ihrer Anlage: vergebene Nummern und umgestellte Projekte.</summary>
+        Friend Shared ReadOnly Bestandslager As New System.Collections.Generic.List(Of String)
 
         Public Sub New()
         End Sub
@@ -36,8 +38,10 @@ Namespace Global.ALVEDOR.Lager.bnNetBstLager
         End Function
 
         Public Function getNextBstlgNr() As String
+            ' Vergibt die nächste Nummer: eins mehr als Bestandsläger angelegt sind.
             Komponente.Aufruf(Me, "getNextBstlgNr")
-            Return Nothing
+            Bestandslager.Add(CStr(Bestandslager.Count + 1))
+            Return Bestandslager(Bestandslager.Count - 1)
         End Function
 
         Public Sub showLagerVerwaltung(ByVal bModal As Boolean, ByVal sUebergabeProjNr As String, ByVal sUebergabeProjArt As String)
@@ -79,8 +83,10 @@ Namespace Global.ALVEDOR.Lager.bnNetBstLager
         End Function
 
         Public Function bstlAltToNeuKonvert(ByVal sProjNummer As String, ByVal sQuellProjDBmitPfad As String) As String
+            ' Das Projekt wird ein Bestandslager; zurück kommt seine Nummer.
             Komponente.Aufruf(Me, "bstlAltToNeuKonvert", "sProjNummer", sProjNummer, "sQuellProjDBmitPfad", sQuellProjDBmitPfad)
-            Return Nothing
+            clsBstLgVerwaltung.Bestandslager.Add(sProjNummer)
+            Return sProjNummer
         End Function
 
     End Class
@@ -121,8 +127,13 @@ Namespace Global.ALVEDOR.Lager.bnNetBstLager
         End Function
 
         Public Function bstlAltToNeuKonvert() As String
+            ' Stellt jedes Bestandslager um, meldet es mit Zählung (Uebernahme) und gibt ihre Zahl zurück.
             Komponente.Aufruf(Me, "bstlAltToNeuKonvert")
-            Return Nothing
+            Dim aLager() As String = clsBstLgVerwaltung.Bestandslager.ToArray
+            For i As Integer = 0 To aLager.Length - 1
+                RaiseEvent Uebernahme(aLager(i), (i + 1) & "/" & aLager.Length)
+            Next
+            Return CStr(aLager.Length)
         End Function
 
     End Class

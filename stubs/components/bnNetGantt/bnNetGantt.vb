@@ -90,12 +90,21 @@ Namespace Global.ALVEDOR.Monteursteuerung.bnNetGantt
 
         Public Function SerieInfocenter(ByVal Benutzerkuerzel As String, ByVal Firstdate As Date, ByVal LastDate As Date, ByRef arrSerie As Global.ALVEDOR.Monteursteuerung.bnNetGantt.clsArraySort(), ByVal skategorien As String) As Boolean
             Komponente.Aufruf(Me, "SerieInfocenter", "Benutzerkuerzel", Benutzerkuerzel, "Firstdate", Firstdate, "LastDate", LastDate, "arrSerie", arrSerie, "skategorien", skategorien)
+            arrSerie = Serie(arrSerie, New clsArraySort With {.Kurzbezeichnung = Benutzerkuerzel, .TerminVon = Firstdate, .TerminBis = LastDate, .Art = skategorien})
             Return True
         End Function
 
         Public Function SerieInfocenter(ByVal Benutzerkuerzel As String, ByVal Firstdate As Date, ByVal LastDate As Date, ByRef arrSerie As Global.ALVEDOR.Monteursteuerung.bnNetGantt.clsArraySort(), ByVal Wiedervorlagedatum As Date) As Boolean
             Komponente.Aufruf(Me, "SerieInfocenter", "Benutzerkuerzel", Benutzerkuerzel, "Firstdate", Firstdate, "LastDate", LastDate, "arrSerie", arrSerie, "Wiedervorlagedatum", Wiedervorlagedatum)
+            arrSerie = Serie(arrSerie, New clsArraySort With {.Kurzbezeichnung = Benutzerkuerzel, .TerminVon = Firstdate, .TerminBis = LastDate, .WV = True, .WVDatum = Wiedervorlagedatum})
             Return True
+        End Function
+
+        ''' <summary>Ohne Termindaten hat die Serie des Benutzers im Zeitraum einen Termin: die übergebenen Einträge und dahinter dieser.</summary>
+        Private Shared Function Serie(ByVal arrSerie() As clsArraySort, ByVal oTermin As clsArraySort) As clsArraySort()
+            Dim aSerie As New System.Collections.Generic.List(Of clsArraySort)(If(arrSerie, New clsArraySort() {}))
+            aSerie.Add(oTermin)
+            Return aSerie.ToArray
         End Function
 
         Public Function ShowDetailansicht(ByVal bModal As Boolean, ByVal ID As Integer) As Boolean

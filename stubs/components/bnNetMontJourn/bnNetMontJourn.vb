@@ -11,8 +11,14 @@ Namespace Global.ALVEDOR.Journale.bnNetMontJourn
         Public Sub New()
         End Sub
 
+        ''' <summary>Das Montagejournal dieses Laufs: je erzeugtem Montageauftrag Vorgangsart, Vorgangsnummer und Wartungsauftrag.</summary>
+        Private Shared ReadOnly m_aJournal As New System.Collections.Generic.List(Of String)
+
         Public Function erzeugeMontageauftrag(ByRef MontageAuftragsJournalID As Integer, ByVal VorgangsartMontJourn As Global.ALVEDOR.Journale.bnNetMontJourn.VorgangsartMontJourn, ByVal Vorgangsnummer As String, ByVal WartAuftragsNr As String, ByRef Montageauftragsnummer As String, ByVal TerminIDMontJourn As Integer, ByVal MontageVorgangsart As Global.ALVEDOR.Journale.bnNetMontJourn.clsbnMontJourn.MontageVorgangsart, ByVal sUebergabeBetreff As String, ByVal PlanStunden As Double, ByRef sparam As String) As Boolean
             Komponente.Aufruf(Me, "erzeugeMontageauftrag", "MontageAuftragsJournalID", MontageAuftragsJournalID, "VorgangsartMontJourn", VorgangsartMontJourn, "Vorgangsnummer", Vorgangsnummer, "WartAuftragsNr", WartAuftragsNr, "Montageauftragsnummer", Montageauftragsnummer, "TerminIDMontJourn", TerminIDMontJourn, "MontageVorgangsart", MontageVorgangsart, "sUebergabeBetreff", sUebergabeBetreff, "PlanStunden", PlanStunden, "sparam", sparam)
+            m_aJournal.Add(VorgangsartMontJourn & vbTab & Vorgangsnummer & vbTab & WartAuftragsNr)
+            MontageAuftragsJournalID = m_aJournal.Count
+            Montageauftragsnummer = Vorgangsnummer & "-" & MontageAuftragsJournalID
             Return True
         End Function
 
@@ -23,7 +29,8 @@ Namespace Global.ALVEDOR.Journale.bnNetMontJourn
 
         Public Function CountVorgang(ByVal Vorgangsart As Global.ALVEDOR.Journale.bnNetMontJourn.VorgangsartMontJourn, ByVal Vorgangsnummer As String, ByVal WartAuftragsNr As String, ByRef sParam As String) As Integer
             Komponente.Aufruf(Me, "CountVorgang", "Vorgangsart", Vorgangsart, "Vorgangsnummer", Vorgangsnummer, "WartAuftragsNr", WartAuftragsNr, "sParam", sParam)
-            Return Nothing
+            sParam = ""
+            Return m_aJournal.FindAll(Function(s) s = Vorgangsart & vbTab & Vorgangsnummer & vbTab & WartAuftragsNr).Count
         End Function
 
         Public Function showMontageauftraege(ByVal bModal As Boolean, ByVal Vorgangsart As Global.ALVEDOR.Journale.bnNetMontJourn.VorgangsartMontJourn, ByVal Vorgangsnummer As String, ByVal WartAuftragsNr As String, ByVal Adresskuerzel As String, ByVal Montageauftragsnummer As String, ByRef sParam As String) As Boolean

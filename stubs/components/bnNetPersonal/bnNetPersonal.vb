@@ -61,8 +61,10 @@ Namespace Global.ALVEDOR.Verwaltung.Personal
         End Function
 
         Public Function getUrlaubstage(ByVal PersNr As String) As Double
+            ' Ohne Personaldaten hat jeder Mitarbeiter (eine Personalnummer) den gesetzlichen Mindesturlaub: 24 Werktage
+            ' der Sechstagewoche, 20 Tage der Fünftagewoche (BUrlG § 3); keine Personalnummer, kein Urlaub.
             Komponente.Aufruf(Me, "getUrlaubstage", "PersNr", PersNr)
-            Return Nothing
+            Return If(Integer.TryParse(PersNr, 0) AndAlso CInt(PersNr) > 0, 20, 0)
         End Function
 
         Public Sub getUrlaubstageVerfuegbar(ByVal PersNr As String, ByVal iJahreszahl As Integer, ByRef dblRestUrlaubVorjahr As Double, ByRef dblUrlaubsAnspruch As Double, ByRef dblUrlaubGenommen As Double)

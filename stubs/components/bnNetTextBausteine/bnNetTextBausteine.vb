@@ -190,8 +190,10 @@ Namespace Global.ALVEDOR.Common.bnNetTextBausteine
         End Function
 
         Public Function GetTexte(ByVal Textkey As String, ByVal brtf As Boolean, ByRef sParam As String) As String
+            ' Ohne Textbaustein-Datenbank ist der Text eines Bausteins sein Schlüssel; als RTF in einem RTF-Rahmen.
             Komponente.Aufruf(Me, "GetTexte", "Textkey", Textkey, "brtf", brtf, "sParam", sParam)
-            Return Nothing
+            sParam = ""
+            Return If(brtf, "{\rtf1 " & Textkey & "}", Textkey)
         End Function
 
         Public Function Init(ByVal oInit As Global.ALVEDOR.Common.bnNETBasis.clsBnNETInit) As Boolean

@@ -360,6 +360,9 @@ Namespace Monteursteuerung.bnNetGantt
                 Args(3) = oArrKopie
                 Args(4) = skategorien
                 Dim objRet As Object = MethIfc.Invoke(oGantt, Args)
+                ' Invoke writes the module's array back into Args(3); each element comes back wrapped.
+                ReDim arrSerie(Args(3).Length - 1)
+                For i = 0 To arrSerie.Length - 1 : arrSerie(i) = New clsArraySort(Args(3)(i), enumDummy.dummy) : Next
                 Return DirectCast(objRet, Boolean)
             Catch ex As Exception
                 clsBnNETErrorLog.ErrorLog(ex, "Fehler im Gantt Connector")
@@ -402,6 +405,9 @@ Namespace Monteursteuerung.bnNetGantt
                 Args(3) = oArrKopie
                 Args(4) = Wiedervorlagedatum
                 Dim objRet As Object = MethIfc.Invoke(oGantt, Args)
+                ' Invoke writes the module's array back into Args(3); each element comes back wrapped.
+                ReDim arrSerie(Args(3).Length - 1)
+                For i = 0 To arrSerie.Length - 1 : arrSerie(i) = New clsArraySort(Args(3)(i), enumDummy.dummy) : Next
                 Return DirectCast(objRet, Boolean)
             Catch ex As Exception
                 clsBnNETErrorLog.ErrorLog(ex, "Fehler im Gantt Connector")
