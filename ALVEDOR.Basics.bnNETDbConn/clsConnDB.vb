@@ -46,6 +46,11 @@ Public Class clsConnDB
             If Not File.Exists(sDatei) Then Throw New FileNotFoundException("Die Datenbank wurde nicht gefunden: " & sDatei, sDatei)
             Dim oVerbindung As New SqliteConnection("Data Source=" & sDatei & ";Version=3;FailIfMissing=True;Default Timeout=30" & If(bReadOnly, ";Read Only=True", ""))
             oVerbindung.Open()
+            ' SQLite prüft die Beziehungen (REFERENCES) des Schemas nur, wenn sie je Verbindung eingeschaltet sind.
+            Using oBefehl As SqliteCommand = oVerbindung.CreateCommand()
+                oBefehl.CommandText = "PRAGMA foreign_keys = ON"
+                oBefehl.ExecuteNonQuery()
+            End Using
             m_oConnection = oVerbindung
             m_nOpenType = enumOpenType.dbOpenTypeAccess
             nStatus = 0

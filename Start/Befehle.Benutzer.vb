@@ -71,7 +71,7 @@ Partial Public Class Befehle
     End Function
 
     Private Shared Sub BenutzerSpeichern(oUser As clsUser, felder As IEnumerable(Of String))
-        Dim sPasswort As String = Nothing, sFirmen As String = Nothing, sGruppen As String = Nothing, bAbgleich As Boolean
+        Dim sPasswort As String = Nothing, sFirmen As String = Nothing, sGruppen As String = Nothing, bAbgleich As Boolean, bRechte As Boolean
         ' Wie die Maske: die Zugriffe erst lesen, sonst speichert speichern() sie leer.
         If oUser.ID <> -1 Then oUser.BeschränkterZurgriffAdressen.ToString()
         For Each sFeld As String In felder
@@ -86,18 +86,21 @@ Partial Public Class Befehle
                     Dim oRecht As clsRecht = Recht(CInt(sWert.Split(":"c)(0)))
                     Dim eStufe As enumRechte = CType([Enum].Parse(GetType(enumRechte), sWert.Split(":"c)(1), True), enumRechte)
                     If oRecht.ID > 99000 Then oUser.OnlineRechtSetzten(oRecht, eStufe) Else oUser.RechtSetzten(oRecht, eStufe)
+                    bRechte = True
                 Case "gruppen" : sGruppen = sWert
                 Case "firmen" : sFirmen = sWert
-                Case "adressen" : oUser.BeschränkterZurgriffAdressen = sWert
-                Case "projekte" : oUser.BeschränkterZurgriffProjekte = sWert
-                Case "aufmass" : oUser.BeschränkterZurgriffAufmass = sWert
-                Case "online" : oUser.BeschränkterZugriffOnline = sWert
+                Case "adressen" : oUser.BeschränkterZurgriffAdressen = sWert : bRechte = True
+                Case "projekte" : oUser.BeschränkterZurgriffProjekte = sWert : bRechte = True
+                Case "aufmass" : oUser.BeschränkterZurgriffAufmass = sWert : bRechte = True
+                Case "online" : oUser.BeschränkterZugriffOnline = sWert : bRechte = True
                 Case "abgleich" : oUser.SyncAdressen = CType([Enum].Parse(GetType(clsUser.enumAdressenSync), sWert, True), clsUser.enumAdressenSync) : bAbgleich = True
                 Case "abgleichsql" : oUser.SyncAdressenSQL = sWert : oUser.SyncAdressenExpertenModus = sWert <> "" : bAbgleich = True
                 Case Else : Throw New ArgumentException("unbekanntes Feld: " & sFeld)
             End Select
         Next
-        oUser.speichern()
+        ' Rechte (mit ihnen die Zugriffe) nur, wenn Recht= oder ein Zugriff angegeben ist: clsUser.Rechte hält auch
+        ' die Gruppenrechte, die sonst als eigene gespeichert würden.
+        oUser.speichern(bRechte)
         If bAbgleich Then oUser.AdressSyncEinstellungenSpreichern()
         If sPasswort IsNot Nothing Then
             oUser.Passwort = SrvGrd.clsSrvUser.ConvertPasswort(sPasswort)
@@ -149,6 +152,7 @@ Partial Public Class Befehle
     Public Shared Function Gruppe(args() As String) As Integer
         Dim oGruppe As clsGruppe = SrvGrd.clsSrvGruppen.Gruppen.FirstOrDefault(Function(g) g.Name = args(0))
         If args.Length > 1 AndAlso args(1).ToLower = "loeschen" Then
+            If oGruppe Is Nothing Then Throw New ArgumentException("unbekannte Gruppe: " & args(0))
             oGruppe.löschen()
             Console.WriteLine("gelöscht: " & oGruppe.ToString)
             Return 0

@@ -49,7 +49,8 @@ Public Module Start
         Try
             Return CInt(befehl.Invoke(Nothing, New Object() {args.Skip(1).ToArray()}))
         Catch ex As TargetInvocationException
-            Console.Error.WriteLine("Fehler: " & ex.InnerException.Message)
+            ' Die Ursache dazu, wo ein Teil den Fehler in seinen eigenen verpackt (z. B. 002: die Anweisung und darin die verletzte Regel).
+            Console.Error.WriteLine("Fehler: " & ex.InnerException.Message & If(ex.InnerException.InnerException Is Nothing, "", " (" & ex.InnerException.InnerException.Message & ")"))
             Return 1
         Finally
             Lizenzpruefung.Beenden()
