@@ -80,6 +80,24 @@ Public Class clsConnRSTests
     End Sub
 
     <Fact>
+    Public Sub Verletzte_Regel_meldet_DB_E_INTEGRITYVIOLATION()
+        Using oOrdner As New Testordner, oDB As New clsConnDB, oRS As New clsConnRS
+            oDB.OpenDatabase(oOrdner.Datenbank("t.db"))
+            oDB.ExecuteSQL("CREATE TABLE Firma (ID INTEGER PRIMARY KEY, Kuerzel TEXT UNIQUE)")
+            oDB.ExecuteSQL("CREATE TABLE Zugang (FirmaID INT REFERENCES Firma (ID))")
+            oDB.ExecuteSQL("INSERT INTO Firma VALUES (1, 'F1'); INSERT INTO Zugang VALUES (1)")
+            oRS.Database = oDB
+
+            ' Eine Firma, auf die ein Zugang verweist (Delete), und ein doppelter eindeutiger Wert (SQL).
+            oRS.SQL("SELECT * FROM Firma", "Firma")
+            Assert.Equal(-2147217873, Assert.Throws(Of System.Runtime.InteropServices.COMException)(Sub() oRS.Delete()).ErrorCode)
+            Assert.Equal(-2147217873, Assert.Throws(Of System.Runtime.InteropServices.COMException)(Sub() oRS.SQL("INSERT INTO Firma (Kuerzel) VALUES ('F1')", "x")).ErrorCode)
+            oRS.SQL("SELECT * FROM Firma", "Firma")
+            Assert.Equal(1, oRS.RecordCount)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Access_und_TSQL_Formen_laufen_unter_SQLite()
         Using oOrdner As New Testordner, oDB As New clsConnDB, oRS As New clsConnRS
             oDB.OpenDatabase(oOrdner.Datenbank("t.db"))

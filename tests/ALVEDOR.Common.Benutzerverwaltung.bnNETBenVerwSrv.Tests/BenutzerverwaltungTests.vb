@@ -164,6 +164,31 @@ Public Class BenutzerverwaltungTests
     End Sub
 
     <Fact>
+    Public Sub Firma_mit_Benutzern_wird_nicht_geloescht()
+        Dim oFirma As New clsFirma("FB", "Firma mit Benutzern")
+        SrvGrd.clsSrvFirmen.FirmaSpeichern(oFirma)
+        Datenverzeichnis.NeuerBenutzer("FB1").firmenSpeichern(New List(Of clsFirma) From {oFirma})
+
+        clsBnNETErrorLog.SilentMode = True
+        Try
+            Assert.False(SrvGrd.clsSrvFirmen.FirmaLöschen(oFirma))
+            Assert.Contains("Der Firma 'FB' sind noch Benutzer zugewiesen", clsBnNETErrorLog.SilentErrorMessage(""))
+        Finally
+            clsBnNETErrorLog.SilentMode = False
+        End Try
+        Assert.True(SrvGrd.clsSrvFirmen.Firmen.ContainsKey("FB"))
+        Assert.Equal("FB", New clsSrvUser().Benutzer("FB1").Firmen.Values.Single.Kürzel)
+    End Sub
+
+    <Fact>
+    Public Sub Doppeltes_Anmeldekuerzel_wird_abgewiesen()
+        Datenverzeichnis.NeuerBenutzer("DK")
+        Dim ex As BenVerwExceptions.clsUserSaveException = Assert.Throws(Of BenVerwExceptions.clsUserSaveException)(Sub() Datenverzeichnis.NeuerBenutzer("dk"))
+        Assert.Equal(-2147217873, DirectCast(ex.InnerException, System.Runtime.InteropServices.COMException).ErrorCode)
+        Assert.Equal(1, Datenverzeichnis.Zeilen("SELECT * FROM logBenutzer WHERE Anmeldekuerzel = 'DK'"))
+    End Sub
+
+    <Fact>
     Public Sub Rechtekatalog_aus_den_Rechtevorgaben()
         Dim oSrv As clsSrvRechte = SrvGrd.clsSrvRechte
         Assert.Equal({"Adressen", "Programm", "Projekte"}, oSrv.RechteKategorien.Select(Function(k) k.Name))
