@@ -306,4 +306,92 @@ Partial Public Class Befehle
         Return 0
     End Function
 
+    ''' <summary>Der Anzeigefilter eines Projekts, wie das Hauptprogramm ihn dem Archiv mitgibt.</summary>
+    Private Shared Function ProjektFilter(ByVal sProjektNr As String) As ALVEDOR.Archiv.bnNETArchivSrv.clsInitAnzeigefilter
+        Return New ALVEDOR.Archiv.bnNETArchivSrv.clsInitAnzeigefilter(ALVEDOR.Archiv.bnNETArchivSrv.clsEnums.enuBezugsArt._01_Projekt, sProjektNr)
+    End Function
+
+    <Description("ArchivNeuaufnahme <ProjNr> <Datei>...: Neuaufnahme-Fenster des Archivs mit den Dateien; OK archiviert sie zum Projekt (bnNETArchiv)")>
+    Public Shared Function ArchivNeuaufnahme(args() As String) As Integer
+        Using oSrv = ArchivServer(), o As New Connector.Archiv.bnNETArchiv.clsbnNETArchiv(oSrv)
+            ZeigeEreignisse(o)
+            Dim oVorgabe As New ALVEDOR.Archiv.bnNETArchivSrv.clsInitNeuanlageDefault With {.Betreff = "Projekt " & args(0), .HBezugsArt1 = ALVEDOR.Archiv.bnNETArchivSrv.clsEnums.enuBezugsArt._01_Projekt, .HBezugsNr1 = args(0)}
+            Dim oErgebnis = o.ShowArchivNeuaufnahme(True, ProjektFilter(args(0)), oVorgabe, 0, args.Skip(1).Select(AddressOf IO.Path.GetFullPath).ToArray)
+            Zeige("ShowArchivNeuaufnahme(True, Projekt, Vorgaben, 0, Dateien)", If(oErgebnis Is Nothing, Nothing, oErgebnis.state & " " & oErgebnis.sMessage))
+            Return If(oErgebnis IsNot Nothing AndAlso oErgebnis.state, 0, 1)
+        End Using
+    End Function
+
+    <Description("ArchivFenster <ProjNr>: Archivfenster mit den Dokumenten des Projekts, dann im Übernahmemodus (OK übernimmt die Datei) (bnNETArchiv)")>
+    Public Shared Function ArchivFenster(args() As String) As Integer
+        Using oSrv = ArchivServer(), o As New Connector.Archiv.bnNETArchiv.clsbnNETArchiv(oSrv)
+            ZeigeEreignisse(o)
+            o.ShowArchiv(False, ALVEDOR.Archiv.bnNETArchivSrv.clsEnums.enuFenstermodus.Standardanzeige, ProjektFilter(args(0)), New ALVEDOR.Archiv.bnNETArchivSrv.clsInitNeuanlageDefault)
+            o.CloseArchivForm()
+            o.ShowArchiv(True, ALVEDOR.Archiv.bnNETArchivSrv.clsEnums.enuFenstermodus.Uebernahmemodus, ProjektFilter(args(0)), New ALVEDOR.Archiv.bnNETArchivSrv.clsInitNeuanlageDefault)
+        End Using
+        Return 0
+    End Function
+
+    <Description("ArchivSteuerelemente <ProjNr> <Datei> [Betreff]: Archiveingabe und -anzeige auf einem Fenster; die Eingabe wird archiviert, die Anzeige neu gelesen (bnNETArchiv)")>
+    Public Shared Function ArchivSteuerelemente(args() As String) As Integer
+        Dim aDateien() As String = {IO.Path.GetFullPath(args(1))}
+        Using oSrv = ArchivServer(), frm As New Form With {.Text = "Archiv " & args(0), .Size = New Drawing.Size(640, 400)}
+            Dim oEingabe As New Connector.Archiv.bnNETArchiv.ucArchiveExt(oSrv)
+            oEingabe.Parent = frm
+            oEingabe.Dock = DockStyle.Left
+            Dim oAnzeige As New Connector.Archiv.bnNETArchiv.ucAnzeigeExt
+            ZeigeEreignisse(oAnzeige)
+            Zeige("ucAnzeigeExt.Init(clsBnNETInit)", oAnzeige.Init(New clsBnNETInit))
+            oAnzeige.Parent = frm
+            oAnzeige.Dock = DockStyle.Fill
+            frm.Show()
+            Dim oFilter = ProjektFilter(args(0))
+            Zeige("ucArchiveExt.Init(Projekt, Vorgaben, 0, Dateien)", oEingabe.Init(oFilter, New ALVEDOR.Archiv.bnNETArchivSrv.clsInitNeuanlageDefault, 0, aDateien))
+            Zeige("validateVorgaben() ohne Betreff", oEingabe.validateVorgaben())
+            oEingabe.setBetreff(Arg(args, 2, "Aufmaß"))
+            oEingabe.setBemerkung("über die Archiveingabe")
+            Zeige("addBezugExtern(Adresse 10001)", oEingabe.addBezugExtern(New ALVEDOR.Archiv.bnNETArchivSrv.clsArchivRelation(ALVEDOR.Archiv.bnNETArchivSrv.clsEnums.enuBezugsArt._04_Adresse, "10001", "Bauherr")))
+            Zeige("validateVorgaben()", oEingabe.validateVorgaben())
+            Dim oInfos = oEingabe.getNeuanlageInfos()
+            Console.WriteLine("getNeuanlageInfos(): Betreff=" & oInfos.Betreff & ", Bemerkung=" & oInfos.Bemerkung & ", Bezug 1=" & oInfos.HBezugsArt1.ToString & " " & oInfos.HBezugsNr1 & ", weitere Bezüge=" & String.Join("; ", oInfos.WeitereBezuege.ItemList.Select(Function(r) r.BezugsArt.ToString & " " & r.BezugsNr)))
+            oAnzeige.SetFilter(oFilter, Nothing)
+            oAnzeige.AktualisiereAnzeige()
+            Zeige("AnzahlEintraege", oAnzeige.AnzahlEintraege)
+            ' Wie das Hauptprogramm: die Eingaben werden mit dem Archivserver archiviert, die Anzeige neu gelesen.
+            ErgebnisAusgeben(oSrv.archiveFilesExt(oInfos, aDateien, False, True, True, ""))
+            oAnzeige.AktualisiereAnzeige()
+            Zeige("AnzahlEintraege", oAnzeige.AnzahlEintraege)
+            oEingabe.DisposeMyObjects()
+            oAnzeige.Dispose()
+        End Using
+        Return 0
+    End Function
+
+    <Description("OCRDienst [hh:mm-hh:mm] [hh:mm]: Arbeitszeit (Wochentage) und nächtliche Indexoptimierung des OCR-Dienstes setzen und lesen, Statusangaben (bnNETArchiv)")>
+    Public Shared Function OCRDienst(args() As String) As Integer
+        Dim a() As Integer = Arg(args, 0, "07:00-18:30").Split("-"c, ":"c).Select(Function(s) CInt(s)).ToArray
+        Dim u() As Integer = Arg(args, 1, "02:30").Split(":"c).Select(Function(s) CInt(s)).ToArray
+        Using o As New Connector.Archiv.bnNETArchiv.clsOCRDienstSteuerung
+            o.dt_WoVonStd = a(0) : o.dt_WoVonMin = a(1) : o.dt_WoBisStd = a(2) : o.dt_WoBisMin = a(3)
+            o.IndexOptimierungAktiv = True : o.IndexOptimierungArt = 1 : o.IndexOptimierungWoechentlichTag = 0
+            o.IndexOptimierungUhrzeitStd = u(0) : o.IndexOptimierungUhrzeitMin = u(1)
+            Console.WriteLine(String.Format("OCR-Dienst: wochentags {0:00}:{1:00}-{2:00}:{3:00}, Samstag {4:00}:{5:00}-{6:00}:{7:00}, Indexoptimierung {8} (Art {9}) um {10:00}:{11:00}",
+                o.dt_WoVonStd, o.dt_WoVonMin, o.dt_WoBisStd, o.dt_WoBisMin, o.dt_SaVonStd, o.dt_SaVonMin, o.dt_SaBisStd, o.dt_SaBisMin, o.IndexOptimierungAktiv, o.IndexOptimierungArt, o.IndexOptimierungUhrzeitStd, o.IndexOptimierungUhrzeitMin))
+        End Using
+        Dim dJetzt As Date = Now
+        Using oStatus As New Connector.Archiv.bnNETArchiv.clsOCRDienstStatus, oInstalliert As New Connector.Archiv.bnNETArchiv.clsOCRDienstInstalliert, oOptimiert As New Connector.Archiv.bnNETArchiv.clsOCRDienstOptimierungDurchgefuehrt
+            oStatus.dtDienstLaeuft = dJetzt.TimeOfDay >= New TimeSpan(a(0), a(1), 0) AndAlso dJetzt.TimeOfDay < New TimeSpan(a(2), a(3), 0)
+            oStatus.dtDienstLetzterStart = dJetzt.Date.AddHours(a(0)).AddMinutes(a(1))
+            oInstalliert.dtErstkonfiguration = dJetzt
+            oInstalliert.dtLetztekonfiguration = dJetzt
+            oOptimiert.dtDienstLetzteOptimierung = dJetzt.Date.AddHours(u(0)).AddMinutes(u(1))
+            Zeige("Status: läuft", oStatus.dtDienstLaeuft)
+            Zeige("Status: letzter Start", oStatus.dtDienstLetzterStart)
+            Zeige("Installiert: Erstkonfiguration", oInstalliert.dtErstkonfiguration)
+            Zeige("Optimierung: zuletzt", oOptimiert.dtDienstLetzteOptimierung)
+        End Using
+        Return 0
+    End Function
+
 End Class

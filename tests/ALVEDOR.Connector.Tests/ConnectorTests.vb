@@ -168,6 +168,26 @@ Public Class ConnectorTests
     End Sub
 
     <Fact>
+    Public Sub Archiveingabe_gibt_die_Vorgaben_mit_Betreff_und_Bezuegen_zurueck()
+        Dim aDateien() As String = {Path.GetTempFileName}
+        Dim o As New Archiv.bnNETArchiv.ucArchiveExt(New ALVEDOR.Archiv.bnNETArchivSrv.clsbnNETArchivSrv)
+        Dim oFilter As New ALVEDOR.Archiv.bnNETArchivSrv.clsInitAnzeigefilter(ALVEDOR.Archiv.bnNETArchivSrv.clsEnums.enuBezugsArt._01_Projekt, "P-7")
+        Assert.True(o.Init(oFilter, New ALVEDOR.Archiv.bnNETArchivSrv.clsInitNeuanlageDefault, 0, aDateien))
+        Assert.False(o.validateVorgaben())
+        o.setBetreff("Aufmaß")
+        Dim oBezug As New ALVEDOR.Archiv.bnNETArchivSrv.clsArchivRelation(ALVEDOR.Archiv.bnNETArchivSrv.clsEnums.enuBezugsArt._04_Adresse, "10001", "Bauherr")
+        Assert.True(o.addBezugExtern(oBezug))
+        Assert.False(o.addBezugExtern(oBezug))
+        Assert.True(o.validateVorgaben())
+        Dim oInfos As ALVEDOR.Archiv.bnNETArchivSrv.clsNeuanlageInfos = o.getNeuanlageInfos()
+        Assert.Equal("Aufmaß", oInfos.Betreff)
+        Assert.Equal("P-7", oInfos.HBezugsNr1)
+        Assert.Equal("10001", oInfos.WeitereBezuege.ItemList.Single.BezugsNr)
+        o.DisposeMyObjects()
+        File.Delete(aDateien(0))
+    End Sub
+
+    <Fact>
     Public Sub Jeder_Aufruf_wird_im_ConnectorLog_gezaehlt()
         Using o As New Servers.clsRechner
             o.Berechne("1")

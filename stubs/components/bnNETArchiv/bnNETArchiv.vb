@@ -13,12 +13,14 @@ Namespace Global.ALVEDOR.Archiv.bnNETArchiv
 
         Friend Function Felder(ByVal o As Object) As String
             If o Is Nothing Then Return "Nothing"
+            ' Only the fields that differ from a new record of the same kind.
+            Dim oLeer As Object = Activator.CreateInstance(o.GetType)
             Dim aTeile As New List(Of String)
             For Each f As Reflection.FieldInfo In o.GetType.GetFields
                 Dim w As Object = f.GetValue(o)
                 If TypeOf w Is clsArchivRelations Then
-                    aTeile.Add(f.Name & "=[" & String.Join("; ", CType(w, clsArchivRelations).ItemList.Select(AddressOf Felder)) & "]")
-                ElseIf w IsNot Nothing AndAlso w.ToString <> "" AndAlso Not (TypeOf w Is Date AndAlso CDate(w) = Date.MinValue) Then
+                    If CType(w, clsArchivRelations).Count > 0 Then aTeile.Add(f.Name & "=[" & String.Join("; ", CType(w, clsArchivRelations).ItemList.Select(AddressOf Felder)) & "]")
+                ElseIf w IsNot Nothing AndAlso Not w.Equals(f.GetValue(oLeer)) Then
                     aTeile.Add(f.Name & "=" & w.ToString)
                 End If
             Next
@@ -26,7 +28,7 @@ Namespace Global.ALVEDOR.Archiv.bnNETArchiv
         End Function
 
         Friend Function Liste(ByVal aItems As IEnumerable(Of clsArchivItem)) As String()
-            Return aItems.Select(Function(i) i.ID & " " & i.Betreff & " (" & i.DokumentTyp & ")").ToArray
+            Return aItems.Select(Function(i) i.ID & " " & i.Betreff & If(i.DokumentTyp = "", "", " (" & i.DokumentTyp & ")")).ToArray
         End Function
 
         ''' <summary>A server for the session (clsBnNETInit), as the component creates one when it is given none.</summary>
