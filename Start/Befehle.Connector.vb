@@ -326,6 +326,8 @@ Partial Public Class Befehle
     Public Shared Function ArchivFenster(args() As String) As Integer
         Using oSrv = ArchivServer(), o As New Connector.Archiv.bnNETArchiv.clsbnNETArchiv(oSrv)
             ZeigeEreignisse(o)
+            ' Wie das Hauptprogramm: die übernommene Datei wird gelesen, solange der Archivserver sie ausgepackt hält.
+            AddHandler o.ArchivFileUebernahme, Sub(sPfad, iRevisionId) Console.WriteLine("Übernommen: " & IO.File.ReadAllLines(sPfad).FirstOrDefault)
             o.ShowArchiv(False, ALVEDOR.Archiv.bnNETArchivSrv.clsEnums.enuFenstermodus.Standardanzeige, ProjektFilter(args(0)), New ALVEDOR.Archiv.bnNETArchivSrv.clsInitNeuanlageDefault)
             o.CloseArchivForm()
             o.ShowArchiv(True, ALVEDOR.Archiv.bnNETArchivSrv.clsEnums.enuFenstermodus.Uebernahmemodus, ProjektFilter(args(0)), New ALVEDOR.Archiv.bnNETArchivSrv.clsInitNeuanlageDefault)
