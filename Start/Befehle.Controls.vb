@@ -11,7 +11,7 @@ Imports ALVEDOR.Common.Controls.bnNETControls.bnNETFilter
 ' Befehle für 004 (ALVEDOR.Common.Controls.bnNETControls).
 Partial Public Class Befehle
 
-    <Description("Steuerelemente [Feld=Wert ...]: Adressen-Grid mit Filterleiste (Feld=Wert: feste Filter), Suche, Spalten, Fortschritt, Einheiten")>
+    <Description("Steuerelemente [Feld=Wert ...]: Adressen-Grid mit Filterleiste (Feld=Wert: feste Filter), Suche, Spalten, Fortschritt, Einheiten; Lagerartikel mit der verknüpften Abfrage ""Rohstoff vorhanden""")>
     Public Shared Function Steuerelemente(args() As String) As Integer
         ' Die Suite läuft deutsch: die Filter lesen Datumstexte wie "31.12.2024".
         Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
@@ -27,6 +27,7 @@ Partial Public Class Befehle
 
     <Description("FilterAlt <Feld> <Wert1> [<Wert2>]: alte Grunddaten umwandeln, als Filter des Fensters speichern")>
     Public Shared Function FilterAlt(args() As String) As Integer
+        If args.Length < 2 Then Console.WriteLine("Aufruf: filteralt <Feld> <Wert1> [<Wert2>], z. B. filteralt Angelegt 3 2024") : Return 2
         Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
         Using f As New frmSteuerelemente
             f.Show()
@@ -60,6 +61,12 @@ Public Class clsAdresseZeile
     Public Property Umsatz As Double
     <Filter(Tabelle:="adradressen", Feld:="Bemerkung", Typ:="text", Anzeigename:="Bemerkung")>
     Public Property Bemerkung As String
+End Class
+
+''' <summary>Zeilenklasse der Lagerartikel: Gewicht trägt die verknüpfte Abfrage "Rohstoff vorhanden" (Lagerbasis).</summary>
+Public Class clsLagerartikelZeile
+    <Filter(Tabelle:="hptl_lagerartikelqualifikation", Feld:="Gewicht", Typ:="int", Anzeigename:="Rohstoff", Filterdialog:=FilterDialogType.StrukturierteDaten_, LookupID:=clsJoined.IDs.HauptlagerRohstoffVorhanden)>
+    Public Property Gewicht As Double
 End Class
 
 ''' <summary>
@@ -128,6 +135,10 @@ Public Class frmSteuerelemente
     Private WithEvents ucEinheit As New bnNETUnitInput
     Private lblEinheit As New Label
     Private iGesamt As Integer = 0
+    ''' <summary>Lagerartikel (Lagerbasis) mit eigener Filterleiste: die verknüpfte Abfrage "Rohstoff vorhanden".</summary>
+    Friend WithEvents oLagerFilterManager As bnNETFilterManager
+    Private grdLager As New C1.Win.C1FlexGrid.C1FlexGrid
+    Private oLagerFilterleiste As New bnNETFilterleiste
     ''' <summary>Feste Filter (Feld, Wert), gesetzt vor dem Öffnen.</summary>
     Friend oFesteFilter As New Dictionary(Of String, String)
 
@@ -140,7 +151,7 @@ Public Class frmSteuerelemente
 
     Public Sub New()
         Text = "bnNETControls – Adressen"
-        Size = New Size(1000, 640)
+        Size = New Size(1000, 840)
         StartPosition = FormStartPosition.Manual
         Location = New Point(0, 0)
         Dim pnlOben As New Panel With {.Dock = DockStyle.Top, .Height = 34}
@@ -160,13 +171,21 @@ Public Class frmSteuerelemente
         grdAdressen.AllowEditing = False
         grdAdressen.SelectionMode = C1.Win.C1FlexGrid.SelectionModeEnum.Row
         oFilterleiste.Dock = DockStyle.Top
-        Controls.AddRange(New Control() {grdAdressen, oFilterleiste, pnlOben, pnlUnten})
+        Dim pnlLager As New Panel With {.Dock = DockStyle.Bottom, .Height = 200}
+        grdLager.Dock = DockStyle.Fill : grdLager.AllowEditing = False
+        oLagerFilterleiste.Dock = DockStyle.Top
+        pnlLager.Controls.AddRange(New Control() {grdLager, oLagerFilterleiste, New Label With {.Text = "Lagerartikel (Lagerbasis)", .Dock = DockStyle.Top}})
+        Controls.AddRange(New Control() {grdAdressen, oFilterleiste, pnlOben, pnlUnten, pnlLager})
 
         Laden("", "")
         oSpalten = New bnNETC1Manager.clsC1ColManager(grdAdressen)
         oFilterManager = New bnNETFilterManager(grdAdressen, GetType(clsAdresseZeile), oFilterleiste, oHauptfilter, oSpalten)
         grdAdressen.AllowFiltering = True
         oFilterManager.AfterDataSourceReloaded()
+        LagerLaden("", "")
+        oLagerFilterManager = New bnNETFilterManager(grdLager, GetType(clsLagerartikelZeile), oLagerFilterleiste, Nothing, New bnNETC1Manager.clsC1ColManager(grdLager))
+        grdLager.AllowFiltering = True
+        oLagerFilterManager.AfterDataSourceReloaded()
         Console.WriteLine("Einheiten Init: " & ucEinheit.Init(clsBnNETInit.AppPath, clsBnNETInit.LoginInfo, clsBnNETInit.EigeneGrundDaten))
     End Sub
 
@@ -192,6 +211,26 @@ Public Class frmSteuerelemente
         pgbAnzahl.Value = Math.Min(iAnzahl * 100, pgbAnzahl.Maximum)
         pgbAnzahl.Text = iAnzahl & " von " & iGesamt & " Adressen"
         Console.WriteLine("Geladen: " & iAnzahl & " Adressen  WHERE " & sWhere & "  ORDER BY " & sOrder)
+    End Sub
+
+    ''' <summary>Lädt die Lagerartikel mit ihrem Rohstoffgewicht (der Join der verknüpften Abfrage) und der Bedingung des Filtermanagers.</summary>
+    Private Sub LagerLaden(ByVal sWhere As String, ByVal sOrder As String)
+        Dim oConnect As New DBConnect
+        oConnect.Init(clsBnNETInit.AppPath, clsBnNETInit.LoginInfo, clsBnNETInit.EigeneGrundDaten)
+        Using db As New clsConnDB, rs As New clsConnRS
+            db.OpenDatabase(oConnect.GetDBPfad(DBArten.Lagerbasis), 0, False, "", "")
+            rs.Database = db
+            rs.SQL("SELECT A.LagerNr, A.Bezeichnung, Gewicht FROM hptl_LagerArtikelQualifikation A LEFT JOIN hptl_LagerGewichtRohstoffe ON A.LagerNr = hptl_LagerGewichtRohstoffe.LagerNr" &
+                   If(sWhere = "", "", " WHERE " & sWhere) & " ORDER BY " & If(sOrder <> "", sOrder, "A.LagerNr"), "Lagerartikel")
+            grdLager.DataSource = rs.Dataset.Tables(0)
+            db.CloseDatabase()
+        End Using
+        Console.WriteLine("Geladen: " & (grdLager.Rows.Count - grdLager.Rows.Fixed) & " Lagerartikel  WHERE " & sWhere)
+    End Sub
+
+    Private Sub oLagerFilterManager_bnFilterChanged(sSQLWhere As String, sOrder As String) Handles oLagerFilterManager.bnFilterChanged
+        LagerLaden(sSQLWhere, sOrder)
+        oLagerFilterManager.AfterDataSourceReloaded()
     End Sub
 
     Private Sub oFilterManager_bnFilterChanged(sSQLWhere As String, sOrder As String) Handles oFilterManager.bnFilterChanged
