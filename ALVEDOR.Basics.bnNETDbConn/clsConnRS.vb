@@ -101,15 +101,26 @@ Public Class clsConnRS
     End Property
 
     Public Sub MoveFirst()
+        OffeneAenderungSpeichern()
         m_nPosition = 0
     End Sub
 
     Public Sub MoveNext(Optional ByVal nAnzahl As Integer = 1)
+        OffeneAenderungSpeichern()
         m_nPosition = Math.Min(m_nPosition + nAnzahl, RecordCount)
     End Sub
 
     Public Sub MoveLast()
+        OffeneAenderungSpeichern()
         m_nPosition = Math.Max(RecordCount - 1, 0)
+    End Sub
+
+    ''' <summary>
+    ''' Wie im ADO-Recordset: eine mit AddNew/Edit begonnene oder über Field geänderte Zeile wird
+    ''' gespeichert, bevor sich der Datensatzzeiger bewegt.
+    ''' </summary>
+    Private Sub OffeneAenderungSpeichern()
+        If m_nBearbeitung <> enumBearbeitung.Keine OrElse (Not EOF AndAlso AktuelleZeile().RowState = DataRowState.Modified) Then Update()
     End Sub
 
     ''' <summary>Die Zeilen der letzten Abfrage; Tables(0) ist das Ergebnis.</summary>

@@ -12,6 +12,8 @@ Namespace index.impl
         Private _Index As Global.com.shi.alvedor.lucene.core.Index
         Private _Directory As Global.Lucene.Net.Store.FSDirectory
         Private _Writer As IndexWriter
+        ''' <summary>Vorsilbe des Feldes, unter dem delete ein gesperrtes Dokument ablegt.</summary>
+        Private Const GESPERRT As String = "gesperrt_"
 
         ''' <summary>Öffnet den Index (legt ihn an, wenn es ihn noch nicht gibt).</summary>
         Public Function init(ByVal oIndex As Global.com.shi.alvedor.lucene.core.Index) As Boolean
@@ -62,29 +64,56 @@ Namespace index.impl
 
         ''' <summary>
         ''' Ersetzt die genannten Felder des Dokuments mit dem Schlüssel; die übrigen gespeicherten Felder
-        ''' bleiben. Gibt es kein solches Dokument, wird es aus den Werten neu angelegt.
+        ''' bleiben. Ein mit delete gesperrtes Dokument wird so mit all seinen Feldern wieder suchbar.
+        ''' Gibt es kein solches Dokument, wird es aus den Werten neu angelegt.
         ''' </summary>
         Public Sub update(ByVal infos As List(Of Global.com.shi.alvedor.lucene.index.core.IndexFieldInfo), ByVal values As List(Of Global.com.shi.alvedor.lucene.index.core.IndexValue), ByVal sKeyField As String, ByVal sKeyValue As String)
-            Dim felder As New Dictionary(Of String, String)
-            Using reader As DirectoryReader = DirectoryReader.Open(Writer, True)
-                Dim hits = New IndexSearcher(reader).Search(New TermQuery(New Term(sKeyField, sKeyValue)), 1)
-                If hits.TotalHits > 0 Then
-                    For Each f As IIndexableField In reader.Document(hits.ScoreDocs(0).Doc).Fields
-                        felder(f.Name) = f.GetStringValue()
-                    Next
-                End If
-            End Using
+            Dim gefunden As List(Of Dictionary(Of String, String)) = GespeicherteFelder(New Term(sKeyField, sKeyValue))
+            If gefunden.Count = 0 Then gefunden = GespeicherteFelder(New Term(GESPERRT & sKeyField, sKeyValue))
+            Dim felder As Dictionary(Of String, String) = If(gefunden.Count > 0, gefunden(0), New Dictionary(Of String, String))
             For Each v In values
                 felder(v.Name) = v.Value
             Next
             felder(sKeyField) = sKeyValue
+            Writer.DeleteDocuments(New Term(GESPERRT & sKeyField, sKeyValue))
             Writer.UpdateDocument(New Term(sKeyField, sKeyValue), CreateDocument(infos, felder))
         End Sub
 
+        ''' <summary>
+        ''' Nimmt die Dokumente mit dem Wert aus der Suche. Ihre gespeicherten Felder bleiben, nur abgelegt
+        ''' und unter GESPERRT &amp; sField zu finden, damit update sie wieder freigibt.
+        ''' </summary>
         Public Sub delete(ByVal sField As String, ByVal sValue As String, ByVal bCommit As Boolean)
+            Dim gefunden As List(Of Dictionary(Of String, String)) = GespeicherteFelder(New Term(sField, sValue))
             Writer.DeleteDocuments(New Term(sField, sValue))
+            For Each felder In gefunden
+                Dim doc As New Document
+                doc.Add(New StringField(GESPERRT & sField, sValue, Field.Store.NO))
+                For Each kv In felder
+                    doc.Add(New StoredField(kv.Key, kv.Value))
+                Next
+                Writer.AddDocument(doc)
+            Next
             If bCommit Then commit()
         End Sub
+
+        ''' <summary>Die gespeicherten Felder aller Dokumente mit dem Begriff, auch der noch nicht übernommenen.</summary>
+        Private Function GespeicherteFelder(ByVal oTerm As Term) As List(Of Dictionary(Of String, String))
+            Dim liste As New List(Of Dictionary(Of String, String))
+            Using reader As DirectoryReader = DirectoryReader.Open(Writer, True)
+                Dim oSucher As New IndexSearcher(reader)
+                Dim hits As TopDocs = oSucher.Search(New TermQuery(oTerm), 1)
+                If hits.TotalHits > 1 Then hits = oSucher.Search(New TermQuery(oTerm), hits.TotalHits)
+                For Each sd As ScoreDoc In hits.ScoreDocs
+                    Dim felder As New Dictionary(Of String, String)
+                    For Each f As IIndexableField In reader.Document(sd.Doc).Fields
+                        felder(f.Name) = f.GetStringValue()
+                    Next
+                    liste.Add(felder)
+                Next
+            End Using
+            Return liste
+        End Function
 
         Public Sub commit()
             If _Writer IsNot Nothing Then

@@ -41,6 +41,28 @@ Public Class VolltextTests
     End Sub
 
     <Fact>
+    Public Sub Gesperrte_und_wieder_entsperrte_Dokumente_werden_mit_Text_gefunden()
+        clsBnNETErrorLog.SilentMode = True
+        Using oSrv = oUmgebung.Server()
+            Dim lIDs As New List(Of Integer) From {
+                Archivieren(oSrv, "Sperrprobe Dachrinne", "d.htm", "<html><head></head><body>Kupferfallrohr</body></html>"),
+                Archivieren(oSrv, "Sperrprobe Fenster", "f.htm", "<html><head></head><body>Dreifachverglasung</body></html>")}
+            Dim oLucene As New clsLucene(oSrv.objSettings.VolltextIndexpfad, Nothing, oSrv)
+
+            ' Mehrere Dokumente auf einmal: jedes wird gesperrt und wieder freigegeben.
+            Assert.True(oSrv.deleteArchivItems(lIDs) AndAlso oSrv.luceneDeleteArchivItems(lIDs))
+            Assert.All(oSrv.getArchivItemsListByIDs(lIDs), Sub(o) Assert.True(o.Geloescht))
+            Assert.Empty(oLucene.searchQuick("sperrprobe", False).ArchivItemIDs)
+            Assert.True(oSrv.entsperreArchivItems(lIDs) AndAlso oSrv.luceneEntsperreArchivItems(lIDs))
+            Assert.All(oSrv.getArchivItemsListByIDs(lIDs), Sub(o) Assert.False(o.Geloescht))
+
+            ' Das Entsperren schreibt nur die Metadaten neu; Ordner, Archiv und Text kommen aus dem gesperrten Dokument.
+            Assert.Equal(lIDs.OrderBy(Function(i) i), oLucene.searchQuick("sperrprobe", False).ArchivItemIDs.OrderBy(Function(i) i))
+            Assert.Equal({lIDs(0)}, oLucene.searchQuick("kupferfallrohr", True).ArchivItemIDs.ToArray())
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Livesuche_schlaegt_Woerter_mit_Haeufigkeit_vor()
         clsBnNETErrorLog.SilentMode = True
         Using oSrv = oUmgebung.Server()

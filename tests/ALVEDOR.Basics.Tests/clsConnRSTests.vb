@@ -148,4 +148,26 @@ Public Class clsConnRSTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub Bewegen_speichert_die_geaenderte_Zeile_wie_ADO()
+        Using oOrdner As New Testordner, oDB As New clsConnDB, oRS As New clsConnRS
+            oDB.OpenDatabase(oOrdner.Datenbank("t.db"))
+            oDB.ExecuteSQL("CREATE TABLE T (ID INTEGER PRIMARY KEY, Gesperrt YESNO)")
+            oDB.ExecuteSQL("INSERT INTO T (Gesperrt) VALUES (False), (False), (False)")
+            oRS.Database = oDB
+            oRS.SQL("SELECT * FROM T WHERE ID IN (1, 3) ORDER BY ID", "T")
+            ' Wie 001 beim Sperren mehrerer Dokumente: ändern, weiter, ändern, einmal Update.
+            oRS.Edit()
+            oRS.Field("Gesperrt") = True
+            oRS.MoveNext()
+            oRS.Field("Gesperrt") = True
+            oRS.Update()
+            oRS.SQL("SELECT ID FROM T WHERE Gesperrt = True ORDER BY ID", "T")
+            Assert.Equal(2, oRS.RecordCount)
+            Assert.Equal(1, oRS.Field("ID"))
+            oRS.MoveLast()
+            Assert.Equal(3, oRS.Field("ID"))
+        End Using
+    End Sub
+
 End Class
