@@ -114,8 +114,23 @@ Public Class clsConnDB
     ''' <summary>Führt eine Anweisung ohne Ergebnismenge aus; liefert die Zahl der betroffenen Zeilen.</summary>
     Public Function ExecuteSQL(ByVal sSQL As String, Optional ByVal oParameter As Object = Nothing) As Integer
         Using oBefehl As SqliteCommand = Befehl(sSQL)
-            Return oBefehl.ExecuteNonQuery()
+            Return Ausfuehren(oBefehl)
         End Using
+    End Function
+
+    ''' <summary>Der OLE-DB-Fehler einer verletzten Regel der Datenbank (0x80040E2F), den die Teile abfragen.</summary>
+    Private Const DB_E_INTEGRITYVIOLATION As Integer = -2147217873
+
+    ''' <summary>
+    ''' Führt eine Anweisung ohne Ergebnismenge aus (für ExecuteSQL und clsConnRS). Verletzt sie eine Regel der
+    ''' Datenbank (Beziehung, eindeutiger Wert), kommt wie aus OLE DB eine COMException mit DB_E_INTEGRITYVIOLATION.
+    ''' </summary>
+    Friend Shared Function Ausfuehren(ByVal oBefehl As SqliteCommand) As Integer
+        Try
+            Return oBefehl.ExecuteNonQuery()
+        Catch ex As SqliteException When ex.ErrorCode = SQLiteErrorCode.Constraint
+            Throw New System.Runtime.InteropServices.COMException("Regel der Datenbank verletzt: " & ex.Message.Split(ChrW(10)).Last(), DB_E_INTEGRITYVIOLATION)
+        End Try
     End Function
 
     ''' <summary>Die offene Verbindung; wirft mit der Ursache, wenn das Öffnen fehlschlug.</summary>

@@ -82,7 +82,7 @@ Public Class clsConnRS
                 m_oTabelle.Constraints.Clear()
                 m_oTabelle.PrimaryKey = Nothing
             Else
-                Ausfuehren(oBefehl)
+                clsConnDB.Ausfuehren(oBefehl)
             End If
         End Using
     End Sub
@@ -303,23 +303,8 @@ Public Class clsConnRS
 
     Private Sub Ausfuehren(ByVal sSQL As String, ByVal oWerte As List(Of Object))
         Using oBefehl As SqliteCommand = Befehl(sSQL, oWerte)
-            Ausfuehren(oBefehl)
+            clsConnDB.Ausfuehren(oBefehl)
         End Using
-    End Sub
-
-    ''' <summary>Der OLE-DB-Fehler einer verletzten Regel der Datenbank (0x80040E2F), den die Teile abfragen.</summary>
-    Private Const DB_E_INTEGRITYVIOLATION As Integer = -2147217873
-
-    ''' <summary>
-    ''' Führt eine Anweisung ohne Ergebnismenge aus. Verletzt sie eine Regel der Datenbank (Beziehung,
-    ''' eindeutiger Wert), kommt wie aus OLE DB eine COMException mit DB_E_INTEGRITYVIOLATION.
-    ''' </summary>
-    Private Shared Sub Ausfuehren(ByVal oBefehl As SqliteCommand)
-        Try
-            oBefehl.ExecuteNonQuery()
-        Catch ex As SqliteException When ex.ErrorCode = SQLiteErrorCode.Constraint
-            Throw New System.Runtime.InteropServices.COMException("Regel der Datenbank verletzt: " & ex.Message.Split(ChrW(10)).Last(), DB_E_INTEGRITYVIOLATION)
-        End Try
     End Sub
 
     ''' <summary>Ein Befehl mit den Werten für @p0, @p1, ...; Datumswerte im Format der Datenbank.</summary>

@@ -88,10 +88,11 @@ Public Class clsConnRSTests
             oDB.ExecuteSQL("INSERT INTO Firma VALUES (1, 'F1'); INSERT INTO Zugang VALUES (1)")
             oRS.Database = oDB
 
-            ' Eine Firma, auf die ein Zugang verweist (Delete), und ein doppelter eindeutiger Wert (SQL).
+            ' Eine Firma, auf die ein Zugang verweist (Delete), und ein doppelter eindeutiger Wert (SQL, ExecuteSQL).
             oRS.SQL("SELECT * FROM Firma", "Firma")
             Assert.Equal(-2147217873, Assert.Throws(Of System.Runtime.InteropServices.COMException)(Sub() oRS.Delete()).ErrorCode)
             Assert.Equal(-2147217873, Assert.Throws(Of System.Runtime.InteropServices.COMException)(Sub() oRS.SQL("INSERT INTO Firma (Kuerzel) VALUES ('F1')", "x")).ErrorCode)
+            Assert.Equal(-2147217873, Assert.Throws(Of System.Runtime.InteropServices.COMException)(Sub() oDB.ExecuteSQL("INSERT INTO Firma (Kuerzel) VALUES ('F1')")).ErrorCode)
             oRS.SQL("SELECT * FROM Firma", "Firma")
             Assert.Equal(1, oRS.RecordCount)
         End Using
