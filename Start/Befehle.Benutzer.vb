@@ -157,27 +157,32 @@ Partial Public Class Befehle
             Console.WriteLine("gelöscht: " & oGruppe.ToString)
             Return 0
         End If
+        ' Erst alle Felder lesen und prüfen; ein falsches Feld legt nichts an und ändert nichts.
+        Dim lstSetzen As New List(Of Action)
+        For Each sFeld As String In args.Skip(1)
+            Dim sName As String = sFeld.Split("="c)(0).ToLower, sWert As String = sFeld.Substring(sFeld.IndexOf("="c) + 1)
+            Select Case sName
+                Case "beschreibung" : lstSetzen.Add(Sub() oGruppe.Beschreibung = sWert)
+                Case "recht"
+                    Dim oRecht As clsRecht = Recht(CInt(sWert.Split(":"c)(0)))
+                    Dim eStufe As enumRechte = CType([Enum].Parse(GetType(enumRechte), sWert.Split(":"c)(1), True), enumRechte)
+                    lstSetzen.Add(Sub() oGruppe.RechtSetzten(oRecht, eStufe))
+                Case "benutzer"
+                    Dim lstUser As List(Of clsUser) = Liste(sWert).Select(Function(k) SrvGrd.clsSrvUser.Benutzer(k)).ToList()
+                    lstSetzen.Add(Sub() lstUser.ForEach(AddressOf oGruppe.BenutzerHinzu))
+                Case "adressen" : lstSetzen.Add(Sub() oGruppe.BeschränkterZurgriffAdressen = sWert)
+                Case "projekte" : lstSetzen.Add(Sub() oGruppe.BeschränkterZurgriffProjekte = sWert)
+                Case "aufmass" : lstSetzen.Add(Sub() oGruppe.BeschränkterZurgriffAufmass = sWert)
+                Case Else : Throw New ArgumentException("unbekanntes Feld: " & sFeld)
+            End Select
+        Next
         If oGruppe Is Nothing Then
             oGruppe = New clsGruppe With {.Name = args(0), .Beschreibung = ""}
             oGruppe.Speichern()
         End If
         ' Wie die Maske: die Zugriffe erst lesen, sonst speichert Speichern() sie leer.
         oGruppe.BeschränkterZurgriffAdressen.ToString()
-        For Each sFeld As String In args.Skip(1)
-            Dim sName As String = sFeld.Split("="c)(0).ToLower, sWert As String = sFeld.Substring(sFeld.IndexOf("="c) + 1)
-            Select Case sName
-                Case "beschreibung" : oGruppe.Beschreibung = sWert
-                Case "recht" : oGruppe.RechtSetzten(Recht(CInt(sWert.Split(":"c)(0))), CType([Enum].Parse(GetType(enumRechte), sWert.Split(":"c)(1), True), enumRechte))
-                Case "benutzer"
-                    For Each sKürzel As String In Liste(sWert)
-                        oGruppe.BenutzerHinzu(SrvGrd.clsSrvUser.Benutzer(sKürzel))
-                    Next
-                Case "adressen" : oGruppe.BeschränkterZurgriffAdressen = sWert
-                Case "projekte" : oGruppe.BeschränkterZurgriffProjekte = sWert
-                Case "aufmass" : oGruppe.BeschränkterZurgriffAufmass = sWert
-                Case Else : Throw New ArgumentException("unbekanntes Feld: " & sFeld)
-            End Select
-        Next
+        lstSetzen.ForEach(Sub(a) a())
         oGruppe.Speichern()
         Console.WriteLine("gespeichert: " & oGruppe.ToString)
         Return 0
