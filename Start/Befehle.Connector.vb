@@ -157,7 +157,12 @@ Partial Public Class Befehle
         Dim o = Neu(Of Connector.Journale.Auftragsjournal.bnNETAuftragsjournal.clsAuftragsjournal)()
         o.show(False)
         Dim oAuswahl As New Connector.Journale.Auftragsjournal.bnNETAuftragsjournal.clsAuftragsjournal.clsSelektionskriterien(Connector.Journale.Auftragsjournal.bnNETAuftragsjournal.clsAuftragsjournal.clsSelektionskriterien.eVorgangsart.Projekt) With {.VorgangsNrVon = Arg(args, 0, "P-1"), .VorgangsNrBis = Arg(args, 1, "P-3")}
-        Zeige("Unternehmenszahlen(Projekt, VonNr, BisNr)", o.Unternehmenszahlen(oAuswahl).Select(Function(a) a.Vorgangsnummer & " " & a.Auftragsart.ToString).ToArray)
+        Dim aZahlen = o.Unternehmenszahlen(oAuswahl)
+        If aZahlen Is Nothing Then
+            Console.WriteLine("Unternehmenszahlen(Projekt, VonNr, BisNr): nichts zurückgekommen")
+        Else
+            Zeige("Unternehmenszahlen(Projekt, VonNr, BisNr)", aZahlen.Select(Function(a) a.Vorgangsnummer & " " & a.Auftragsart.ToString).ToArray)
+        End If
         o.Close()
         o.Dispose()
         Return 0
@@ -320,6 +325,7 @@ Partial Public Class Befehle
 
     <Description("ArchivNeuaufnahme <ProjNr> <Datei>...: Neuaufnahme-Fenster des Archivs mit den Dateien; OK archiviert sie zum Projekt (bnNETArchiv)")>
     Public Shared Function ArchivNeuaufnahme(args() As String) As Integer
+        If args.Length = 0 Then Console.WriteLine("Aufruf: archivneuaufnahme <ProjNr> <Datei>..., z. B. archivneuaufnahme P-7 /tmp/Aufmass.txt /tmp/Lieferschein.txt") : Return 2
         Using oSrv = ArchivServer(), o As New Connector.Archiv.bnNETArchiv.clsbnNETArchiv(oSrv)
             ZeigeEreignisse(o)
             Dim oVorgabe As New ALVEDOR.Archiv.bnNETArchivSrv.clsInitNeuanlageDefault With {.Betreff = "Projekt " & args(0), .HBezugsArt1 = ALVEDOR.Archiv.bnNETArchivSrv.clsEnums.enuBezugsArt._01_Projekt, .HBezugsNr1 = args(0)}
@@ -331,6 +337,7 @@ Partial Public Class Befehle
 
     <Description("ArchivFenster <ProjNr>: Archivfenster mit den Dokumenten des Projekts, dann im Übernahmemodus (OK übernimmt die Datei) (bnNETArchiv)")>
     Public Shared Function ArchivFenster(args() As String) As Integer
+        If args.Length = 0 Then Console.WriteLine("Aufruf: archivfenster <ProjNr>, z. B. archivfenster P-7") : Return 2
         Using oSrv = ArchivServer(), o As New Connector.Archiv.bnNETArchiv.clsbnNETArchiv(oSrv)
             ZeigeEreignisse(o)
             ' Wie das Hauptprogramm: die übernommene Datei wird gelesen, solange der Archivserver sie ausgepackt hält.
@@ -342,19 +349,21 @@ Partial Public Class Befehle
         Return 0
     End Function
 
-    <Description("ArchivSteuerelemente <ProjNr> <Datei> [Betreff]: Archiveingabe und -anzeige auf einem Fenster; die Eingabe wird archiviert, die Anzeige neu gelesen (bnNETArchiv)")>
+    <Description("ArchivSteuerelemente <ProjNr> <Datei> [Betreff]: Archiveingabe und -anzeige auf einem Fenster (offen bis Schließen); eine vollständige Eingabe wird archiviert, die Anzeige neu gelesen (bnNETArchiv)")>
     Public Shared Function ArchivSteuerelemente(args() As String) As Integer
+        If args.Length < 2 Then Console.WriteLine("Aufruf: archivsteuerelemente <ProjNr> <Datei> [Betreff], z. B. archivsteuerelemente P-7 /tmp/Aufmass.txt Aufmaß") : Return 2
         Dim aDateien() As String = {IO.Path.GetFullPath(args(1))}
         Using oSrv = ArchivServer(), frm As New Form With {.Text = "Archiv " & args(0), .Size = New Drawing.Size(640, 400)}
             Dim oEingabe As New Connector.Archiv.bnNETArchiv.ucArchiveExt(oSrv)
-            oEingabe.Parent = frm
-            oEingabe.Dock = DockStyle.Left
             Dim oAnzeige As New Connector.Archiv.bnNETArchiv.ucAnzeigeExt
             ZeigeEreignisse(oAnzeige)
             Zeige("ucAnzeigeExt.Init(clsBnNETInit)", oAnzeige.Init(New clsBnNETInit))
+            ' Die Anzeige füllt, was die Eingabe links lässt: sie kommt zuerst auf das Fenster.
             oAnzeige.Parent = frm
             oAnzeige.Dock = DockStyle.Fill
-            frm.Show()
+            oEingabe.Parent = frm
+            oEingabe.Dock = DockStyle.Left
+            oEingabe.Width = 260
             Dim oFilter = ProjektFilter(args(0))
             Zeige("ucArchiveExt.Init(Projekt, Vorgaben, 0, Dateien)", oEingabe.Init(oFilter, New ALVEDOR.Archiv.bnNETArchivSrv.clsInitNeuanlageDefault, 0, aDateien))
             Zeige("validateVorgaben() ohne Betreff", oEingabe.validateVorgaben())
@@ -367,14 +376,24 @@ Partial Public Class Befehle
             oAnzeige.SetFilter(oFilter, Nothing)
             oAnzeige.AktualisiereAnzeige()
             Zeige("AnzahlEintraege", oAnzeige.AnzahlEintraege)
-            ' Wie das Hauptprogramm: die Eingaben werden mit dem Archivserver archiviert, die Anzeige neu gelesen.
-            ErgebnisAusgeben(oSrv.archiveFilesExt(oInfos, aDateien, False, True, True, ""))
-            oAnzeige.AktualisiereAnzeige()
-            Zeige("AnzahlEintraege", oAnzeige.AnzahlEintraege)
+            ' Wie das Hauptprogramm: vollständige Eingaben werden mit dem Archivserver archiviert, die Anzeige neu gelesen.
+            Dim bVollstaendig As Boolean = oEingabe.validateVorgaben()
+            If bVollstaendig Then
+                ErgebnisAusgeben(oSrv.archiveFilesExt(oInfos, aDateien, False, True, True, ""))
+                oAnzeige.AktualisiereAnzeige()
+                Zeige("AnzahlEintraege", oAnzeige.AnzahlEintraege)
+            Else
+                Console.WriteLine("Eingaben unvollständig (Betreff und vorhandene Datei nötig): nichts archiviert")
+            End If
+            ' Das Fenster bleibt offen, bis der Bediener es schließt (Schließen oder das Fenster-X).
+            Dim btnClose As New Button With {.Name = "btnClose", .Text = "Schließen", .Dock = DockStyle.Bottom, .DialogResult = DialogResult.Cancel}
+            frm.Controls.Add(btnClose)
+            frm.CancelButton = btnClose
+            frm.ShowDialog()
             oEingabe.DisposeMyObjects()
             oAnzeige.Dispose()
+            Return If(bVollstaendig, 0, 1)
         End Using
-        Return 0
     End Function
 
     <Description("OCRDienst [hh:mm-hh:mm] [hh:mm]: Arbeitszeit (Wochentage) und nächtliche Indexoptimierung des OCR-Dienstes setzen und lesen, Statusangaben (bnNETArchiv)")>
