@@ -1,10 +1,15 @@
 ' Stand-in for bnNetPersonal.dll, a component of the ALVEDOR suite that is not in this repository: the
-' members ALVEDOR.Connector binds to by reflection, each doing the plain work its name says.
+' members ALVEDOR.Connector binds to by reflection, each doing the plain work its name says; the holiday
+' entitlement comes from the person's row of the table Personal (DBArten.Personal, data/Personal.sql).
+Imports ALVEDOR.Basics.bnNETDbConn
+Imports ALVEDOR.Basics.bnNETDBConnect
 
 Namespace Global.ALVEDOR.Verwaltung.Personal
 
     Public Class clsPersVerwaltung
 
+
+        Private ReadOnly m_oDBConnect As New DBConnect
 
         Public Sub New()
         End Sub
@@ -15,22 +20,26 @@ Namespace Global.ALVEDOR.Verwaltung.Personal
 
         Public Function Init(ByVal oInit As Global.ALVEDOR.Common.bnNETBasis.clsBnNETInit) As Boolean
             Komponente.Init(Me)
+            m_oDBConnect.Init(Global.ALVEDOR.Common.bnNETBasis.clsBnNETInit.AppPath, Global.ALVEDOR.Common.bnNETBasis.clsBnNETInit.LoginInfo, Global.ALVEDOR.Common.bnNETBasis.clsBnNETInit.EigeneGrundDaten)
             Return True
         End Function
 
         Public Function Init(ByVal oInit As Global.ALVEDOR.Common.bnNETBasis.clsBnNETInit, ByRef sParam As String) As Boolean
             Komponente.Init(Me)
+            m_oDBConnect.Init(Global.ALVEDOR.Common.bnNETBasis.clsBnNETInit.AppPath, Global.ALVEDOR.Common.bnNETBasis.clsBnNETInit.LoginInfo, Global.ALVEDOR.Common.bnNETBasis.clsBnNETInit.EigeneGrundDaten)
             sParam = ""
             Return True
         End Function
 
         Public Function Init(ByVal sAppPath As String, ByVal sLoginInfo As String, ByVal bEigeneGrundDaten As Boolean) As Boolean
             Komponente.Init(Me)
+            m_oDBConnect.Init(sAppPath, sLoginInfo, bEigeneGrundDaten)
             Return True
         End Function
 
         Public Function Init(ByVal sAppPath As String, ByVal sLoginInfo As String, ByVal bEigeneGrundDaten As Boolean, ByRef sParam As String) As Boolean
             Komponente.Init(Me)
+            m_oDBConnect.Init(sAppPath, sLoginInfo, bEigeneGrundDaten)
             sParam = ""
             Return True
         End Function
@@ -60,11 +69,19 @@ Namespace Global.ALVEDOR.Verwaltung.Personal
             Return Nothing
         End Function
 
+        ''' <summary>Der Urlaubsanspruch aus der Zeile des Mitarbeiters in der Tabelle Personal; 0, wenn es die Personalnummer dort nicht gibt.</summary>
         Public Function getUrlaubstage(ByVal PersNr As String) As Double
-            ' Ohne Personaldaten hat jeder Mitarbeiter (eine Personalnummer) den gesetzlichen Mindesturlaub: 24 Werktage
-            ' der Sechstagewoche, 20 Tage der Fünftagewoche (BUrlG § 3); keine Personalnummer, kein Urlaub.
             Komponente.Aufruf(Me, "getUrlaubstage", "PersNr", PersNr)
-            Return If(Integer.TryParse(PersNr, 0) AndAlso CInt(PersNr) > 0, 20, 0)
+            Using oDB As New clsConnDB, oRS As New clsConnRS
+                oDB.OpenDatabase(m_oDBConnect.GetDBPfad(DBArten.Personal))
+                oRS.Database = oDB
+                oRS.SQL("SELECT PersonalNr, Urlaubstage FROM Personal", "Personal")
+                While Not oRS.EOF
+                    If CStr(oRS.Field("PersonalNr")) = Trim(PersNr) Then Return CDbl(oRS.Field("Urlaubstage"))
+                    oRS.MoveNext()
+                End While
+            End Using
+            Return 0
         End Function
 
         Public Sub getUrlaubstageVerfuegbar(ByVal PersNr As String, ByVal iJahreszahl As Integer, ByRef dblRestUrlaubVorjahr As Double, ByRef dblUrlaubsAnspruch As Double, ByRef dblUrlaubGenommen As Double)
