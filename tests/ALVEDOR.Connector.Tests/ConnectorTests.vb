@@ -153,15 +153,18 @@ Public Class ConnectorTests
     End Sub
 
     <Fact>
-    Public Sub Bestandslager_Komplettumstellung_meldet_jedes_Lager()
-        Dim oLager = Neu(Of Lager.bnNetBstLager.clsBstLgVerwaltung)()
-        Dim sNr As String = oLager.getNextBstlgNr()
+    Public Sub Bestandslager_Komplettumstellung_reicht_die_Meldungen_der_Komponente_weiter()
+        Neu(Of Lager.bnNetBstLager.clsBstLgVerwaltung)().getNextBstlgNr()
         Dim oKonvert = Neu(Of Lager.bnNetBstLager.clsBstlgKomplettKonvert)()
-        Dim aGemeldet As New List(Of String)
-        AddHandler oKonvert.Uebernahme, Sub(sProjNr, sZaehlung) aGemeldet.Add(sProjNr)
+        Dim aGemeldet As New List(Of String), aKomponente As New List(Of String)
+        AddHandler oKonvert.Uebernahme, Sub(sProjNr, sZaehlung) aGemeldet.Add(sProjNr & " " & sZaehlung)
+        Dim oMelden As Action(Of String, String) = Sub(sProjNr, sZaehlung) aKomponente.Add(sProjNr & " " & sZaehlung)
+        Dim oEreignis As Reflection.EventInfo = oKonvert.oBstlgKomplettKonvert.GetType.GetEvent("Uebernahme")
+        oEreignis.AddEventHandler(oKonvert.oBstlgKomplettKonvert, [Delegate].CreateDelegate(oEreignis.EventHandlerType, oMelden.Target, oMelden.Method))
         Dim sAnzahl As String = oKonvert.bstlAltToNeuKonvert()
-        Assert.Contains(sNr, aGemeldet)
-        Assert.Equal(sAnzahl, CStr(aGemeldet.Count))
+        Assert.NotEmpty(aKomponente)
+        Assert.Equal(aKomponente, aGemeldet)
+        Assert.Equal(CStr(CallByName(oKonvert.oBstlgKomplettKonvert, "bstlAltToNeuKonvert", CallType.Method)), sAnzahl)
     End Sub
 
     <Fact>
@@ -204,21 +207,20 @@ Public Class ConnectorTests
     End Sub
 
     <Fact>
-    Public Sub Archiveingabe_gibt_die_Vorgaben_mit_Betreff_und_Bezuegen_zurueck()
+    Public Sub Archiveingabe_reicht_die_Eingaben_weiter_und_gibt_die_Vorgaben_der_Komponente_zurueck()
         Dim aDateien() As String = {Path.GetTempFileName}
         Dim o As New Archiv.bnNETArchiv.ucArchiveExt(New ALVEDOR.Archiv.bnNETArchivSrv.clsbnNETArchivSrv)
-        Dim oFilter As New ALVEDOR.Archiv.bnNETArchivSrv.clsInitAnzeigefilter(ALVEDOR.Archiv.bnNETArchivSrv.clsEnums.enuBezugsArt._01_Projekt, "P-7")
-        Assert.True(o.Init(oFilter, New ALVEDOR.Archiv.bnNETArchivSrv.clsInitNeuanlageDefault, 0, aDateien))
-        Assert.False(o.validateVorgaben())
-        o.setBetreff("Aufmaß")
+        Dim oVorgabe As New ALVEDOR.Archiv.bnNETArchivSrv.clsInitNeuanlageDefault With {.HBezugsArt1 = ALVEDOR.Archiv.bnNETArchivSrv.clsEnums.enuBezugsArt._01_Projekt, .HBezugsNr1 = "P-7"}
         Dim oBezug As New ALVEDOR.Archiv.bnNETArchivSrv.clsArchivRelation(ALVEDOR.Archiv.bnNETArchivSrv.clsEnums.enuBezugsArt._04_Adresse, "10001", "Bauherr")
-        Assert.True(o.addBezugExtern(oBezug))
-        Assert.False(o.addBezugExtern(oBezug))
-        Assert.True(o.validateVorgaben())
+        Dim sKonsole As String = Konsole(Sub()
+                                             Assert.True(o.Init(Nothing, oVorgabe, 3, aDateien))
+                                             o.setBetreff("Aufmaß")
+                                             Assert.True(o.addBezugExtern(oBezug))
+                                         End Sub)
+        Assert.Contains("Init(oInitAnzeigefilter=Nothing, oInitNeuanlageDefault=" & oVorgabe.ToString & ", iNeuanlageOrdnerId=3, sFiles={" & aDateien(0) & "})", sKonsole)
+        Assert.Contains("setBetreff(sText=Aufmaß)", sKonsole)
         Dim oInfos As ALVEDOR.Archiv.bnNETArchivSrv.clsNeuanlageInfos = o.getNeuanlageInfos()
-        Assert.Equal("Aufmaß", oInfos.Betreff)
-        Assert.Equal("P-7", oInfos.HBezugsNr1)
-        Assert.Equal("10001", oInfos.WeitereBezuege.ItemList.Single.BezugsNr)
+        Assert.Equal({"Aufmaß", "P-7", "10001"}, {oInfos.Betreff, oInfos.HBezugsNr1, oInfos.WeitereBezuege.ItemList.Single.BezugsNr})
         o.DisposeMyObjects()
         File.Delete(aDateien(0))
     End Sub

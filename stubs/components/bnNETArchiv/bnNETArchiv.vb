@@ -8,24 +8,8 @@ Imports ALVEDOR.Archiv.bnNETArchivSrv
 
 Namespace Global.ALVEDOR.Archiv.bnNETArchiv
 
-    ''' <summary>Plain text of the archive server's records (public fields) for the windows and the console.</summary>
+    ''' <summary>The document list of the windows and the console, and the server of the session.</summary>
     Friend Module Archivtext
-
-        Friend Function Felder(ByVal o As Object) As String
-            If o Is Nothing Then Return "Nothing"
-            ' Only the fields that differ from a new record of the same kind.
-            Dim oLeer As Object = Activator.CreateInstance(o.GetType)
-            Dim aTeile As New List(Of String)
-            For Each f As Reflection.FieldInfo In o.GetType.GetFields
-                Dim w As Object = f.GetValue(o)
-                If TypeOf w Is clsArchivRelations Then
-                    If CType(w, clsArchivRelations).Count > 0 Then aTeile.Add(f.Name & "=[" & String.Join("; ", CType(w, clsArchivRelations).ItemList.Select(AddressOf Felder)) & "]")
-                ElseIf w IsNot Nothing AndAlso Not w.Equals(f.GetValue(oLeer)) Then
-                    aTeile.Add(f.Name & "=" & w.ToString)
-                End If
-            Next
-            Return String.Join(", ", aTeile)
-        End Function
 
         Friend Function Liste(ByVal aItems As IEnumerable(Of clsArchivItem)) As String()
             Return aItems.Select(Function(i) i.ID & " " & i.Betreff & If(i.DokumentTyp = "", "", " (" & i.DokumentTyp & ")")).ToArray
@@ -148,7 +132,7 @@ Namespace Global.ALVEDOR.Archiv.bnNETArchiv
             Else
                 aItems = m_oArchivSrv.getArchivItemsListAlle(If(oInitAnzeigefilter, New clsInitAnzeigefilter), -1, False)
             End If
-            Dim bOk As Boolean = Komponente.Fenster(Me, "ShowArchiv", bModal, AddressOf Me.ArchivGeschlossen, "eAnzeigeModus", eAnzeigeModus, "oInitAnzeigefilter", Felder(oInitAnzeigefilter), "oInitNeuanlageDefault", Felder(oInitNeuanlageDefault), "Dokumente", Liste(aItems))
+            Dim bOk As Boolean = Komponente.Fenster(Me, "ShowArchiv", bModal, AddressOf Me.ArchivGeschlossen, "eAnzeigeModus", eAnzeigeModus, "oInitAnzeigefilter", oInitAnzeigefilter, "oInitNeuanlageDefault", oInitNeuanlageDefault, "Dokumente", Liste(aItems))
             If bModal AndAlso bOk AndAlso eAnzeigeModus = clsEnums.enuFenstermodus.Uebernahmemodus AndAlso aItems.Count > 0 Then
                 For Each oFile As clsArchivFile In aItems(0).Files(m_oArchivSrv)
                     Dim oRevision As clsArchivFileRevision = oFile.ArchivFileRevisions(m_oArchivSrv).First
@@ -177,7 +161,7 @@ Namespace Global.ALVEDOR.Archiv.bnNETArchiv
         Public Function ShowArchivNeuaufnahme(ByVal bModal As Boolean, ByVal oInitAnzeigefilter As clsInitAnzeigefilter, ByVal oInitNeuanlageDefault As clsInitNeuanlageDefault, ByVal iNeuanlageOrdnerId As Integer, ByVal sFiles As String()) As clsArchiveResult
             Dim oInfos As clsNeuanlageInfos = If(oInitNeuanlageDefault, New clsInitNeuanlageDefault).ToNeuanlageInfos
             If iNeuanlageOrdnerId > 0 Then oInfos.OrdnerId = iNeuanlageOrdnerId
-            If Not Komponente.Fenster(Me, "ShowArchivNeuaufnahme", bModal, AddressOf Me.NeuaufnahmeGeschlossen, "Vorgaben", Felder(oInfos), "sFiles", sFiles) Then
+            If Not Komponente.Fenster(Me, "ShowArchivNeuaufnahme", bModal, AddressOf Me.NeuaufnahmeGeschlossen, "oInitAnzeigefilter", oInitAnzeigefilter, "oInitNeuanlageDefault", oInitNeuanlageDefault, "iNeuanlageOrdnerId", iNeuanlageOrdnerId, "sFiles", sFiles) Then
                 Return New clsArchiveResult With {.state = False, .sMessage = "Neuaufnahme abgebrochen"}
             End If
             RaiseEvent ArchivNeuaufnahme_VorUebernahme()
@@ -256,7 +240,7 @@ Namespace Global.ALVEDOR.Archiv.bnNETArchiv
         End Sub
 
         Public Sub SetFilter(ByVal objInitAnzeigefilter As clsInitAnzeigefilter, ByVal objInitNeuanlageDefault As clsInitNeuanlageDefault)
-            Komponente.Aufruf(Me, "SetFilter", "objInitAnzeigefilter", Felder(objInitAnzeigefilter), "objInitNeuanlageDefault", Felder(objInitNeuanlageDefault))
+            Komponente.Aufruf(Me, "SetFilter", "objInitAnzeigefilter", objInitAnzeigefilter, "objInitNeuanlageDefault", objInitNeuanlageDefault)
             m_oFilter = If(objInitAnzeigefilter, New clsInitAnzeigefilter)
         End Sub
 
@@ -278,6 +262,7 @@ Namespace Global.ALVEDOR.Archiv.bnNETArchiv
 
         ''' <summary>The display reads synchronously, so no background work is ever running.</summary>
         Public Function BackgroundWorkerBusy() As Boolean
+            Komponente.Aufruf(Me, "BackgroundWorkerBusy")
             Return False
         End Function
 
@@ -315,7 +300,7 @@ Namespace Global.ALVEDOR.Archiv.bnNETArchiv
 
         ''' <summary>Takes the defaults (with the filter's reference as first reference where they name none), the folder and the files.</summary>
         Public Function Init(ByVal oInitAnzeigefilter As clsInitAnzeigefilter, ByVal oInitNeuanlageDefault As clsInitNeuanlageDefault, ByVal iNeuanlageOrdnerId As Integer, ByVal sFiles As String()) As Boolean
-            Komponente.Aufruf(Me, "Init", "oInitAnzeigefilter", Felder(oInitAnzeigefilter), "oInitNeuanlageDefault", Felder(oInitNeuanlageDefault), "iNeuanlageOrdnerId", iNeuanlageOrdnerId, "sFiles", sFiles)
+            Komponente.Aufruf(Me, "Init", "oInitAnzeigefilter", oInitAnzeigefilter, "oInitNeuanlageDefault", oInitNeuanlageDefault, "iNeuanlageOrdnerId", iNeuanlageOrdnerId, "sFiles", sFiles)
             m_oInitDefault = CType(If(oInitNeuanlageDefault, New clsInitNeuanlageDefault).Clone, clsInitNeuanlageDefault)
             If oInitAnzeigefilter IsNot Nothing AndAlso m_oInitDefault.HBezugsArt1 = clsEnums.enuBezugsArt._n1_Keine Then
                 m_oInitDefault.HBezugsArt1 = oInitAnzeigefilter.Bezugsart
@@ -325,16 +310,22 @@ Namespace Global.ALVEDOR.Archiv.bnNETArchiv
             m_aFiles = If(sFiles, New String() {})
             m_lstDateien.Items.Clear()
             m_lstDateien.Items.AddRange(m_aFiles)
-            setNeuanlageDefault(m_oInitDefault)
+            Vorgeben(m_oInitDefault)
             Return True
         End Function
 
         ''' <summary>Back to the defaults of Init, or to empty defaults when these are to be ignored.</summary>
         Public Sub resetAuswahlen(ByVal bInitNeuanlageFilterIgnorieren As Boolean)
-            setNeuanlageDefault(If(bInitNeuanlageFilterIgnorieren, New clsInitNeuanlageDefault, m_oInitDefault))
+            Komponente.Aufruf(Me, "resetAuswahlen", "bInitNeuanlageFilterIgnorieren", bInitNeuanlageFilterIgnorieren)
+            Vorgeben(If(bInitNeuanlageFilterIgnorieren, New clsInitNeuanlageDefault, m_oInitDefault))
         End Sub
 
         Public Sub setNeuanlageDefault(ByVal oInitNeuanlageDefault As clsInitNeuanlageDefault)
+            Komponente.Aufruf(Me, "setNeuanlageDefault", "oInitNeuanlageDefault", oInitNeuanlageDefault)
+            Vorgeben(oInitNeuanlageDefault)
+        End Sub
+
+        Private Sub Vorgeben(ByVal oInitNeuanlageDefault As clsInitNeuanlageDefault)
             m_oVorgabe = CType(If(oInitNeuanlageDefault, New clsInitNeuanlageDefault).Clone, clsInitNeuanlageDefault)
             m_oVorgabe.WeitereBezuege = New clsArchivRelations
             For Each r As clsArchivRelation In If(oInitNeuanlageDefault, m_oVorgabe).WeitereBezuege.ItemList
@@ -345,31 +336,38 @@ Namespace Global.ALVEDOR.Archiv.bnNETArchiv
         End Sub
 
         Public Sub setBetreff(ByVal sText As String)
+            Komponente.Aufruf(Me, "setBetreff", "sText", sText)
             m_txtBetreff.Text = sText
         End Sub
 
         Public Sub setBemerkung(ByVal sText As String)
+            Komponente.Aufruf(Me, "setBemerkung", "sText", sText)
             m_txtBemerkung.Text = sText
         End Sub
 
         Public Sub setHAdrNrGes1(ByVal sAdrNrGes As String)
+            Komponente.Aufruf(Me, "setHAdrNrGes1", "sAdrNrGes", sAdrNrGes)
             m_oVorgabe.HAdrNrGes1 = sAdrNrGes
         End Sub
 
         Public Sub setHAdrNrGes2(ByVal sAdrNrGes As String)
+            Komponente.Aufruf(Me, "setHAdrNrGes2", "sAdrNrGes", sAdrNrGes)
             m_oVorgabe.HAdrNrGes2 = sAdrNrGes
         End Sub
 
         Public Sub setHAdrNrGes3(ByVal sAdrNrGes As String)
+            Komponente.Aufruf(Me, "setHAdrNrGes3", "sAdrNrGes", sAdrNrGes)
             m_oVorgabe.HAdrNrGes3 = sAdrNrGes
         End Sub
 
         Public Sub setSelectedOrdnerId(ByVal iOrdnerId As Integer, ByVal bForceSetNow As Boolean)
+            Komponente.Aufruf(Me, "setSelectedOrdnerId", "iOrdnerId", iOrdnerId, "bForceSetNow", bForceSetNow)
             m_oVorgabe.OrdnerId = iOrdnerId
         End Sub
 
         ''' <summary>Adds a further reference; one without a number or one already there is refused.</summary>
         Public Function addBezugExtern(ByVal newArchivRelation As clsArchivRelation) As Boolean
+            Komponente.Aufruf(Me, "addBezugExtern", "newArchivRelation", newArchivRelation)
             If newArchivRelation Is Nothing OrElse newArchivRelation.BezugsNr = "" Then Return False
             If m_oVorgabe.WeitereBezuege.ItemList.Any(Function(r) r.BezugsArt = newArchivRelation.BezugsArt AndAlso r.BezugsNr = newArchivRelation.BezugsNr) Then Return False
             m_oVorgabe.WeitereBezuege.Add(newArchivRelation)
@@ -378,16 +376,22 @@ Namespace Global.ALVEDOR.Archiv.bnNETArchiv
 
         ''' <summary>A new document needs a subject and at least one existing file.</summary>
         Public Function validateVorgaben() As Boolean
+            Komponente.Aufruf(Me, "validateVorgaben")
             Return m_txtBetreff.Text.Trim <> "" AndAlso m_aFiles.Length > 0 AndAlso m_aFiles.All(AddressOf IO.File.Exists)
         End Function
 
         Public Function getNeuanlageInfos() As clsNeuanlageInfos
-            Dim oInfos As clsNeuanlageInfos = getInitNeuanlageDefault().ToNeuanlageInfos
-            Komponente.Aufruf(Me, "getNeuanlageInfos", "Vorgaben", Felder(oInfos))
-            Return oInfos
+            Komponente.Aufruf(Me, "getNeuanlageInfos")
+            Return Vorgabe().ToNeuanlageInfos
         End Function
 
         Public Function getInitNeuanlageDefault() As clsInitNeuanlageDefault
+            Komponente.Aufruf(Me, "getInitNeuanlageDefault")
+            Return Vorgabe()
+        End Function
+
+        ''' <summary>The defaults with the subject and remark of the input.</summary>
+        Private Function Vorgabe() As clsInitNeuanlageDefault
             m_oVorgabe.Betreff = m_txtBetreff.Text
             m_oVorgabe.Bemerkung = m_txtBemerkung.Text
             Return m_oVorgabe
