@@ -76,6 +76,16 @@ Public Class FilterdialogeTests
     End Sub
 
     <Fact>
+    Public Sub Verknuepfte_Abfrage_ohne_Werte_Abbrechen_aendert_nichts()
+        Using f As New clsFenster(GetType(clsLagerZeile))
+            f.FilterOeffnen("Gewicht").CancelButton.PerformClick()
+            Application.DoEvents()
+            Assert.Equal(0, f.iNeuLaden)
+            Assert.Empty(f.Chips())
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Nachschlagetabellen_aus_der_Datenbank_haben_eindeutige_Codes()
         Dim sDaten As String = Testdaten.Pfad
         Assert.Equal({"(1) Heizung", "(2) Sanitär", "(3) Elektro"}, clsLookUp.GetDictionaryByIndex(clsLookUp.LookUpIDs.Abteilung).OrderBy(Function(p) p.Key).Select(Function(p) p.Value))

@@ -587,6 +587,7 @@ Friend Class clsDBManager
         Dim sWert As String
         Dim sSQL As String = clsJoined.Instance.ListOfAccessWhere(dbParameter.LookUpId)
 
+        If oWerte.Count() = 0 Then Return ""
         If oDbConnect.GetDBPfad(oDicTableDBPath(dbParameter.TabellenName)).ToUpper.StartsWith("SQL") Then
             sSQL = clsJoined.Instance.ListOfSQLWhere(dbParameter.LookUpId)
         End If
