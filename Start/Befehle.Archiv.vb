@@ -16,6 +16,12 @@ Partial Public Class Befehle
         Return args.Skip(iAb).Select(Function(s) CInt(s)).ToList()
     End Function
 
+    ''' <summary>Schreibt OK oder Fehler; liefert den Rückgabewert des Befehls (0 oder 1).</summary>
+    Private Shared Function OKAusgeben(bOK As Boolean) As Integer
+        Console.WriteLine(If(bOK, "OK", "Fehler"))
+        Return If(bOK, 0, 1)
+    End Function
+
     Private Shared Sub ErgebnisAusgeben(oErgebnis As clsArchiveResult)
         Console.WriteLine("Ergebnis:  " & If(oErgebnis.state, "OK", "Fehler"))
         Console.WriteLine("Meldung:   " & oErgebnis.sMessage)
@@ -130,36 +136,28 @@ Partial Public Class Befehle
     <Description("Einordnen <Verzeichnis-ID> <Eintrag-ID>...: Dokumente einem Ordner zuordnen")>
     Public Shared Function Einordnen(args() As String) As Integer
         Using oSrv = ArchivServer()
-            Dim bOK As Boolean = oSrv.insertArchivVzLinks(IDListe(args, 1), CInt(args(0)))
-            Console.WriteLine(If(bOK, "OK", "Fehler"))
-            Return If(bOK, 0, 1)
+            Return OKAusgeben(oSrv.insertArchivVzLinks(IDListe(args, 1), CInt(args(0))))
         End Using
     End Function
 
     <Description("Verschieben <Ziel-Verzeichnis-ID> <Eintrag-ID>...: Dokumente in einen anderen Ordner verschieben")>
     Public Shared Function Verschieben(args() As String) As Integer
         Using oSrv = ArchivServer()
-            Dim bOK As Boolean = oSrv.moveArchivItemInVz(IDListe(args, 1), CInt(args(0))) AndAlso oSrv.luceneMoveArchivItems(IDListe(args, 1), CInt(args(0)))
-            Console.WriteLine(If(bOK, "OK", "Fehler"))
-            Return If(bOK, 0, 1)
+            Return OKAusgeben(oSrv.moveArchivItemInVz(IDListe(args, 1), CInt(args(0))) AndAlso oSrv.luceneMoveArchivItems(IDListe(args, 1), CInt(args(0))))
         End Using
     End Function
 
     <Description("Loeschen <Eintrag-ID>...: Dokumente als gelöscht sperren")>
     Public Shared Function Loeschen(args() As String) As Integer
         Using oSrv = ArchivServer()
-            Dim bOK As Boolean = oSrv.deleteArchivItems(IDListe(args, 0)) AndAlso oSrv.luceneDeleteArchivItems(IDListe(args, 0))
-            Console.WriteLine(If(bOK, "OK", "Fehler"))
-            Return If(bOK, 0, 1)
+            Return OKAusgeben(oSrv.deleteArchivItems(IDListe(args, 0)) AndAlso oSrv.luceneDeleteArchivItems(IDListe(args, 0)))
         End Using
     End Function
 
     <Description("Entsperren <Eintrag-ID>...: gelöschte Dokumente wieder freigeben")>
     Public Shared Function Entsperren(args() As String) As Integer
         Using oSrv = ArchivServer()
-            Dim bOK As Boolean = oSrv.entsperreArchivItems(IDListe(args, 0)) AndAlso oSrv.luceneEntsperreArchivItems(IDListe(args, 0))
-            Console.WriteLine(If(bOK, "OK", "Fehler"))
-            Return If(bOK, 0, 1)
+            Return OKAusgeben(oSrv.entsperreArchivItems(IDListe(args, 0)) AndAlso oSrv.luceneEntsperreArchivItems(IDListe(args, 0)))
         End Using
     End Function
 

@@ -189,20 +189,25 @@ Public Class frmSteuerelemente
         Console.WriteLine("Einheiten Init: " & ucEinheit.Init(clsBnNETInit.AppPath, clsBnNETInit.LoginInfo, clsBnNETInit.EigeneGrundDaten))
     End Sub
 
+    ''' <summary>Das Ergebnis der Abfrage in der Datenbank der Art, wie clsBnNETInit sie einstellt.</summary>
+    Private Shared Function Tabelle(ByVal eArt As DBArten, ByVal sSQL As String, ByVal sName As String) As DataTable
+        Dim oConnect As New DBConnect
+        oConnect.Init(clsBnNETInit.AppPath, clsBnNETInit.LoginInfo, clsBnNETInit.EigeneGrundDaten)
+        Using db As New clsConnDB, rs As New clsConnRS
+            db.OpenDatabase(oConnect.GetDBPfad(eArt), 0, False, "", "")
+            rs.Database = db
+            rs.SQL(sSQL, sName)
+            Tabelle = rs.Dataset.Tables(0)
+            db.CloseDatabase()
+        End Using
+    End Function
+
     ''' <summary>Lädt die Adressen mit der Bedingung und Sortierung des Filtermanagers.</summary>
     Private Sub Laden(ByVal sWhere As String, ByVal sOrder As String)
         Dim sSQL As String = "SELECT AdrNrGes, Name, Ort, Abteilung, Aktiv, Angelegt, Umsatz, Bemerkung FROM AdrAdressen"
         If sWhere <> "" Then sSQL &= " WHERE " & sWhere
         sSQL &= " ORDER BY " & If(sOrder <> "", sOrder, "AdrNrGes")
-        Dim oConnect As New DBConnect
-        oConnect.Init(clsBnNETInit.AppPath, clsBnNETInit.LoginInfo, clsBnNETInit.EigeneGrundDaten)
-        Using db As New clsConnDB, rs As New clsConnRS
-            db.OpenDatabase(oConnect.GetDBPfad(DBArten.StammBasis), 0, False, "", "")
-            rs.Database = db
-            rs.SQL(sSQL, "Adressen")
-            grdAdressen.DataSource = rs.Dataset.Tables(0)
-            db.CloseDatabase()
-        End Using
+        grdAdressen.DataSource = Tabelle(DBArten.StammBasis, sSQL, "Adressen")
         Dim iAnzahl As Integer = grdAdressen.Rows.Count - grdAdressen.Rows.Fixed
         If sWhere = "" Then iGesamt = iAnzahl
         ' Der Balken zeichnet in Schritten (Step) und einen Schritt weiter: in Hundertsteln gezählt.
@@ -215,16 +220,8 @@ Public Class frmSteuerelemente
 
     ''' <summary>Lädt die Lagerartikel mit ihrem Rohstoffgewicht (der Join der verknüpften Abfrage) und der Bedingung des Filtermanagers.</summary>
     Private Sub LagerLaden(ByVal sWhere As String, ByVal sOrder As String)
-        Dim oConnect As New DBConnect
-        oConnect.Init(clsBnNETInit.AppPath, clsBnNETInit.LoginInfo, clsBnNETInit.EigeneGrundDaten)
-        Using db As New clsConnDB, rs As New clsConnRS
-            db.OpenDatabase(oConnect.GetDBPfad(DBArten.Lagerbasis), 0, False, "", "")
-            rs.Database = db
-            rs.SQL("SELECT A.LagerNr, A.Bezeichnung, Gewicht FROM hptl_LagerArtikelQualifikation A LEFT JOIN hptl_LagerGewichtRohstoffe ON A.LagerNr = hptl_LagerGewichtRohstoffe.LagerNr" &
-                   If(sWhere = "", "", " WHERE " & sWhere) & " ORDER BY " & If(sOrder <> "", sOrder, "A.LagerNr"), "Lagerartikel")
-            grdLager.DataSource = rs.Dataset.Tables(0)
-            db.CloseDatabase()
-        End Using
+        grdLager.DataSource = Tabelle(DBArten.Lagerbasis, "SELECT A.LagerNr, A.Bezeichnung, Gewicht FROM hptl_LagerArtikelQualifikation A LEFT JOIN hptl_LagerGewichtRohstoffe ON A.LagerNr = hptl_LagerGewichtRohstoffe.LagerNr" &
+                                      If(sWhere = "", "", " WHERE " & sWhere) & " ORDER BY " & If(sOrder <> "", sOrder, "A.LagerNr"), "Lagerartikel")
         Console.WriteLine("Geladen: " & (grdLager.Rows.Count - grdLager.Rows.Fixed) & " Lagerartikel  WHERE " & sWhere)
     End Sub
 

@@ -19,16 +19,11 @@ Namespace Global.ALVEDOR.Verwaltung.Personal
         End Sub
 
         Public Function Init(ByVal oInit As Global.ALVEDOR.Common.bnNETBasis.clsBnNETInit) As Boolean
-            Komponente.Init(Me)
-            m_oDBConnect.Init(Global.ALVEDOR.Common.bnNETBasis.clsBnNETInit.AppPath, Global.ALVEDOR.Common.bnNETBasis.clsBnNETInit.LoginInfo, Global.ALVEDOR.Common.bnNETBasis.clsBnNETInit.EigeneGrundDaten)
-            Return True
+            Return Init(Global.ALVEDOR.Common.bnNETBasis.clsBnNETInit.AppPath, Global.ALVEDOR.Common.bnNETBasis.clsBnNETInit.LoginInfo, Global.ALVEDOR.Common.bnNETBasis.clsBnNETInit.EigeneGrundDaten)
         End Function
 
         Public Function Init(ByVal oInit As Global.ALVEDOR.Common.bnNETBasis.clsBnNETInit, ByRef sParam As String) As Boolean
-            Komponente.Init(Me)
-            m_oDBConnect.Init(Global.ALVEDOR.Common.bnNETBasis.clsBnNETInit.AppPath, Global.ALVEDOR.Common.bnNETBasis.clsBnNETInit.LoginInfo, Global.ALVEDOR.Common.bnNETBasis.clsBnNETInit.EigeneGrundDaten)
-            sParam = ""
-            Return True
+            Return Init(Global.ALVEDOR.Common.bnNETBasis.clsBnNETInit.AppPath, Global.ALVEDOR.Common.bnNETBasis.clsBnNETInit.LoginInfo, Global.ALVEDOR.Common.bnNETBasis.clsBnNETInit.EigeneGrundDaten, sParam)
         End Function
 
         Public Function Init(ByVal sAppPath As String, ByVal sLoginInfo As String, ByVal bEigeneGrundDaten As Boolean) As Boolean
@@ -38,10 +33,8 @@ Namespace Global.ALVEDOR.Verwaltung.Personal
         End Function
 
         Public Function Init(ByVal sAppPath As String, ByVal sLoginInfo As String, ByVal bEigeneGrundDaten As Boolean, ByRef sParam As String) As Boolean
-            Komponente.Init(Me)
-            m_oDBConnect.Init(sAppPath, sLoginInfo, bEigeneGrundDaten)
             sParam = ""
-            Return True
+            Return Init(sAppPath, sLoginInfo, bEigeneGrundDaten)
         End Function
 
         Public Function getGleitzeitkonto(ByVal PersNr As String) As Double
