@@ -1,6 +1,7 @@
 using System;
 using System.Collections.Generic;
 using System.Net;
+using System.Net.Sockets;
 using System.Runtime.CompilerServices;
 using System.Threading;
 using System.Threading.Tasks;
@@ -69,8 +70,7 @@ namespace Alvedor.Communication
 
             try
             {
-                var cancellationTokenSource = new CancellationTokenSource(timeout);
-
+                using (var cancellationTokenSource = new CancellationTokenSource(timeout))
                 using (var client = this._udpClientFactory.Create(0))
                 {
                     try
@@ -88,6 +88,10 @@ namespace Alvedor.Communication
                         this._logger.LogDebug("Search for communication server has been aborted. Exception: {0}", exception);
 
                         return null;
+                    }
+                    finally
+                    {
+                        cancellationTokenSource.Cancel();
                     }
                 }
             }
@@ -144,7 +148,14 @@ namespace Alvedor.Communication
 
                         while (!cancallationToken.IsCancellationRequested)
                         {
-                            client.Send(CommunicationServerDiscovery._SEARCH_FOR_SERVER_REQUEST, endPoint);
+                            try
+                            {
+                                client.Send(CommunicationServerDiscovery._SEARCH_FOR_SERVER_REQUEST, endPoint);
+                            }
+                            catch (SocketException exception)
+                            {
+                                this._logger.LogError("Error during server discovery broadcast. {0}", exception);
+                            }
 
                             Thread.Sleep(retryInterval + this._retryDelay.GetRetryDelay());
                         }
