@@ -64,7 +64,7 @@ namespace Alvedor.Communication
             {
                 var bytes = this._messageEncoding.GetBytes(message);
 
-                this._udpClient.SendAsync(bytes, bytes.Length, endPoint);
+                this._udpClient.Send(bytes, bytes.Length, endPoint);
             }
 
             public void Dispose()
