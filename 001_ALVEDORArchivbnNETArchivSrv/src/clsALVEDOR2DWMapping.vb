@@ -49,6 +49,7 @@ Public Class clsALVEDOR2DWMapping
                 If System.IO.File.Exists(sDatnam) Then
                     oReader = New System.IO.StreamReader(sDatnam)
                     oContent = oReader.ReadToEnd
+                    oReader.Close()
                     oDoc.LoadXml(oContent)
                     _oXMLMappings = oDoc
 
@@ -285,17 +286,20 @@ Public Class clsALVEDOR2DWMapping
         Dim lSroh As Long = oFile.Extension.Length
         Dim sAktuell As String = oFile.Name.Substring(0, CInt(oFile.Name.Length - lSroh))
         ' Example: "C:\Temp\Rechnung.pdf" with DokuwarePfad "D:\DW" gives
-        ' "D:\DW\Rechnung_<yyyy_MM_dd__HH_mm_fff>__<n>" and sExtension ".pdf". The caller adds
-        ' ".pdf" for the copy and ".xml" for the metadata. The stamp has no seconds field, and n
+        ' "D:\DW\Rechnung_<yyyy_MM_dd__HH_mm_ss_fff>__<n>" and sExtension ".pdf". The caller adds
+        ' ".pdf" for the copy and ".xml" for the metadata. The stamp includes seconds, and n
         ' is 1 to 998.
-        Return DokuwarePfad & "\" & sAktuell & "_" & Now.ToString("yyyy_MM_dd__HH_mm_fff") & "__" & RandomNumber(999).ToString
+        Return DokuwarePfad & "\" & sAktuell & "_" & Now.ToString("yyyy_MM_dd__HH_mm_ss_fff") & "__" & RandomNumber(999).ToString
     End Function
 
+    Private Shared ReadOnly _Generator As New Random()
     Private Function RandomNumber(ByVal n As Integer) As Integer
-        ' The upper bound of Random.Next is exclusive, so RandomNumber(999) returns 1 to 998. The
-        ' seed is the current millisecond, 0 to 999.
-        Dim generator As New Random(DateTime.Now.Millisecond)
-        Return generator.Next(1, n)
+        ' The upper bound of Random.Next is exclusive, so RandomNumber(999) returns 1 to 998. One
+        ' generator is shared by all calls, so consecutive calls continue one sequence.
+        Dim generator As Random = _Generator
+        SyncLock generator
+            Return generator.Next(1, n)
+        End SyncLock
     End Function
 
     Private Function ccStr(ByRef o As Object) As String
@@ -411,7 +415,10 @@ Public Class clsALVEDOR2DWMapping
             Dim sVorgangsart As String
             Dim sVorgangsnr As String
             Dim sBezugsnr As String
-            ' If the revision ID matches no row, no Wert is set and the method still returns True.
+            For Each oRel As clsALVEDOR2DWRelation In Relations
+                oRel.Wert = ""
+            Next
+            ' If the revision ID matches no row, every Wert stays empty and the method still returns True.
             If Not rs_archiv.EOF Then
                 sAbschnitt = ""
                 sBereich = ""
@@ -420,10 +427,10 @@ Public Class clsALVEDOR2DWMapping
                 sBezugsnr = ""
                 'Bezugsart und Nr 1 auslesen
                 If ccStr(rs_archiv.Field("ArchivHeader_HBezugsArt1")) = "3" Then
-                    sBezugsnr = rs_archiv.Field("ArchivHeader_HBezugsNr1")
+                    sBezugsnr = ccStr(rs_archiv.Field("ArchivHeader_HBezugsNr1"))
                 Else
                     If ccStr(rs_archiv.Field("ArchivHeader_HBezugsArt2")) = "3" Then
-                        sBezugsnr = rs_archiv.Field("ArchivHeader_HBezugsNr2")
+                        sBezugsnr = ccStr(rs_archiv.Field("ArchivHeader_HBezugsNr2"))
                     End If
                 End If
 
@@ -569,6 +576,11 @@ Public Class clsALVEDOR2DWMapping
             If Not (rs_archiv Is Nothing) Then
                 rs_archiv.Dispose()
                 rs_archiv = Nothing
+            End If
+            If Not (db_archiv Is Nothing) Then
+                db_archiv.CloseDatabase()
+                db_archiv.Dispose()
+                db_archiv = Nothing
             End If
         End Try
 
