@@ -57,6 +57,7 @@ Public Class clsArchivItem
         ' Marks the relations as loaded, so the Relations property returns this list until a
         ' reload is forced.
         _RelationsGeladen = True
+        Return True
     End Function
 
     ''' <summary>
