@@ -51,6 +51,7 @@ Public Class clsArchivVerzeichnis
         Else
             _Rechte = ""
         End If
+        Return True
     End Function
 
     Public Function GetRechteItems() As Dictionary(Of Integer, Integer)
