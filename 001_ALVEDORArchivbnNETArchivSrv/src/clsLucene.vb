@@ -78,9 +78,9 @@ Public Class clsLucene
     End Property
 
     ''' <summary>
-    ''' The writer is created on first use. If init throws, one repairIndex is tried, and if that
-    ''' throws too, only a message box is shown. The instance is cached in both cases, so init is
-    ''' not tried again on later accesses until Dispose clears it.
+    ''' The writer is created on first use. If init throws, one repairIndex is tried. If that throws
+    ''' too, the error is logged, the field is reset and the exception is passed on, so the next
+    ''' access tries again. Otherwise the instance is cached until Dispose clears it.
     ''' </summary>
     Private ReadOnly Property IndexImpl As com.shi.alvedor.lucene.index.impl.IndexerImpl
         Get
@@ -92,7 +92,9 @@ Public Class clsLucene
                     Try
                         _IndexImpl.repairIndex()
                     Catch exNest As Exception
-                        MsgBox(exNest.Message)
+                        logFileAppendLine("Exception ... - IndexImpl(init/repair): " & exNest.Message, True)
+                        _IndexImpl = Nothing
+                        Throw
                     End Try
                 End Try
             End If
@@ -506,10 +508,10 @@ Public Class clsLucene
         ' 2_4711) AND ((l_text_metadaten: abc*) OR (l_text_ocr_dokument: abc*))". Without document
         ' text it is "... AND ((l_text_metadaten: abc*))". The outer pair keeps the AND applying
         ' to the whole OR group, so change both branches together.
-        If bInclDokumententext = True Then
+        If sSearchString <> "" AndAlso bInclDokumententext = True Then
             If sBezugsFilter <> "" Then sBezugsFilter &= " OR "
             sBezugsFilter &= "(" & getSearchQueryOCRText(sSearchString) & "))"
-        Else
+        ElseIf sSearchString <> "" Then
             sBezugsFilter &= ")"
         End If
 
@@ -585,9 +587,9 @@ Public Class clsLucene
         End While
 
         Dim sSearchMetaFields() As String = initSearchMetafieldsLIVESearch()
-        ' Live-search words are only lower-cased; the umlaut replacement used by the quick search
-        ' is not applied here.
-        Dim sSearchWords() As String = getSearchWordsLIVESearch(sSearchString)
+        ' Live-search words get the same umlaut replacement as the indexed text and are then
+        ' lower-cased.
+        Dim sSearchWords() As String = getSearchWordsLIVESearch(luceneNormalize(sSearchString))
 
         'AnzeigeFilter
         '-Nutzerfilter-----------------------------------
@@ -725,16 +727,22 @@ Public Class clsLucene
                 ' the source. The extracted text is then read from that file, and the file is
                 ' deleted.
                 Dim pf As New PreviewFile(sPath2Dok)
-                sPath2TextDok = GetNewPathForDupes(sPath2Dok & ".txt")
-                pf.ConvertTo(sPath2TextDok, "TXT")
-                pf.Dispose()
-                pf = Nothing
-                If File.Exists(sPath2TextDok) Then
-                    ' \s{2,} also matches line breaks, so paragraph breaks collapse into single
-                    ' spaces in the indexed text.
-                    sOCRText = Regex.Replace(com.shi.alvedor.lucene.util.CTextExtractor.extract(sPath2TextDok), "\s{2,}", " ") 'Mehrfache Leerzeichen durch einfache ersetzen.
-                    File.Delete(sPath2TextDok)
-                End If
+                sPath2TextDok = Nothing
+                Try
+                    sPath2TextDok = GetNewPathForDupes(sPath2Dok & ".txt")
+                    pf.ConvertTo(sPath2TextDok, "TXT")
+                    pf.Dispose()
+                    pf = Nothing
+                    If File.Exists(sPath2TextDok) Then
+                        ' \s{2,} also matches line breaks, so paragraph breaks collapse into single
+                        ' spaces in the indexed text.
+                        sOCRText = Regex.Replace(com.shi.alvedor.lucene.util.CTextExtractor.extract(sPath2TextDok), "\s{2,}", " ") 'Mehrfache Leerzeichen durch einfache ersetzen.
+                        File.Delete(sPath2TextDok)
+                    End If
+                Finally
+                    If pf IsNot Nothing Then pf.Dispose()
+                    If sPath2TextDok IsNot Nothing AndAlso File.Exists(sPath2TextDok) Then File.Delete(sPath2TextDok)
+                End Try
             ElseIf sFileExtension.ToUpper = ".HTML" Or sFileExtension.ToUpper = ".HTM" Then
                 Dim sHtmlString As String
                 ' HTML is copied to a temporary .txt file next to the source. Everything before
@@ -1314,7 +1322,7 @@ Public Class clsLucene
         If oMail.SenderName <> "" Then
             sMailText = sMailText & oMail.SenderName & " " & oMail.SenderEmailAddress & vbCrLf
         Else
-            sMailText = sMailText & oMail.SenderEmailAddress
+            sMailText = sMailText & oMail.SenderEmailAddress & vbCrLf
         End If
         For Each oRecipient As Independentsoft.Msg.Recipient In oMail.Recipients
             sMailText = sMailText & oRecipient.EmailAddress & vbCrLf
