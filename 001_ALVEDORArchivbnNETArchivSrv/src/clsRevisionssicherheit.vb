@@ -490,6 +490,7 @@ Friend Class clsRevisionssicherheit
                 swinControlIni.WriteLine(s)
             Next
             swinControlIni.Close()
+            Return True
 
         End If
 
