@@ -56,20 +56,23 @@ Partial Public Class clsbnNETArchivSrv
 
         ' Pending Items immer anzeigen
         Dim bAddPendingItems As Boolean = False
+        Dim bVorlagenFilter As Boolean = False
 
         ' The value -4711 replaces the reference filter by the template condition and then clears
-        ' the filter. After that, neither the reference filter, the -4712 check nor the paging
-        ' subquery filter apply. It also switches the outer sort to the fixed pending order.
+        ' the filter. After that, neither the reference filter nor the -4712 check apply, and the
+        ' paging subquery repeats the template condition. It also switches both sorts to the
+        ' fixed pending order.
         If oAnzeigeFilter IsNot Nothing AndAlso oAnzeigeFilter.ArchivItemId = -4711 Then
             szSelect &= " and (DokumentTyp ='DOKUMENTEN-VORLAGE') and (ArchivHeader.HVorgangsArt=-1)"
+            bVorlagenFilter = True
 
             oAnzeigeFilter = Nothing
 
             bAddPendingItems = True
         End If
 
-        ' With -4712 the reference filter stays, but the outer user sort is replaced by the fixed
-        ' pending order.
+        ' With -4712 the reference filter stays, but the user sort is replaced by the fixed
+        ' pending order, in the outer query and in the paging subquery.
         If oAnzeigeFilter IsNot Nothing AndAlso oAnzeigeFilter.ArchivItemId = -4712 Then
             bAddPendingItems = True
         End If
@@ -118,6 +121,10 @@ Partial Public Class clsbnNETArchivSrv
                 szSelect += "WHERE (ArchivHeader.Geloescht = 0) "
             End If
 
+            If bVorlagenFilter Then
+                szSelect &= " and (DokumentTyp ='DOKUMENTEN-VORLAGE') and (ArchivHeader.HVorgangsArt=-1)"
+            End If
+
             ' This block must stay identical to the outer reference filter. If the two differ, the
             ' excluded IDs no longer match the earlier pages and rows are skipped or repeated.
             If oAnzeigeFilter IsNot Nothing Then
@@ -146,6 +153,7 @@ Partial Public Class clsbnNETArchivSrv
             szSelect = szSelect & " ORDER BY "
 
             ' für Sort-Abfrage dürfen nur die berücksichtigt werden, die in der obigen Abfrage enthalten waren
+            If Not bAddPendingItems Then
             Select Case objSettingsPersoenlich.Sortierung1
                 ' The inner ORDER BY must mirror the outer user sort. Otherwise the TOP in the
                 ' subquery picks other rows than the earlier pages showed.
@@ -221,6 +229,10 @@ Partial Public Class clsbnNETArchivSrv
                             End If
                     End Select
                 End If
+            End If
+
+            Else
+                szSelect = szSelect & " ArchivHeader.StrukturFix, MAX(ArchivVerzeichnisLink.fkArchivVerzeichnis) "
             End If
 
             ' Eintrag SELECT-Abfrage ...
