@@ -37,7 +37,7 @@ Partial Public Class clsbnNETArchivSrv
 
         sSQL = "SELECT TOP " & objSettingsPersoenlich.AnzeigeMax.ToString & " "
         sSQL &= "ArchivHeader.ID, ArchivHeader.Betreff, ArchivHeader.Bemerkung, ArchivHeader.DokumentTyp, ArchivHeader.StrukturFix, ArchivHeader.HVorgangsArt, ArchivHeader.HVorgangsNr, ArchivHeader.HAdrNrGes1, ArchivHeader.HAdrNrGes2, ArchivHeader.HAdrNrGes3, ArchivHeader.HBezugsArt1, ArchivHeader.HBezugsNr1, ArchivHeader.HBezugsArt2, ArchivHeader.HBezugsNr2, ArchivHeader.Kategorie, ArchivHeader.Benutzerfeld1, ArchivHeader.Benutzerfeld2, ArchivHeader.Benutzerfeld3, ArchivHeader.Benutzerfeld4, ArchivHeader.Benutzerfeld5, ArchivHeader.Privat, ArchivHeader.ManuellArchiviert, ArchivHeader.Geloescht, ArchivHeader.GeaendertVon, ArchivHeader.GeaendertAm, ArchivHeader.ErstelltVon, ArchivHeader.ErstelltAm, "
-        sSQL &= "COUNT(ArchivFiles.ID) AS AnzArchivFiles, MAX(ArchivFilesRevision.Revision) AS MaxArchivFilesRevision, MAX(ArchivFilesRevision.Dateiendung) AS ArchivFileRevisionDateiendung, MAX(ArchivVerzeichnisLink.fkArchivVerzeichnis) AS ArchivVerzeichnisLinkID "
+        sSQL &= "(SELECT COUNT(*) FROM ArchivFiles AS AF WHERE AF.fkArchivHeader = ArchivHeader.ID) AS AnzArchivFiles, MAX(ArchivFilesRevision.Revision) AS MaxArchivFilesRevision, MAX(ArchivFilesRevision.Dateiendung) AS ArchivFileRevisionDateiendung, MAX(ArchivVerzeichnisLink.fkArchivVerzeichnis) AS ArchivVerzeichnisLinkID "
         ' The joins are LEFT so that headers without files, revisions, relations or folder
         ' links still appear. Every header column is repeated in the GROUP BY below, so each
         ' aggregate covers one header.
@@ -103,7 +103,9 @@ Partial Public Class clsbnNETArchivSrv
             'Kein Pfad zugeordnet
             sSQL &= "WHERE (ArchivVerzeichnisLink.ID Is Null) "
 
-            sSQL &= "AND (ArchivHeader.Geloescht = 0) "
+            If bMitGeloescht = False Then
+                sSQL &= "AND (ArchivHeader.Geloescht = 0) "
+            End If
 
             sSQL &= "AND (ArchivHeader.StrukturFix >= 0) "
 
@@ -136,6 +138,7 @@ Partial Public Class clsbnNETArchivSrv
 
             ' The inner ORDER BY must match the outer one below. TOP n only skips the earlier
             ' pages when both queries sort the same way.
+            sSQL &= " GROUP BY ArchivHeader.ID, ArchivHeader.Betreff, ArchivHeader.DokumentTyp, ArchivHeader.HVorgangsArt, ArchivHeader.HVorgangsNr "
             sSQL &= "ORDER BY "
             Select Case objSettingsPersoenlich.Sortierung1
                 Case 0
