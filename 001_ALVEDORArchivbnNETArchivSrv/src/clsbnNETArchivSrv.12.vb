@@ -32,7 +32,7 @@ Partial Public Class clsbnNETArchivSrv : Implements IBnInit
         ' query to one page.
         Dim sSQL As String = "SELECT TOP " & Me.objSettingsPersoenlich.AnzeigeMax.ToString & " "
         sSQL &= "ArchivHeader.ID, ArchivHeader.Betreff, ArchivHeader.Bemerkung, ArchivHeader.DokumentTyp, ArchivHeader.StrukturFix, ArchivHeader.HVorgangsArt, ArchivHeader.HVorgangsNr, ArchivHeader.HAdrNrGes1, ArchivHeader.HAdrNrGes2, ArchivHeader.HAdrNrGes3, ArchivHeader.HBezugsArt1, ArchivHeader.HBezugsNr1, ArchivHeader.HBezugsArt2, ArchivHeader.HBezugsNr2, ArchivHeader.Kategorie, ArchivHeader.Benutzerfeld1, ArchivHeader.Benutzerfeld2, ArchivHeader.Benutzerfeld3, ArchivHeader.Benutzerfeld4, ArchivHeader.Benutzerfeld5, ArchivHeader.Privat, ArchivHeader.ManuellArchiviert, ArchivHeader.Geloescht, ArchivHeader.GeaendertVon, ArchivHeader.GeaendertAm, ArchivHeader.ErstelltVon, ArchivHeader.ErstelltAm, "
-        sSQL &= "COUNT(ArchivFiles.ID) AS AnzArchivFiles, MAX(ArchivFilesRevision.Revision) AS MaxArchivFilesRevision, MAX(ArchivFilesRevision.Dateiendung) AS ArchivFileRevisionDateiendung "
+        sSQL &= "(SELECT COUNT(*) FROM ArchivFiles AS AF WHERE AF.fkArchivHeader = ArchivHeader.ID) AS AnzArchivFiles, MAX(ArchivFilesRevision.Revision) AS MaxArchivFilesRevision, MAX(ArchivFilesRevision.Dateiendung) AS ArchivFileRevisionDateiendung "
         ' A positive value is a folder ID and pulls the folder from the link table. Zero or a
         ' negative value is echoed back as a constant column, so the result has the same
         ' columns either way. sVerzeichnisId must be a numeric string, since CDbl throws on
@@ -42,7 +42,7 @@ Partial Public Class clsbnNETArchivSrv : Implements IBnInit
         Else
             sSQL &= ", " & sVerzeichnisId & " AS ArchivVerzeichnisLinkID "
         End If
-        ' LEFT JOINs keep documents with no files or relations. For them COUNT(ArchivFiles.ID)
+        ' LEFT JOINs keep documents with no files or relations. For them AnzArchivFiles
         ' is 0 and the MAX columns are null.
         sSQL &= "FROM (((ArchivHeader LEFT JOIN ArchivFiles ON ArchivHeader.ID = ArchivFiles.fkArchivHeader) LEFT JOIN ArchivFilesRevision ON ArchivFiles.ID = ArchivFilesRevision.fkArchivFiles) LEFT JOIN ArchivRelations ON ArchivHeader.ID = ArchivRelations.fkArchivHeader) "
         If CDbl(sVerzeichnisId) > 0 Then
@@ -360,6 +360,9 @@ Partial Public Class clsbnNETArchivSrv : Implements IBnInit
                 Exit For
             End If
         Next
+        If index = 0 Then
+            sIDs &= "NULL"
+        End If
         sIDs &= ")"
 
         Dim sSQL As String = "SELECT "
@@ -482,7 +485,7 @@ Partial Public Class clsbnNETArchivSrv : Implements IBnInit
 
         ' The first condition opens the WHERE clause, and each further one is joined with AND.
         Dim icnt As Integer = 0
-        If ilBaumBezuege.Count > 0 Then
+        If ilBaumBezuege.Count > 1 Then
             For Each sBezugsItem As String In ilBaumBezuege
                 If icnt = 0 Then
                     sSQL &= "WHERE "
