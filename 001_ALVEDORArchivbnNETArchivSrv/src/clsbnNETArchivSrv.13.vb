@@ -123,19 +123,20 @@ Partial Public Class clsbnNETArchivSrv
                                 ' Each row carries all three reference columns, whichever one
                                 ' matched. ContainsKey keeps numbers that were not asked for out
                                 ' of the dictionary.
-                                If Not String.IsNullOrEmpty(CStr(objConnRS.Field("HBezugsNr1"))) AndAlso oDic.ContainsKey(objConnRS.Field("HBezugsNr1").ToString) Then
+                                If Not String.IsNullOrEmpty(objConnRS.Field("HBezugsNr1").ToString) AndAlso oDic.ContainsKey(objConnRS.Field("HBezugsNr1").ToString) Then
                                     oDic(CStr(objConnRS.Field("HBezugsNr1"))) = True
                                 End If
-                                If Not String.IsNullOrEmpty(CStr(objConnRS.Field("HBezugsNr2"))) AndAlso oDic.ContainsKey(objConnRS.Field("HBezugsNr2").ToString) Then
+                                If Not String.IsNullOrEmpty(objConnRS.Field("HBezugsNr2").ToString) AndAlso oDic.ContainsKey(objConnRS.Field("HBezugsNr2").ToString) Then
                                     oDic(CStr(objConnRS.Field("HBezugsNr2"))) = True
                                 End If
-                                If Not String.IsNullOrEmpty(CStr(objConnRS.Field("BezugsNr"))) AndAlso oDic.ContainsKey(objConnRS.Field("BezugsNr").ToString) Then
+                                If Not String.IsNullOrEmpty(objConnRS.Field("BezugsNr").ToString) AndAlso oDic.ContainsKey(objConnRS.Field("BezugsNr").ToString) Then
                                     oDic(CStr(objConnRS.Field("BezugsNr"))) = True
                                 End If
                                 objConnRS.MoveNext()
                             Next
                         End If
                     End If
+                    getArchivItemsVorhandenFuerERBuch = True
                 Catch ex As Exception
                     ' Errors are only logged, and the dictionary may already be partly updated.
                     clsBnNETErrorLog.ErrorLog(ex, "bnNETArchivSrv", My.Resources.txtNachrichten.clsArchivSvrErr100, MessageBoxIcon.Error)
@@ -204,13 +205,13 @@ Partial Public Class clsbnNETArchivSrv
                         objConnRS.MoveFirst()
                         For i = 0 To objConnRS.RecordCount - 1
                             iZeile = iZeile + 1
-                            If Not String.IsNullOrEmpty(CStr(objConnRS.Field("HBezugsNr1"))) AndAlso oDic.ContainsKey(objConnRS.Field("HBezugsNr1").ToString) Then
+                            If Not String.IsNullOrEmpty(objConnRS.Field("HBezugsNr1").ToString) AndAlso oDic.ContainsKey(objConnRS.Field("HBezugsNr1").ToString) Then
                                 oDic(CStr(objConnRS.Field("HBezugsNr1"))) = True
                             End If
-                            If Not String.IsNullOrEmpty(CStr(objConnRS.Field("HBezugsNr2"))) AndAlso oDic.ContainsKey(objConnRS.Field("HBezugsNr2").ToString) Then
+                            If Not String.IsNullOrEmpty(objConnRS.Field("HBezugsNr2").ToString) AndAlso oDic.ContainsKey(objConnRS.Field("HBezugsNr2").ToString) Then
                                 oDic(CStr(objConnRS.Field("HBezugsNr2"))) = True
                             End If
-                            If Not String.IsNullOrEmpty(CStr(objConnRS.Field("BezugsNr"))) AndAlso oDic.ContainsKey(objConnRS.Field("BezugsNr").ToString) Then
+                            If Not String.IsNullOrEmpty(objConnRS.Field("BezugsNr").ToString) AndAlso oDic.ContainsKey(objConnRS.Field("BezugsNr").ToString) Then
                                 oDic(CStr(objConnRS.Field("BezugsNr"))) = True
                             End If
                             objConnRS.MoveNext()
@@ -333,8 +334,8 @@ Partial Public Class clsbnNETArchivSrv
     End Function
 
     ''' <summary>
-    ''' This returns 0 when the table is empty, when no entry belongs to sErstelltVon, or when any
-    ''' error occurs, since the Catch swallows it. Callers cannot tell these cases apart.
+    ''' This returns 0 when the table is empty or when no entry belongs to sErstelltVon. Errors are
+    ''' passed on to the caller.
     ''' </summary>
     Public Function getArchivItemsMaxID(Optional sPath2TargetArchivDB As String = "", Optional sErstelltVon As String = "") As Integer
         Dim lID As Integer = 0
@@ -384,6 +385,7 @@ Partial Public Class clsbnNETArchivSrv
                         lID = 0
                     End If
                 Catch
+                    Throw
                 Finally
                     If objConnDB.SQLOpend Then
                         objConnDB.CloseDatabase()
