@@ -211,18 +211,14 @@ Partial Public Class clsbnNETArchivSrv
             If iArchivHeaderID > 0 Then
                 ArchivItemID = iArchivHeaderID
             Else
-                ' The new ID is taken as the highest ID in ArchivHeader after the insert. This
-                ' query also replaces the caller's recordset, which the next call then adds
-                ' to.
-                SQL = "SELECT TOP 1 ArchivHeader.* FROM ArchivHeader " &
-                  "ORDER BY ArchivHeader.ID DESC"
+                ' The new ID is read back from the row just added, which is the last row of
+                ' the caller's recordset. The recordset stays as it is, and the next call adds
+                ' to it.
 
-                objRefConnRS.SQL(SQL, "ArchItemInsert", rc)
-
-                ' An empty table after the insert is logged as Err31, and ArchivItemID stays
-                ' at -1.
+                ' An empty recordset after the insert is logged as Err31, and ArchivItemID
+                ' stays at -1.
                 If objRefConnRS.RecordCount > 0 Then
-                    objRefConnRS.MoveFirst()
+                    objRefConnRS.MoveLast()
 
                     If (Not objRefConnRS.Field("ID") Is System.DBNull.Value) Then
 
