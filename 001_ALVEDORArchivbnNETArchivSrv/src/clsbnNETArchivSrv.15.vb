@@ -419,6 +419,7 @@ Partial Public Class clsbnNETArchivSrv
         Rows = 0
         sPWD = "HalloWelt"
         sConnStr = ""
+        If lArchivRelationIDs.Count = 0 Then Return state
         sLstIDs = "("
         Dim iVorher As Integer = 0
         For Each iArchivRelationsID As Integer In lArchivRelationIDs
