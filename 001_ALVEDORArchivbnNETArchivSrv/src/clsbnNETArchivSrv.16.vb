@@ -219,7 +219,7 @@ Partial Public Class clsbnNETArchivSrv
 #Region "MaxID"
     ''' <summary>
     ''' An empty path means the service's own archive database. The result is 0 for an empty
-    ''' table, a NULL ID and any error alike, because exceptions are swallowed.
+    ''' table or a NULL ID. Errors are logged and rethrown.
     ''' </summary>
     Public Function getArchivFilesMaxID(Optional ByVal sPath2TargetArchivDB As String = "") As Integer
         Dim intRet As Integer = 0
@@ -262,7 +262,9 @@ Partial Public Class clsbnNETArchivSrv
                     End If
 
                 Catch ex As Exception
-
+                    clsBnNETErrorLog.ErrorLog(ex, "bnNETArchivSrv", ex.Message, _
+                                              MessageBoxIcon.Stop)
+                    Throw
                 End Try
             End Using
         End Using
