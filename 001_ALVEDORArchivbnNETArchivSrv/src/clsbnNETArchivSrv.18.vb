@@ -19,6 +19,8 @@ Partial Public Class clsbnNETArchivSrv
         ' every case; a failure is only logged, so an unchanged ID is the caller's only sign that
         ' the insert did not happen.
         Dim bSuccessDB As Boolean = True
+        Dim nOldDateiLfdNr As Integer = 0
+        Dim strOldZipName As String = Nothing
         Dim nResCount As Integer = -1
         Dim nTErr As Short = 0
         Dim bDefaultDB As Boolean = False
@@ -34,6 +36,8 @@ Partial Public Class clsbnNETArchivSrv
             Using oConnRS As New ALVEDOR.Basics.bnNETDbConn.clsConnRS
 
                 Try
+                    nOldDateiLfdNr = oArchivFilesRevision.DateiLfdNr
+                    strOldZipName = oArchivFilesRevision.ZipName
                     ' --- öffnet die DB und ein RecordSet
                     oConnDB.OpenDatabase(Path2ArchiveDB, nTErr, bDefaultDB, strConnectionstring, strErrMsg)
                     oConnRS.Database = oConnDB
@@ -59,8 +63,7 @@ Partial Public Class clsbnNETArchivSrv
                     End If
 
                     ' DateiLfdNr and ZipName are written to the caller's object before the insert.
-                    ' If the insert then fails, the object still carries the new number even
-                    ' though no row holds it.
+                    ' If the insert then fails, the previous values are put back.
                     oArchivFilesRevision.DateiLfdNr = nResCount
                     ' "D8" pads the number with zeros to eight digits, so 42 gives "00000042.zip".
                     ' A number above 99999999 simply gets more digits.
@@ -109,6 +112,10 @@ Partial Public Class clsbnNETArchivSrv
 
                 Catch ex As Exception
                     bSuccessDB = False
+                    If oArchivFilesRevision IsNot Nothing Then
+                        oArchivFilesRevision.DateiLfdNr = nOldDateiLfdNr
+                        oArchivFilesRevision.ZipName = strOldZipName
+                    End If
 
                     ' Closes the database before the Using blocks dispose the objects.
                     If oConnDB.SQLOpend Then
