@@ -164,6 +164,8 @@ Partial Public Class clsbnNETArchivSrv
             Return ArchivDateiBlobZurueck
         Catch ex As Exception
             ArchivDateiBlobZurueck = Nothing
+            If DBReader IsNot Nothing Then DBReader.Close()
+            If DBConnection IsNot Nothing Then DBConnection.Close()
             Return Nothing
         End Try
     End Function
@@ -509,6 +511,7 @@ Partial Public Class clsbnNETArchivSrv
         End If
 
         oFastZip = Nothing
+        oZipFile.Close()
         oZipFile = Nothing
 
         Return sZurueckGabeDateiName
@@ -531,11 +534,14 @@ Partial Public Class clsbnNETArchivSrv
 
             Dim oFinfo As New System.IO.FileInfo(sFilePathQuelle)
             ' A ZIP that cannot be opened is reported as empty, or as a creation error when larger
-            ' than 3145728 = 3 * 1024 * 1024 bytes. FileInfo.Length throws if the file is missing.
+            ' than 3145728 = 3 * 1024 * 1024 bytes; otherwise its own error is passed on.
+            ' FileInfo.Length throws if the file is missing.
             If oFinfo.Length = 0 Then
                 Throw New Exception("Die Zip-Datei hat die Länge 0. ")
             ElseIf oFinfo.Length > 3145728 Then
                 Throw New Exception("Fehler beim Erstellen der Zip Datei: " & " " & ex.Message)
+            Else
+                Throw
             End If
         End Try
 
