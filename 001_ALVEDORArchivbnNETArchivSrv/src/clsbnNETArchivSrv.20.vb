@@ -72,6 +72,7 @@ Partial Public Class clsbnNETArchivSrv
 
         Catch ex As Exception
             blnRet = False
+            If objConnection IsNot Nothing Then objConnection.Close()
             ' sMessage is only written on failure. On success it keeps whatever value the caller
             ' passed in.
             sMessage = "Fehler beim INSERT des BLOB's - Systemmeldung: " & ex.Message
@@ -129,7 +130,8 @@ Partial Public Class clsbnNETArchivSrv
                         End If
                     Catch ex As Exception
                         ' Any read error, including a NULL blob column, ends the loop. The bytes
-                        ' already copied stay in bytRet and become the result.
+                        ' already copied are discarded, so the result is Nothing.
+                        bytRet = Nothing
                         bRead = False
                     End Try
                 End While
@@ -141,9 +143,10 @@ Partial Public Class clsbnNETArchivSrv
                 Call objConnection.Close()
             End If
         Catch ex As Exception
-
+            If objReader IsNot Nothing Then objReader.Close()
+            If objConnection IsNot Nothing Then objConnection.Close()
         End Try
-        ' The result is Nothing when no row is found or when opening or querying fails. Otherwise
+        ' The result is Nothing when no row is found or when opening, querying or reading fails. Otherwise
         ' it is the byte array built above.
         e.Result = bytRet
     End Sub
@@ -256,6 +259,8 @@ Partial Public Class clsbnNETArchivSrv
             bState = False
             sMessage = "Fehler beim SELECT des BLOB's - Systemmeldung: " & ex.Message
             objTempArchivDateiBlob = Nothing
+            If objReader IsNot Nothing Then objReader.Close()
+            If objConnection IsNot Nothing Then objConnection.Close()
         End Try
 
         Return objTempArchivDateiBlob
@@ -330,6 +335,8 @@ Partial Public Class clsbnNETArchivSrv
             Return True
 
         Catch ex As Exception
+            If objReader IsNot Nothing Then objReader.Close()
+            If objConnection IsNot Nothing Then objConnection.Close()
             Return False
         End Try
     End Function
@@ -399,6 +406,8 @@ Partial Public Class clsbnNETArchivSrv
         Catch ex As Exception
             bState = False
             sMessage = "Fehler beim COUNT - Systemmeldung: " & ex.Message
+            If objReader IsNot Nothing Then objReader.Close()
+            If objConnection IsNot Nothing Then objConnection.Close()
         End Try
 
         Return iAnzahl
@@ -468,11 +477,15 @@ Partial Public Class clsbnNETArchivSrv
             Else
 
             End If
+            Call objReader.Close()
+            Call objConnection.Close()
 
 
         Catch ex As Exception
             blnRet = False
             sMessage = ex.Message
+            If objReader IsNot Nothing Then objReader.Close()
+            If objConnection IsNot Nothing Then objConnection.Close()
         End Try
 
         Return blnRet
@@ -659,7 +672,7 @@ Partial Public Class clsbnNETArchivSrv
                                                  "TXT",
                                                  "WAV",
                                                  "XLS",
-                                                 "XSLX",
+                                                 "XLSX",
                                                  "XLT",
                                                  "XLTX",
                                                  "RAR",
@@ -692,7 +705,7 @@ Partial Public Class clsbnNETArchivSrv
                                                  "LINK_TXT",
                                                  "LINK_WAV",
                                                  "LINK_XLS",
-                                                 "LINK_XSLX",
+                                                 "LINK_XLSX",
                                                  "LINK_XLT",
                                                  "LINK_XLTX",
                                                  "LINK_RAR",
