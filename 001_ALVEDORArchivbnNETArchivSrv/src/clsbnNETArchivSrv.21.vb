@@ -177,7 +177,7 @@ Partial Public Class clsbnNETArchivSrv : Implements ALVEDOR.Common.bnNETBasis.cl
             Case clsEnums.enuVorgangsArt._n1_Keine
                 sLabel = ""
             Case Else
-                eVorgangsArt.ToString()
+                sLabel = eVorgangsArt.ToString()
         End Select
         Return sLabel
     End Function
