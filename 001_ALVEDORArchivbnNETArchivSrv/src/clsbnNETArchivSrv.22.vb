@@ -473,7 +473,7 @@ Partial Public Class clsbnNETArchivSrv
                 If sLine.StartsWith("[") Then
                     Exit Do
                 End If
-                If sLine.Trim.ToUpper.StartsWith(sKey.ToUpper) Then
+                If sLine.Split("="c)(0).Trim.ToUpper = sKey.ToUpper Then
                     bKeyFound = True
                     Exit Do
                 End If
@@ -491,6 +491,7 @@ Partial Public Class clsbnNETArchivSrv
 
         Catch
             sDefault = ""
+            Return False
         End Try
 
         Return True
