@@ -106,12 +106,17 @@ End Class
       ' return an empty dictionary.
       Dim key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(sKeyWaitForWordToSave, True)
       If key Is Nothing Then
-        Microsoft.Win32.Registry.CurrentUser.CreateSubKey(sKeyWaitForWordToSave)
+        Using oNewKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(sKeyWaitForWordToSave)
+        End Using
         key = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(sKeyWaitForWordToSave, True)
       End If
 
       If Not key Is Nothing Then
-        sWordIsFinished = key.GetValue("WordIsFinished", "")
+        Try
+          sWordIsFinished = key.GetValue("WordIsFinished", "")
+        Finally
+          key.Close()
+        End Try
         If sWordIsFinished.Length = 0 Then
           Return oDic
         End If
@@ -143,7 +148,8 @@ End Class
       Try
         key = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(sKeyWaitForWordToSave, True)
         If key Is Nothing Then
-          Microsoft.Win32.Registry.CurrentUser.CreateSubKey(sKeyWaitForWordToSave)
+          Using oNewKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(sKeyWaitForWordToSave)
+          End Using
           key = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(sKeyWaitForWordToSave, True)
         End If
 
@@ -183,11 +189,13 @@ End Class
 
         key = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(sKeyWaitForWordToSave, True)
           If key Is Nothing Then
-            Microsoft.Win32.Registry.CurrentUser.CreateSubKey(sKeyWaitForWordToSave)
+            Using oNewKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(sKeyWaitForWordToSave)
+            End Using
             key = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(sKeyWaitForWordToSave, True)
           End If
           If Not key Is Nothing Then
             key.SetValue("WordIsFinished", sWordIsFinished)
+            Return True
           End If
 
       Catch ex As Exception
