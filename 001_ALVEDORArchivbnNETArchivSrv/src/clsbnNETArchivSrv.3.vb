@@ -178,8 +178,11 @@ Partial Public Class clsbnNETArchivSrv
                         ' This strips "LL" and appends "pdf", e.g. "C:\t\Rech.LL" becomes
                         ' "C:\t\Rech.pdf".
                         sPDFFile = sLLFile.Substring(0, sLLFile.Length - 2) & "pdf"
-                        oLLPreview.ConvertTo(sPDFFile, "PDF")
-                        oLLPreview.Dispose()
+                        Try
+                            oLLPreview.ConvertTo(sPDFFile, "PDF")
+                        Finally
+                            oLLPreview.Dispose()
+                        End Try
                         oLLPreview = Nothing
 
                         ' If no PDF appears, the .LL file itself is archived.
@@ -287,9 +290,10 @@ Partial Public Class clsbnNETArchivSrv
         Dim arrPDFKeywords As New List(Of String)
         Dim connDB As New clsConnDB
         ' One transaction covers the item, folder link, relations, file rows and revisions, and
-        ' Finally decides commit or rollback. Files already written to the store, copied for OCR
-        ' or deleted at the source are not part of it. Only the keyword files in arrPDFKeywords
-        ' are removed on failure.
+        ' Finally decides commit or rollback. Files already written to the store or copied for
+        ' OCR are not part of it; source files are deleted only after the commit. Only the keyword
+        ' files in arrPDFKeywords are removed on failure.
+        Dim arrDeleteFiles As New List(Of FileInfo)
         connDB.OpenDatabase(Path2ArchiveDB, lTmp, bkeineTransaction, sTmp, sMsg)
         connDB.Begintrans()
         Try
@@ -390,10 +394,10 @@ Partial Public Class clsbnNETArchivSrv
                                 oARevision = oNewARevision
                                 If clsALVEDOR2DWMapping.DokuwarePfad.Length > 0 Then
                                     Dim oDehaMap As New clsALVEDOR2DWMapping
-                                    ' A failed export only shows a message. The archiving still
-                                    ' succeeds.
+                                    ' A failed export only shows a message, unless display is
+                                    ' suppressed. The archiving still succeeds.
                                     If Not oDehaMap.ExportDWArchivDateienTransactionSafe(oARevision.ID, oFile.FullName, oArchivItem, Me, connDB, arrPDFKeywords) Then
-                                        MessageBox.Show(My.Resources.txtNachrichten.DokuwareKeineRelations2)
+                                        If Not bUnterdrückeAnzeige Then MessageBox.Show(My.Resources.txtNachrichten.DokuwareKeineRelations2)
                                     End If
                                 End If
 
@@ -408,7 +412,7 @@ Partial Public Class clsbnNETArchivSrv
                             If Not bLinkOnly Then
 
                                 ' Keeps the revision-id message. If packing fails and it was set,
-                                ' the message becomes empty, and the SQL branch then appends its
+                                ' it is taken out of the message, and the SQL branch then appends its
                                 ' own error text.
                                 Dim sMSGOld As String = archiveFilesExt.sMessage
                                 ' Typ 0 stores into the file system, Typ 1 into SQL. Any other Typ
@@ -419,14 +423,14 @@ Partial Public Class clsbnNETArchivSrv
                                     If zipDateiPacken(oFile.FullName, sSpeicherpfad, oARevision, archiveFilesExt.sMessage, arrPDFKeywords) Then
                                         'success
                                     Else
-                                        If Not String.IsNullOrEmpty(sMSGOld) Then archiveFilesExt.sMessage = sMSGOld.Replace(sMSGOld, "")
+                                        If Not String.IsNullOrEmpty(sMSGOld) Then archiveFilesExt.sMessage = archiveFilesExt.sMessage.Replace(sMSGOld, "")
                                         archiveFilesExt.state = False
                                     End If
                                 ElseIf oArchiv.Typ = 1 Then
                                     'SQL
 
                                     If Not zipDateiPackenSQL(oFile.FullName, oArchiv, oARevision, archiveFilesExt.sMessage, arrPDFKeywords) Then
-                                        If Not String.IsNullOrEmpty(sMSGOld) Then archiveFilesExt.sMessage = sMSGOld.Replace(sMSGOld, "")
+                                        If Not String.IsNullOrEmpty(sMSGOld) Then archiveFilesExt.sMessage = archiveFilesExt.sMessage.Replace(sMSGOld, "")
                                         archiveFilesExt.sMessage &= My.Resources.txtNachrichten.clsArchivSrv013 & " (SQL)"
                                         archiveFilesExt.state = False
                                     End If
@@ -497,21 +501,9 @@ Partial Public Class clsbnNETArchivSrv
                     End If
                     'löschen der lokalen OE
                     If archiveFilesExt.state Then
-                        ' Deletion happens before the transaction is committed, and deletion
+                        ' Deletion happens after the transaction is committed, and deletion
                         ' errors are ignored.
-                        If lDeleteFiles = 1 Then
-                            Try
-                                oFile.Delete()
-                                If bConvertLL2PDF Then
-                                    'auch die LL Datei löschen, da wir nur PDF archivieren
-                                    If System.IO.File.Exists(oFile.FullName.Substring(0, oFile.FullName.Length - 3) & "LL") Then
-                                        System.IO.File.Delete(oFile.FullName.Substring(0, oFile.FullName.Length - 3) & "LL")
-                                    End If
-                                End If
-                            Catch ex As Exception
-
-                            End Try
-                        End If
+                        If lDeleteFiles = 1 Then arrDeleteFiles.Add(oFile)
                     End If
 
                     ' This is counted for every file, including failed ones.
@@ -536,6 +528,7 @@ Partial Public Class clsbnNETArchivSrv
 
             End If
         Catch ex As Exception
+            archiveFilesExt.state = False
             Throw ex
         Finally
             If Not (connDB Is Nothing) Then
@@ -553,6 +546,20 @@ Partial Public Class clsbnNETArchivSrv
                     If System.IO.File.Exists(oFile) Then
                         System.IO.File.Delete(oFile)
                     End If
+                Next
+            Else
+                For Each oFile As FileInfo In arrDeleteFiles
+                    Try
+                        oFile.Delete()
+                        If bConvertLL2PDF Then
+                            'auch die LL Datei löschen, da wir nur PDF archivieren
+                            If System.IO.File.Exists(oFile.FullName.Substring(0, oFile.FullName.Length - 3) & "LL") Then
+                                System.IO.File.Delete(oFile.FullName.Substring(0, oFile.FullName.Length - 3) & "LL")
+                            End If
+                        End If
+                    Catch ex As Exception
+
+                    End Try
                 Next
             End If
         End Try 'langer Transaktionsblock
