@@ -84,6 +84,13 @@ Partial Public Class clsbnNETArchivSrv
 
         conndb.OpenDatabase(Path2ArchiveDB, iFehler, bFehler, sFehlerStatus, sFehler)
 
+        If iFehler <> 0 Then
+            objArchivResult.sMessage = My.Resources.txtNachrichten.clsArchivSrvErr20
+            objArchivResult.state = False
+            conndb.Dispose()
+            Return objArchivResult
+        End If
+
         conndb.Begintrans()
 
         Try
@@ -330,6 +337,11 @@ Partial Public Class clsbnNETArchivSrv
                 conndb.Dispose()
             End If
 
+            If Not objLucene Is Nothing Then
+                objLucene.Dispose()
+                objLucene = Nothing
+            End If
+
             ' These files were written by the DW export and the ZIP/SQL packing steps. They are
             ' removed only on failure, after the rollback, so the stored files and the database
             ' rows are undone together.
@@ -357,6 +369,7 @@ Partial Public Class clsbnNETArchivSrv
     Public Function archiveFileExtNewRevision(ByVal iExistingArchivFileRevisionID As Integer, ByVal sFile As String, ByVal sBemerkung As String, ByVal bUnterdrückeAnzeige As Boolean, ByVal sParam As String) As clsArchiveResult
         Dim objArchivFileRevisionContainer As clsArchivFileRevisionContainer
         Dim objArchivResult As New clsArchiveResult
+        Dim sTempCopy As String = ""
 
         If IsRevisionsSicherheitManipuliert Then
             objArchivResult.sMessage = My.Resources.txtNachrichten.RevisionssicherheitManipuliert
@@ -405,6 +418,7 @@ Partial Public Class clsbnNETArchivSrv
                                                     System.IO.File.Copy(sFile, sTempFileName)
                                                     If System.IO.File.Exists(sTempFileName) Then
                                                         sFile = sTempFileName
+                                                        sTempCopy = sTempFileName
                                                     End If
                                                     Exit While
                                                 Else
@@ -442,7 +456,13 @@ Partial Public Class clsbnNETArchivSrv
                 End If
 
 
-                objArchivResult = archiveFileExtNewRevision(objArchivFileRevisionContainer.objArchivFile, objArchivFileRevisionContainer.objArchivItem, sFile, sBemerkung, bUnterdrückeAnzeige, sParam)
+                Dim bArchiviert As Boolean = False
+                Try
+                    objArchivResult = archiveFileExtNewRevision(objArchivFileRevisionContainer.objArchivFile, objArchivFileRevisionContainer.objArchivItem, sFile, sBemerkung, bUnterdrückeAnzeige, sParam)
+                    bArchiviert = objArchivResult.state
+                Finally
+                    If Not bArchiviert AndAlso sTempCopy <> "" AndAlso System.IO.File.Exists(sTempCopy) Then System.IO.File.Delete(sTempCopy)
+                End Try
 
             Else
                 objArchivResult.state = False
