@@ -64,9 +64,12 @@ Partial Public Class clsbnNETArchivSrv
             ' Swaps the last two characters for "pdf", so "C:\x\Beleg.ll" becomes
             ' "C:\x\Beleg.pdf".
             tmpPdfFile = sFile.Substring(0, sFile.Length - 2) & "pdf"
-            tmpPrv.ConvertTo(tmpPdfFile, "PDF")
-            tmpPrv.Dispose()
-            tmpPrv = Nothing
+            Try
+                tmpPrv.ConvertTo(tmpPdfFile, "PDF")
+            Finally
+                tmpPrv.Dispose()
+                tmpPrv = Nothing
+            End Try
             ' If the conversion produced no file, the original print preview is archived instead.
             ' The name matching below then uses that preview name.
             If System.IO.File.Exists(tmpPdfFile) Then
@@ -79,7 +82,7 @@ Partial Public Class clsbnNETArchivSrv
         Dim oArchivItem As clsArchivItem = Nothing
         Dim oArchivFile As clsArchivFile = Nothing
         Dim bSuByKopfvorhanden As Boolean = False
-        If oNeuanlageInfos.HBezugsArt1 = clsEnums.enuBezugsArt._n110_Rechnung Or oNeuanlageInfos.HBezugsArt1 = clsEnums.enuBezugsArt._n130_Gutschrift And bManuell = False Then
+        If (oNeuanlageInfos.HBezugsArt1 = clsEnums.enuBezugsArt._n110_Rechnung Or oNeuanlageInfos.HBezugsArt1 = clsEnums.enuBezugsArt._n130_Gutschrift) And bManuell = False Then
             bSuByKopfvorhanden = True
         End If
 
