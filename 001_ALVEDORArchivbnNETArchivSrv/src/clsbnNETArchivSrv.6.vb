@@ -167,6 +167,8 @@ Partial Public Class clsbnNETArchivSrv
         Dim sErr As String = ""
         Dim sPWD As String = ""
         Dim sConStr As String = ""
+        Dim bCommitted As Boolean = False
+        Dim iOldID As Integer = newArchiv.ID
 
 
         Dim connDB As clsConnDB = Nothing
@@ -180,23 +182,31 @@ Partial Public Class clsbnNETArchivSrv
         If (RevSicherAktiv Or (IsRevisionsSicherheitLizenzAktiv And RevisionsSicherheitsStatus = RevisionsSicherheitsTestErgebnis.NormalesArchiv)) Then
             ' The revision-safe check opens the new archive's own database (newArchiv.Pfad), not
             ' the catalogue at Path2ArchiveDB. connDB stays Nothing unless this branch runs.
-            connDB = New clsConnDB
-            connDB.OpenDatabase(newArchiv.Pfad, iErr, bReadOnly, sPWD, sErr)
-            conn = New clsConnRS
-            conn.Database = connDB
-            sConStr = " SELECT top 1  ID  FROM ArchivDateiBlob "
-            conn.SQL(sConStr, "ArchivDateiBlob", iErr, 0)
-            ' An archive that already holds any ArchivDateiBlob row is refused. The method returns
-            ' -1 before any catalogue row is written.
-            If conn.RecordCount > 0 Then
-                MsgBox(My.Resources.txtNachrichten.RevisionssicherheitverletztBlob03)
-                conn.Dispose()
-                conn = Nothing
-                If Not connDB Is Nothing AndAlso connDB.SQLOpend Then
-                    connDB.CloseDatabase()
+            Try
+                connDB = New clsConnDB
+                connDB.OpenDatabase(newArchiv.Pfad, iErr, bReadOnly, sPWD, sErr)
+                conn = New clsConnRS
+                conn.Database = connDB
+                sConStr = " SELECT top 1  ID  FROM ArchivDateiBlob "
+                conn.SQL(sConStr, "ArchivDateiBlob", iErr, 0)
+                ' An archive that already holds any ArchivDateiBlob row is refused. The method returns
+                ' -1 before any catalogue row is written.
+                If conn.RecordCount > 0 Then
+                    MsgBox(My.Resources.txtNachrichten.RevisionssicherheitverletztBlob03)
+                    conn.Dispose()
+                    conn = Nothing
+                    If Not connDB Is Nothing AndAlso connDB.SQLOpend Then
+                        connDB.CloseDatabase()
+                    End If
+                    Return iResult
                 End If
+            Catch ex As Exception
+                If Not conn Is Nothing Then conn.Dispose()
+                conn = Nothing
+                If Not connDB Is Nothing AndAlso connDB.SQLOpend Then connDB.CloseDatabase()
+                Call clsBnNETErrorLog.ErrorLog(ex, "bnNETArchivSrv", My.Resources.txtNachrichten.clsArchivSrvErr07, MessageBoxIcon.Hand)
                 Return iResult
-            End If
+            End Try
         End If
         '### RevisionsSicherheitCode Ende-----------------------------------------------------------------
 
@@ -287,6 +297,7 @@ Partial Public Class clsbnNETArchivSrv
                     '### RevisionsSicherheitCode Ende-----------------------------------------------------------------
 
                     clsDB.CommitTrans()
+                    bCommitted = True
                     ' The catalogue commit comes first, then the archive commit. If the second
                     ' commit throws, the catch block's rollback no longer affects the catalogue.
                     If Not connDB Is Nothing Then connDB.CommitTrans()
@@ -328,8 +339,15 @@ Partial Public Class clsbnNETArchivSrv
                     End Try
 
                     bResult = False
+                    If Not bCommitted Then
+                        iResult = -1
+                        newArchiv.ID = iOldID
+                    End If
                     Call clsBnNETErrorLog.ErrorLog(ex, "bnNETArchivSrv", My.Resources.txtNachrichten.clsArchivSrvErr07, MessageBoxIcon.Hand)
                 Finally
+                    If Not conn Is Nothing Then conn.Dispose()
+                    If Not connRevLog Is Nothing Then connRevLog.Dispose()
+                    If Not connSchluessel Is Nothing Then connSchluessel.Dispose()
                     ' Both connections are closed on every path, including the early exits of the
                     ' revision-safe section inside this Try.
                     If Not clsDB Is Nothing AndAlso clsDB.SQLOpend Then Call clsDB.CloseDatabase()
