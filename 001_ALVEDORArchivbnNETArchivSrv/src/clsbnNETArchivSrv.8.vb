@@ -117,7 +117,7 @@ Partial Public Class clsbnNETArchivSrv
                     sSQL &= "WHERE (ArchivVerzeichnisLink.ID Is Null) "
                     sSQL &= "AND (ArchivHeader.Geloescht = 0) "
                     sSQL &= "AND (ArchivHeader.StrukturFix >= 0) "
-                    sSQL &= "AND ((ArchivHeader.HVorgangsArt NOT BETWEEN -100 AND -999) AND (ArchivHeader.HBezugsArt1 NOT BETWEEN -100 AND -999) AND (ArchivHeader.HBezugsArt2 NOT BETWEEN -100 AND -999) AND ((ArchivRelations.BezugsArt Is Null) OR (ArchivRelations.BezugsArt NOT BETWEEN -100 AND -999))) "
+                    sSQL &= "AND ((ArchivHeader.HVorgangsArt NOT BETWEEN -999 AND -100) AND (ArchivHeader.HBezugsArt1 NOT BETWEEN -999 AND -100) AND (ArchivHeader.HBezugsArt2 NOT BETWEEN -999 AND -100) AND ((ArchivRelations.BezugsArt Is Null) OR (ArchivRelations.BezugsArt NOT BETWEEN -999 AND -100))) "
                     If sQueryRestriction <> "" Then sSQL &= "AND " & sQueryRestriction
                     sSQL &= ") AS subtable1"
                     alvedorRS.SQL(sSQL, "ArchVzAnzSon", iConnErr, 0)
