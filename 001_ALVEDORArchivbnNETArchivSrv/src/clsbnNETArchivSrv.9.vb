@@ -189,8 +189,9 @@ Partial Public Class clsbnNETArchivSrv : Implements clsBnNETInit.IBnInit
         Dim sSQL As String = "DELETE FROM ArchivVerzeichnisLink "
 
         ' A single ID uses "=", several build an IN list, e.g. {3,7,9} gives "IN (3,7,9)". An
-        ' empty list builds "IN ()". A Nothing list throws here, before the Try, instead of
-        ' returning False.
+        ' empty list returns True without touching the database. A Nothing list throws here,
+        ' before the Try, instead of returning False.
+        If lVzIDs.Count = 0 Then Return bRet
         If lVzIDs.Count = 1 Then
             sSQL &= "WHERE ArchivVerzeichnisLink.fkArchivVerzeichnis = " & lVzIDs(0).ToString
         Else
@@ -235,6 +236,7 @@ Partial Public Class clsbnNETArchivSrv : Implements clsBnNETInit.IBnInit
         Dim sSQL As String = "DELETE FROM ArchivVerzeichnisLink "
 
         ' Same list rules as deleteArchivVzLinksByVzIDs, applied to fkArchivHeader.
+        If lArchivItemIDs.Count = 0 Then Return bRet
         If lArchivItemIDs.Count = 1 Then
             sSQL &= "WHERE ArchivVerzeichnisLink.fkArchivHeader = " & lArchivItemIDs(0).ToString
         Else
