@@ -508,7 +508,7 @@ Partial Public Class clsbnNETArchivSrv
             ' Object is used so that Nothing can mark "not read yet"; after the first read it
             ' holds a Boolean.
             If _ConvertLL2PDF Is Nothing Then
-                Dim objDBConnect As New Basics.bnNETDBConnect.DBConnect
+                Using objDBConnect As New Basics.bnNETDBConnect.DBConnect()
                 objDBConnect.Init(Common.bnNETBasis.clsBnNETInit.AppPath, Common.bnNETBasis.clsBnNETInit.LoginInfo, Common.bnNETBasis.clsBnNETInit.EigeneGrundDaten)
 
                 ' The default "1" means conversion is on unless the setting says otherwise.
@@ -537,6 +537,7 @@ Partial Public Class clsbnNETArchivSrv
                 Else
                     _ConvertLL2PDF = False
                 End If
+                End Using
 
             End If
 
