@@ -114,7 +114,7 @@ Namespace Datenobjekte
 
         <System.Diagnostics.DebuggerStepThrough()> _
         Public Overrides Function ToString() As String
-            Return "(" & myKürzel.ToString & ") " & myBezeichnung.ToString
+            Return "(" & myKürzel & ") " & myBezeichnung
         End Function
 
         <System.Diagnostics.DebuggerStepThrough()> _
@@ -130,7 +130,8 @@ Namespace Datenobjekte
         End Function
 
         Public Overrides Function GetHashCode() As Integer
-            Return MyBase.GetHashCode()
+            ' Equal companies may share only the code or only the ID, so all use one hash code.
+            Return 0
         End Function
 
     End Class
