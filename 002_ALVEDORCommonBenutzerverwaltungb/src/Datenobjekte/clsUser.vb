@@ -209,6 +209,7 @@ Namespace Datenobjekte
         End Property
         Public Property LoginInfo As String
             Get
+                If myLoginInfo IsNot Nothing Then Return myLoginInfo
                 Dim strSQL As String = String.Format("SELECT logBenutzer.id, logBenutzer.LoginInfo FROM logBenutzer WHERE logBenutzer.id = {0}", ID)
                 Dim rs As New clsConnRS
                 Dim myDB As New clsConnDB(Servers.clsSrvGrunddaten.SrvGrdDaten.clsSrvDB(Servers.clsSrvDB.enumDBType.Benutzerdaten))
@@ -270,7 +271,7 @@ Namespace Datenobjekte
                     clsBnNETErrorLog.Init(clsBnNETInit.AppPath, clsBnNETInit.LoginInfo, clsBnNETInit.EigeneGrundDaten)
                     clsBnNETErrorLog.ErrorLog(ex, Servers.clsSrvGrunddaten.Programmname, ex.Message, MessageBoxIcon.Error)
                     clsBnNETErrorLog.Dispose()
-                    Return Nothing
+                    Return New List(Of clsGruppe)
                 Finally
                     rs.Dispose()
                     rs = Nothing
@@ -625,6 +626,7 @@ Namespace Datenobjekte
                 rs.Edit()
                 rs.Field("Bild") = objLead
                 rs.Update()
+                myBild = objLead
 
             Catch ex As Exception
                 clsBnNETErrorLog.Init(clsBnNETInit.AppPath, clsBnNETInit.LoginInfo, clsBnNETInit.EigeneGrundDaten)
@@ -891,7 +893,7 @@ Namespace Datenobjekte
                 myDB.OpenDatabase(Servers.clsSrvGrunddaten.SrvGrdDaten.clsSrvDB(Servers.clsSrvDB.enumDBType.Benutzerdaten))
                 rs.Database = myDB
                 rs.SQL(strSQL, "Anlegen")
-                rs.SQL("SELECT MAX(logBenutzer.ID) FROM logBenutzer;", "Anlegen")
+                rs.SQL("SELECT MAX(logBenutzer.ID) FROM logBenutzer WHERE Anmeldekuerzel = '" & Replace(Me.Anmeldekürzel, "'", "''") & "';", "Anlegen")
                 rs.MoveFirst()
                 myID = CInt(rs.Field(0))
 
@@ -952,10 +954,10 @@ Namespace Datenobjekte
                     System.IO.File.Delete(clsBnNETInit.AppPath & Me.Anmeldekürzel & "~4.dat")
 
                 Catch ex As Exception
-                    MessageBox.Show("Fehler beim Löschen des Benutzers '" & Me.Anmeldekürzel & "'",
-                                    "Die Datendateien konnten nicht gelöscht werden." & vbCrLf &
+                    MessageBox.Show("Die Datendateien konnten nicht gelöscht werden." & vbCrLf &
                                     "Holen Sie dies manuell im Dateisystem nach." & vbCrLf & vbCrLf &
                                     ex.Message,
+                                    "Fehler beim Löschen des Benutzers '" & Me.Anmeldekürzel & "'",
                                     MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
 
                 End Try
@@ -1116,12 +1118,12 @@ Namespace Datenobjekte
             '
             For Each i As Integer In Me.Rechte.Keys
                 If ersterRechtSpeichern.ContainsKey(i) Then
-                    If ersterRechtSpeichern(i) <> Me.Rechte()(i) Then
+                    If ersterRechtSpeichern(i) <> Me.Rechte()(i) AndAlso (CInt(Me.Rechte()(i)) < CInt(ersterRechtSpeichern(i)) OrElse CInt(Me.Rechte()(i)) > CInt(Me.GruppenRechte(i))) Then
                         EditRechte.Add(i, Me.Rechte()(i))
                     Else
                         ' Nix machen, ordnungsgemäß in der DB untergebracht.
                     End If
-                Else
+                ElseIf CInt(Me.Rechte()(i)) > CInt(Me.GruppenRechte(i)) Then
                     InsertRechte.Add(i, Me.Rechte()(i))
                 End If
             Next
@@ -1176,7 +1178,7 @@ Namespace Datenobjekte
                     End If
                     rs.Field("Zugriff") = Me.myBeschAdressen
                     rs.Update()
-                Else
+                ElseIf Me.myBeschAdressen IsNot Nothing Then
                     strSQL = String.Format("DELETE FROM logZugriffe WHERE BenutzerID = {0} AND Typ = 2 AND Gruppenzugang = 0;", Me.myID)
                     myDB.ExecuteSQL(strSQL)
                 End If
@@ -1195,7 +1197,7 @@ Namespace Datenobjekte
                     End If
                     rs.Field("Zugriff") = Me.myBeschProjekte
                     rs.Update()
-                Else
+                ElseIf Me.myBeschProjekte IsNot Nothing Then
                     strSQL = String.Format("DELETE FROM logZugriffe WHERE BenutzerID = {0} AND Typ = 0 AND Gruppenzugang = 0;", Me.myID)
                     myDB.ExecuteSQL(strSQL)
                 End If
@@ -1214,7 +1216,7 @@ Namespace Datenobjekte
                     End If
                     rs.Field("Zugriff") = Me.myBeschAufmass
                     rs.Update()
-                Else
+                ElseIf Me.myBeschAufmass IsNot Nothing Then
                     strSQL = String.Format("DELETE FROM logZugriffe WHERE BenutzerID = {0} AND Typ = 1 AND Gruppenzugang = 0;", Me.myID)
                     myDB.ExecuteSQL(strSQL)
                 End If
@@ -1235,7 +1237,7 @@ Namespace Datenobjekte
                     End If
                     rs.Field("Zugriff") = Me.myBeschOnline
                     rs.Update()
-                Else
+                ElseIf Me.myBeschOnline IsNot Nothing Then
                     strSQL = String.Format("DELETE FROM logZugriffe WHERE BenutzerID = {0} AND Typ = 9 AND Gruppenzugang = 0;", Me.myID)
                     myDB.ExecuteSQL(strSQL)
                 End If
@@ -1464,7 +1466,7 @@ Namespace Datenobjekte
             If String.IsNullOrEmpty(Me.myVorname) Then
                 Return "(" & Me.myKürzel & ") " & Me.myNachname
             ElseIf String.IsNullOrEmpty(Me.myNachname) Then
-                Return "(" & Me.myKürzel & ") " & Me.myKürzel
+                Return "(" & Me.myKürzel & ") " & Me.myVorname
             Else
                 Return "(" & Me.myKürzel & ") " & Me.myNachname & ", " & Me.myVorname
 
