@@ -88,8 +88,8 @@ Namespace Servers
             Dim objRS As New clsConnRS
             Dim sSQL As String
 
-            ' The list is created before the Try, so after a failed load Firmen returns an empty
-            ' or partial list rather than Nothing, and the property does not load again.
+            ' The list is created before the Try. After a failed load it is reset to Nothing and
+            ' the error is passed on, so the next access loads again.
             Me.myListFirmen = New SortedList(Of String, clsFirma)
 
             Try
@@ -107,7 +107,7 @@ Namespace Servers
                     objNeueFirma.Bezeichnung = CType(objRS.Field("FirmenBezeichnung"), String)
                     objNeueFirma.Kürzel = CType(objRS.Field("FirmenKuerzel"), String)
                     ' The list is keyed by Kürzel, so a duplicate Kürzel in logFirmen makes Add
-                    ' throw. Loading then stops in the Catch with only the rows read so far.
+                    ' throw. Loading then stops in the Catch, which discards the rows read so far.
                     Me.myListFirmen.Add(objNeueFirma.Kürzel, objNeueFirma)
                     objRS.MoveNext()
                 Loop
@@ -116,6 +116,8 @@ Namespace Servers
                 Call clsBnNETErrorLog.Init(clsBnNETInit.AppPath, clsBnNETInit.LoginInfo, clsBnNETInit.EigeneGrundDaten)
                 Call clsBnNETErrorLog.ErrorLog(ex, My.Resources.txtNachrichten.Fehler_DatenErmitteln, ex.Message)
                 Call clsBnNETErrorLog.Dispose()
+                Me.myListFirmen = Nothing
+                Throw
 
             Finally
                 objRS.Dispose()
@@ -152,14 +154,14 @@ Namespace Servers
                     Call clsSrvGrunddaten.KopiereDats(objFirma.Kürzel, True)
                     Call Me.FirmaAnlegen(objFirma)
                     ' The company is added to the list only after both steps succeed. Errors are
-                    ' logged and not rethrown, so the caller sees no failure and objFirma.ID keeps
-                    ' its old value.
+                    ' logged and passed on to the caller.
                     Me.myListFirmen.Add(objFirma.Kürzel, objFirma)
 
                 Catch ex As Exception
                     Call clsBnNETErrorLog.Init(clsBnNETInit.AppPath, clsBnNETInit.LoginInfo, clsBnNETInit.EigeneGrundDaten)
                     Call clsBnNETErrorLog.ErrorLog(ex, My.Resources.txtNachrichten.Fehler_FirmaAnlegen, ex.Message)
                     Call clsBnNETErrorLog.Dispose()
+                    Throw
 
                 End Try
 
@@ -243,6 +245,7 @@ Namespace Servers
                     Return False
 
                 End If
+                Throw New BenVerwExceptions.clsFirmaSaveException(My.Resources.txtNachrichten.Fehler_FirmaLöschen, ex)
 
             Catch ex As Exception
                 Throw New BenVerwExceptions.clsFirmaSaveException(My.Resources.txtNachrichten.Fehler_FirmaLöschen, ex)
