@@ -92,7 +92,7 @@ Namespace Servers
                     myConnRS.MoveNext()
                 Loop
 
-            Catch ex As System.ArithmeticException
+            Catch ex As System.Data.Common.DbException
                 ALVEDOR.Basics.bnNETBasis.clsBnNETErrorLog.Init(ALVEDOR.Common.bnNETBasis.clsBnNETInit.AppPath, ALVEDOR.Common.bnNETBasis.clsBnNETInit.LoginInfo, ALVEDOR.Common.bnNETBasis.clsBnNETInit.EigeneGrundDaten)
                 ALVEDOR.Basics.bnNETBasis.clsBnNETErrorLog.ErrorLog(ex,
                                                clsSrvGrunddaten.Programmname,
@@ -100,7 +100,7 @@ Namespace Servers
                                                MessageBoxIcon.Error)
                 ALVEDOR.Basics.bnNETBasis.clsBnNETErrorLog.Dispose()
 
-                ' An arithmetic error discards rows already read; any other exception keeps them
+                ' A database error discards rows already read; any other exception keeps them
                 ' in the list.
                 myListGruppen = New List(Of clsGruppe)
 
