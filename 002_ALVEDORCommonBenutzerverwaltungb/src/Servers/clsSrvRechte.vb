@@ -43,12 +43,17 @@ Namespace Servers
 
         Private ReadOnly Property Kategorien() As SortedDictionary(Of String, clsRechteKategorie)
             Get
-                ' The dictionary is assigned before loading, so if ladeKategorien throws it stays
-                ' non-Nothing, possibly half filled, and is not loaded again.
+                ' The dictionary is assigned before loading; if ladeKategorien throws it is reset
+                ' to Nothing, so the next access loads it again.
                 If myDictKategorien Is Nothing Then
                     myDictKategorien = New SortedDictionary(Of String, clsRechteKategorie)
 
-                    ladeKategorien()
+                    Try
+                        ladeKategorien()
+                    Catch
+                        myDictKategorien = Nothing
+                        Throw
+                    End Try
                 End If
                 Return myDictKategorien
             End Get
@@ -60,7 +65,12 @@ Namespace Servers
                 If myDictOnlKats Is Nothing Then
                     myDictOnlKats = New SortedDictionary(Of String, clsRechteKategorie)
 
-                    ladeOnlKategorien()
+                    Try
+                        ladeOnlKategorien()
+                    Catch
+                        myDictOnlKats = Nothing
+                        Throw
+                    End Try
                 End If
                 Return myDictOnlKats
             End Get
