@@ -5,7 +5,7 @@ Namespace Global.ALVEDOR.Artikel.bnNetArtikelVerwaltung
 
     Public Class clsArtikelverwaltung
 
-        Public Event Auswahl(ByVal sDDEText As String,                          ByVal slangtext As String,                          ByVal iMenge As Double,                          ByVal Artikel As ALVEDOR.Artikel.bnNetArtikelServer.clsArtikelBasis,                          ByVal sPosart As String)
+        Public Event Auswahl(ByVal sDDEText As String,                          ByVal slangtext As String,                          ByVal iMenge As Double,                          ByVal Artikel As ALVEDOR.Artikel.bnNetArtikelServer.clsArtikelBasis,                          ByRef sPosart As String)
 
 
         Public Sub New()

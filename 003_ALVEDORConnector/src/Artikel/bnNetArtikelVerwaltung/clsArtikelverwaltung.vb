@@ -493,14 +493,14 @@ Public Class clsArtikelverwaltung
                         ByVal Artikel As ALVEDOR.Artikel.bnNetArtikelServer.clsArtikelBasis, _
                         ByRef sPosart As String)
     ''' <summary>
-    ''' sPosart is taken ByVal here although the event passes it ByRef, so a value a host handler
-    ''' assigns to sPosart is not returned to the module.
+    ''' sPosart is taken ByRef here as the event passes it, so a value a host handler
+    ''' assigns to sPosart is returned to the module.
     ''' </summary>
     Private Sub _Auswahl(ByVal sDDEText As String, _
                         ByVal slangtext As String, _
                         ByVal iMenge As Double, _
                         ByVal Artikel As ALVEDOR.Artikel.bnNetArtikelServer.clsArtikelBasis, _
-                        ByVal sPosart As String)
+                        ByRef sPosart As String)
         ' The event is raised before logging, and there is no Try here, so an exception from a
         ' host handler skips the log line and reaches the module's RaiseEvent.
         RaiseEvent Auswahl(sDDEText, slangtext, iMenge, Artikel, sPosart)
@@ -592,6 +592,7 @@ Public Class clsArtikelverwaltung
 
         Catch ex As Exception
             ALVEDOR.Basics.bnNETBasis.clsBnNETErrorLog.ErrorLog(ex, "Fehler in der Artikelverwaltung-init.", "", MessageBoxIcon.Hand)
+            oArtikelverwaltung = Nothing
             Return False
         End Try
     End Function
