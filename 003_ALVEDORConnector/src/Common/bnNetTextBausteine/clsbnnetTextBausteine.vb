@@ -134,9 +134,13 @@ Public Class clsbnnetTextBausteine
         Try
             oBnnetTextBausteine = oObject
             ' Reading the property forces the assembly load and type lookup now, so a missing
-            ' module is logged at construction. The value itself is discarded. The passed object
-            ' stays assigned even if this fails.
+            ' module is logged at construction, and FormGeschlossen is subscribed as in initObject.
+            ' The passed object stays assigned even if this fails.
             Dim bla As Type = oTypeBnnetTextBausteine
+            If bla IsNot Nothing AndAlso Not IsNothing(oBnnetTextBausteine) Then
+                Dim eventinfo As System.Reflection.EventInfo = bla.GetEvent("FormGeschlossen")
+                eventinfo.AddEventHandler(oBnnetTextBausteine, System.Delegate.CreateDelegate(eventinfo.EventHandlerType, Me, "_FormGeschlossen"))
+            End If
         Catch ex As System.Exception
             Call ALVEDOR.Basics.bnNETBasis.clsBnNETErrorLog.ErrorLog(ex, "Fehler in der Selektionskriterien-New-WrapObject.", "", MessageBoxIcon.Hand)
         End Try
@@ -1143,7 +1147,7 @@ Public Class clsbnnetTextBausteine
     ''' <remarks></remarks>
     Private Function initObject(Optional ByVal oTypeArraySubClass() As Object = Nothing) As Boolean
         ' An instance that already exists is kept as it is, whether it came from an earlier Init
-        ' or from the wrapping constructor, and it is not subscribed to FormGeschlossen here.
+        ' or from the wrapping constructor; both have subscribed it to FormGeschlossen.
         ' Repeated Init calls therefore neither recreate the module object nor add a second
         ' handler.
         If Not IsNothing(oBnnetTextBausteine) Then Return True
