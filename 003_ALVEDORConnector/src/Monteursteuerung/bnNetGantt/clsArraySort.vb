@@ -96,9 +96,12 @@ Public Class clsArraySort
             ' GetField. GetProperty would return Nothing here.
             Dim fldArraySort As FieldInfo = oTypeArraySort.GetField("arrdrucken1")
             Dim o As Object = fldArraySort.GetValue(oArraySort)
-            ' The cast succeeds only if the field holds Nothing or an instance of this connector
-            ' class. Any other object raises an InvalidCastException.
-            Return CType(o, clsArraySort)
+            ' Nothing or an instance of this connector class is returned as it is. Any other
+            ' object is wrapped in a new connector instance.
+            If o Is Nothing OrElse TypeOf o Is clsArraySort Then
+                Return CType(o, clsArraySort)
+            End If
+            Return New clsArraySort(o, CType(Nothing, enumDummy))
         End Get
         Set(ByVal Value As clsArraySort)
             If IsNothing(oArraySort) Then
@@ -106,7 +109,7 @@ Public Class clsArraySort
             End If
 
             Dim fldArraySort As FieldInfo = oTypeArraySort.GetField("arrdrucken1")
-            fldArraySort.SetValue(oArraySort, Value)
+            fldArraySort.SetValue(oArraySort, If(Value Is Nothing, Nothing, Value.oArraySort))
         End Set
     End Property
 
