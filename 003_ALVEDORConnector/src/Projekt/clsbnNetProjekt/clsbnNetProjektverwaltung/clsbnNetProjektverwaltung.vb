@@ -622,6 +622,11 @@ Public Class clsbnNetProjektverwaltung
             Dim deRefreshBackground As System.Delegate = System.Delegate.CreateDelegate(evRefreshBackground.EventHandlerType, Me, "_RefreshBackground")
             evRefreshBackground.RemoveEventHandler(oBnNetProjektverwaltung, deRefreshBackground)
 
+            'EventHandler un-mapping CallPositionsverwaltung
+            Dim evCallPositionsverwaltung As System.Reflection.EventInfo = oTypeBnNetProjektverwaltung.GetEvent("CallPositionsverwaltung")
+            Dim deCallPositionsverwaltung As System.Delegate = System.Delegate.CreateDelegate(evCallPositionsverwaltung.EventHandlerType, Me, "_CallPositionsverwaltung")
+            evCallPositionsverwaltung.RemoveEventHandler(oBnNetProjektverwaltung, deCallPositionsverwaltung)
+
             ' Clearing the field after the core Dispose makes a second Dispose a no-op, since the
             ' block only runs while the object is set.
             _Dispose()
