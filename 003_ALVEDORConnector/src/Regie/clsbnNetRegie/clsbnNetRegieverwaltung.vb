@@ -615,6 +615,9 @@ Public Class clsbnNetRegieverwaltung
             eventInfo = oTypeBnNetRegieverwaltung.GetEvent("RefreshBackground")
             delegateMethod = System.Delegate.CreateDelegate(eventInfo.EventHandlerType, Me, "_RefreshBackground")
             eventInfo.RemoveEventHandler(oBnNetRegieverwaltung, delegateMethod)
+            eventInfo = oTypeBnNetRegieverwaltung.GetEvent("CallPositionsverwaltung")
+            delegateMethod = System.Delegate.CreateDelegate(eventInfo.EventHandlerType, Me, "_CallPositionsverwaltung")
+            eventInfo.RemoveEventHandler(oBnNetRegieverwaltung, delegateMethod)
             ' Runs before the reference is cleared, since _Dispose needs the object to call the
             ' module's Dispose.
             _Dispose()
