@@ -102,6 +102,13 @@ Public Class clsbnnetEPost
             ' Reading the property loads the assembly and caches the module type, so later calls
             ' do not repeat the lookup.
             Dim oType As Type = oTypeBnnetEPost
+            'Binde Event an das Object.
+            If Not IsNothing(oBnnetEPost) Then
+                Dim oEventInfo As EventInfo = oType.GetEvent("UebertragenerDatensatz")
+                Dim oDelegate As [Delegate] = [Delegate].CreateDelegate(oEventInfo.EventHandlerType, Me, _
+                                            "_UebertragenerDatensatz")
+                oEventInfo.AddEventHandler(oBnnetEPost, oDelegate)
+            End If
         Catch ex As Exception
             Call clsBnNETErrorLog.ErrorLog(ex, "Fehler in der Selektionskriterien-New-WrapObject.")
         End Try
