@@ -64,6 +64,10 @@ Namespace Verwaltung.bnNETOrdnerBeschriftung
                 args.SetValue(GetType(Boolean), 2)
                 args.SetValue(GetType(String), 3)
                 m = oTypeBnNetOrdnerBeschriftung.GetMethod("Init", args)
+                If m Is Nothing Then
+                    args.SetValue(GetType(String).MakeByRefType(), 3)
+                    m = oTypeBnNetOrdnerBeschriftung.GetMethod("Init", args)
+                End If
 
                 Dim paramsObj(CInt(m.GetParameters().Length - 1)) As Object
                 paramsObj(0) = sAppPath
@@ -71,6 +75,7 @@ Namespace Verwaltung.bnNETOrdnerBeschriftung
                 paramsObj(2) = bEigeneGrundDaten
                 paramsObj(3) = sParam
                 Dim result = m.Invoke(oBnNetOrdnerBeschriftung, paramsObj)
+                sParam = DirectCast(paramsObj(3), String)
                 Return DirectCast(result, Boolean)
             Catch ex As Exception
                 ALVEDOR.Basics.bnNETBasis.clsBnNETErrorLog.ErrorLog(ex, "Fehler im BnNetOrdnerBeschriftung Connector", "", MessageBoxIcon.Hand)
