@@ -68,13 +68,13 @@ Public Class bnNETFilterManager
         sSuchenTmp = sSQLSuchen
         sSQLSuchen = ""
         oFilterLeiste.Enabled = False
-        _Hauptfilter.bnEnabled = False
+        If Not _Hauptfilter Is Nothing Then _Hauptfilter.bnEnabled = False
         bnC1FlexGrid.AllowFiltering = False
     End Sub
     Public Sub enableFilterWithoutFilterChangedEvent()
         sSQLSuchen = sSuchenTmp
         oFilterLeiste.Enabled = True
-        _Hauptfilter.bnEnabled = True
+        If Not _Hauptfilter Is Nothing Then _Hauptfilter.bnEnabled = True
         bnC1FlexGrid.Glyphs(GlyphEnum.FilteredColumn) = My.Resources.filter
         bnC1FlexGrid.AllowFiltering = True
     End Sub
@@ -89,13 +89,15 @@ Public Class bnNETFilterManager
                     oBuilder.Append("(").Append(sSQLSuchen).Append(")")
                 End If
 
-                ' When the wrapped search text starts with three opening brackets and has no
-                ' closing triple anywhere, one or two brackets are added so the text ends in
+                ' When the wrapped search text starts with three opening brackets, has no closing
+                ' triple anywhere and has more opening than closing brackets, one or two brackets
+                ' are added so the text ends in
                 ' ")))". Example: "((a=1) or (b=2)" becomes "(((a=1) or (b=2))", which ends in
                 ' "))", so one more ")" is added, giving "(((a=1) or (b=2)))".
                 If oBuilder.ToString().StartsWith("(((") And _
                    (oBuilder.ToString().EndsWith("))") Or oBuilder.ToString().EndsWith(")")) Then
-                    If oBuilder.ToString().Contains(")))") = False Then
+                    If oBuilder.ToString().Contains(")))") = False AndAlso _
+                       oBuilder.ToString().Split("("c).Length > oBuilder.ToString().Split(")"c).Length Then
                         If oBuilder.ToString().EndsWith("))") Then
                             oBuilder = oBuilder.Append(")")
                         Else
@@ -743,13 +745,14 @@ Public Class bnNETFilterManager
             oC1HitTestInfo = Me.bnC1FlexGrid.HitTest(e.X, e.Y)
             iRow = oC1HitTestInfo.Row
         End If
-        If iRow > 0 Then Exit Sub
+        If iRow <> 0 Then Exit Sub
 
         iCol = Me.bnC1FlexGrid.MouseCol
         If iCol = -1 Then
             oC1HitTestInfo = Me.bnC1FlexGrid.HitTest(e.X, e.Y)
             iCol = oC1HitTestInfo.Column
         End If
+        If iCol < 0 Then Exit Sub
 
         ' Filter ?
         If Me.bnC1FlexGrid.ScrollPosition.X + Me.bnC1FlexGrid.Cols(iCol).Left + Me.bnC1FlexGrid.Cols(iCol).WidthDisplay - 15 < e.X Then
