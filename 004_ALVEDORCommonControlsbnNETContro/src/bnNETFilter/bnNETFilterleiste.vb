@@ -24,7 +24,7 @@ Public Class bnNETFilterleiste
     ''' <summary>
     ''' List order is both the display order and the index in each element's name.
     ''' </summary>
-    Friend oListOFFilters As List(Of clsGridFilterManagerFilter)
+    Friend oListOFFilters As New List(Of clsGridFilterManagerFilter)
 
 
 #End Region
@@ -142,6 +142,8 @@ Public Class bnNETFilterleiste
 
         For Each osc As Control In oListOFControls
             Me.pnlFilterElemente.Controls.Remove(osc)
+            RemoveHandler CType(osc, ucFilterLeistenElement).bnClosed, AddressOf FilterElement_Closed
+            osc.Dispose()
         Next
         Dim iIndexOfAktiveFilters As Integer = 0
         ' The running index matches each filter's list position, as addFilter needs.
@@ -195,6 +197,7 @@ Public Class bnNETFilterleiste
     ''' <remarks></remarks>
     Friend Sub setFilters(ByRef oList As List(Of clsFilterManagerFeld))
         Me.oListOFFilters.Clear()
+        showFilters()
         Dim oSorted As New SortedDictionary(Of Integer, clsFilterManagerFeld)
         For Each oFeld As clsFilterManagerFeld In oList
             ' Only fields with a where clause, at least one value and no main-filter flag get an
@@ -407,8 +410,8 @@ Public Class bnNETFilterleiste
     End Sub
 
     Private Sub bnNETFilterleiste_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        ' The list exists only after Load, so members that use it need the control to have loaded.
-        oListOFFilters = New List(Of clsGridFilterManagerFilter)
+        ' The list is created with the control; Load only creates it if it is missing.
+        If oListOFFilters Is Nothing Then oListOFFilters = New List(Of clsGridFilterManagerFilter)
     End Sub
 
     ''' <summary>
