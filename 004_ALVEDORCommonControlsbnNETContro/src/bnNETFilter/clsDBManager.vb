@@ -297,6 +297,8 @@ Friend Class clsDBManager
                 db_schliessen()
                 Return oDatatable
             End If
+            db_schliessen()
+            Throw
         End Try
         oDatatable = rs.Dataset.Tables(0)
         If Not oDbConnect.GetDBPfad(oDicTableDBPath(DbParameter.TabellenName)).ToUpper.StartsWith("SQL") Then
@@ -370,6 +372,7 @@ Friend Class clsDBManager
         rs.SQL(sSQLScript, "verdichtet", CShort(lHwnd), 0)
 
         oDatatable = rs.Dataset.Tables(0)
+        db_schliessen()
 
         Dim o As DataRow = oDatatable.NewRow
         o(0) = False
@@ -419,6 +422,7 @@ Friend Class clsDBManager
 
         oDatatable = rs.Dataset.Tables(0)
         oDatatable = clsLookUp.getJoinedTable(oDatatable, sSpaltenName, DbParameter.LookUpId)
+        db_schliessen()
 
         Dim o As DataRow = oDatatable.NewRow
         o(0) = False
@@ -443,6 +447,7 @@ Friend Class clsDBManager
         sSQLScript = getSelectWithWhere(DBParameter.SQLWhereGesetzeFilter, sSQLScript, DBParameter)
         rs.SQL(sSQLScript, "verdichtet", CShort(lHwnd), 0)
         oDatatable = rs.Dataset.Tables(0)
+        db_schliessen()
         Dim o As DataRow = oDatatable.NewRow
         o(0) = False
         o(1) = "(Alles auswählen)"
@@ -575,7 +580,7 @@ Friend Class clsDBManager
 
         sSQL = sSQL.Substring(0, sSQL.Length() - iEndestringLen) & sEndstring
 
-        If oWerte.Contains("ohne Wert") Or oWerte.Contains("") Then
+        If oWerte.Contains("ohne Wert") Or oWerte.Contains("") Or oWerte.Contains("-22222") Then
             sSQL = "(" & sSQL & " or " & dbParameter.SpaltenName & " is null)"
         End If
 
@@ -602,6 +607,9 @@ Friend Class clsDBManager
                     sWert &= s & ","
                 End If
             Next
+            If sWert = "" Then
+                Return erzeugeWhereClauseFuerStrukturierteDaten(dbParameter, oWerte, True)
+            End If
             sWert = sWert.Substring(0, sWert.Length - 1)
             sSQL = String.Format(sSQL, sWert)
 
@@ -661,7 +669,7 @@ Friend Class clsDBManager
                 sNEueSql = sSQLSricptForFilter.Replace("WHERE", "WHERE " & sWhereAndereFilter & " and ")
             Else
                 If sWhereAndereFilter.StartsWith(" and") Then
-                    sWhereAndereFilter = sWhereAndereFilter.Replace(" and", "")
+                    sWhereAndereFilter = sWhereAndereFilter.Substring(" and".Length)
                 End If
                 sNEueSql = sSQLSricptForFilter.Replace("group by", "WHERE " & sWhereAndereFilter & " group by ")
             End If
