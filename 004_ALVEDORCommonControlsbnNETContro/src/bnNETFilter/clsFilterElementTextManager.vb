@@ -79,7 +79,7 @@ Friend Class clsFilterElementTextManager
 
         For Each strWert As String In oWerte
 
-            If Not strWert = "ohne Wert" Then
+            If Not strWert = "ohne Wert" And Not strWert = "" Then
 
                 strFilterText = strFilterText & strWert & ","
 
@@ -88,12 +88,12 @@ Friend Class clsFilterElementTextManager
         Next
 
         ' Drops the trailing comma.
-        strFilterText = strFilterText.Substring(0, strFilterText.Length - 1)
+        If strFilterText.EndsWith(",") Then strFilterText = strFilterText.Substring(0, strFilterText.Length - 1)
 
         ' An empty entry is also shown as "ohne Wert".
         If oWerte.Contains("ohne Wert") Or oWerte.Contains("") Then
 
-            strFilterText += ",ohne Wert"
+            strFilterText += If(strFilterText.EndsWith("="), "", ",") & "ohne Wert"
 
         End If
 
