@@ -669,7 +669,6 @@ Friend Class ucFilterFuerDatum
                     Select Case cRow.Node.Level
                         Case 1 'Wenn Jahr gewählt, dann den Status auf jeden Fall auf sichtbar und Checked setzten
                             For Each nodelvl2 As C1.Win.C1FlexGrid.Node In cRow.Node.Nodes
-                                _SelectedDates.Add(CType(CType(nodelvl2.Row, C1.Win.C1FlexGrid.RowCol).UserData, String))
                                 CType(nodelvl2.Row, C1.Win.C1FlexGrid.RowCol).Visible = True
                                 C1FlexGrid1.SetCellCheck(nodelvl2.Row.Index, 1, C1.Win.C1FlexGrid.CheckEnum.Checked)
                                 For Each nodelvl3 As C1.Win.C1FlexGrid.Node In nodelvl2.Nodes
@@ -691,7 +690,7 @@ Friend Class ucFilterFuerDatum
 
                         Case 2 'Wenn Monat gewählt, dann den Parent-Level einschlichen
                             CType(cRow.Node.Parent.Row, C1.Win.C1FlexGrid.RowCol).Visible = True
-                            C1FlexGrid1.SetCellCheck(cRow.Node.Parent.Row.Index, 1, C1.Win.C1FlexGrid.CheckEnum.Checked)
+                            C1FlexGrid1.SetCellCheck(cRow.Node.Parent.Row.Index, 1, C1.Win.C1FlexGrid.CheckEnum.Grayed)
                             For Each nodelvl3 As C1.Win.C1FlexGrid.Node In cRow.Node.Nodes
                                 _SelectedDates.Add(CType(CType(nodelvl3.Row, C1.Win.C1FlexGrid.RowCol).UserData, String))
                                 CType(nodelvl3.Row, C1.Win.C1FlexGrid.RowCol).Visible = True
@@ -702,10 +701,10 @@ Friend Class ucFilterFuerDatum
                         Case 3 'Wenn Tag gewählt, dann den Parent-Level einschlichen
                             _SelectedDates.Add(CType(CType(cRow, C1.Win.C1FlexGrid.RowCol).UserData, String))
                             CType(cRow.Node.Parent.Row, C1.Win.C1FlexGrid.RowCol).Visible = True
-                            C1FlexGrid1.SetCellCheck(cRow.Node.Parent.Row.Index, 1, C1.Win.C1FlexGrid.CheckEnum.Checked)
+                            C1FlexGrid1.SetCellCheck(cRow.Node.Parent.Row.Index, 1, C1.Win.C1FlexGrid.CheckEnum.Grayed)
 
                             CType(cRow.Node.Parent.Parent.Row, C1.Win.C1FlexGrid.RowCol).Visible = True
-                            C1FlexGrid1.SetCellCheck(cRow.Node.Parent.Parent.Row.Index, 1, C1.Win.C1FlexGrid.CheckEnum.Checked)
+                            C1FlexGrid1.SetCellCheck(cRow.Node.Parent.Parent.Row.Index, 1, C1.Win.C1FlexGrid.CheckEnum.Grayed)
                     End Select
                 Else
                     C1FlexGrid1.SetCellCheck(cRow.Index, 1, C1.Win.C1FlexGrid.CheckEnum.Unchecked)
