@@ -98,10 +98,6 @@ Friend Class ucFilterFuerStrukturierteDaten
         End If
 
         Me.C1FlexGrid1.Cols(1).Width = 31
-        ' Scrolls to the first ticked row only when it lies beyond row 10, e.g. row 15 becomes the
-        ' top row.
-        Dim fRowCount As Integer = Me.C1FlexGrid1.FindRow(True, 0, 1, False)
-        If fRowCount > 10 Then Me.C1FlexGrid1.TopRow = fRowCount
         Me.C1FlexGrid1.Cols(2).AllowEditing = False
 
         ' Column 3 holds the value returned for modes Zwei and Drei; it is used but not shown.
@@ -179,6 +175,10 @@ Friend Class ucFilterFuerStrukturierteDaten
             ' Nothing leaves row 0 indeterminate when only some rows are ticked.
             Me.C1FlexGrid1.Rows(0)(1) = Nothing
         End If
+        ' Scrolls to the first ticked row only when it lies beyond row 10, e.g. row 15 becomes the
+        ' top row.
+        Dim fRowCount As Integer = Me.C1FlexGrid1.FindRow(True, 0, 1, False)
+        If fRowCount > 10 Then Me.C1FlexGrid1.TopRow = fRowCount
         iVisibleRows = Me.C1FlexGrid1.Rows.Count - 1
         AddHandler C1FlexGrid1.CellChecked, AddressOf C1FlexGrid1_CellChecked
     End Sub
