@@ -190,8 +190,7 @@ Public Class bnNETProgressBar
     Private m_nGradientMode As enuGradientMode = enuGradientMode.VerticalBlend
 
     ''' <summary>
-    ''' nValue is kept between paints, so a Value that is neither below Step nor a multiple of
-    ''' it redraws the fill from the previous paint.
+    ''' nValue holds the step-rounded fill value computed on the last paint.
     ''' </summary>
     Private nValue As Integer
 
@@ -212,6 +211,7 @@ Public Class bnNETProgressBar
                 nBorder = 1
                 Dim penBlack As New Pen(Color.Black)
                 gr.DrawRectangle(penBlack, 0, 0, Width - 1, Height - 1)
+                penBlack.Dispose()
             ' Dark top and left edges with light bottom and right edges make the border look
             ' sunken.
             Case BorderStyle.Fixed3D
@@ -223,11 +223,11 @@ Public Class bnNETProgressBar
                 penBlack.Color = SystemColors.ControlLightLight
                 gr.DrawLine(penBlack, 0, Height - 1, Width - 1, Height - 1)
                 gr.DrawLine(penBlack, Width - 1, Height - 1, Width - 1, 0)
+                penBlack.Dispose()
         End Select
 
         Try
-            ' Any exception here, such as Mod by a zero Step, is swallowed so painting goes on
-            ' with nValue as last computed.
+            ' Any exception here is swallowed so painting goes on with nValue as last computed.
             Dim nStep As Integer = m_nStep
             If m_nValue = 0 Then
                 nValue = 0
@@ -235,11 +235,15 @@ Public Class bnNETProgressBar
                 ' The fill advances in Step increments: a Value below Step draws one full
                 ' step, and a Value on a step boundary draws one step further. Example with
                 ' Step 10: Value 5 draws 10, Value 50 draws 60.
-                If m_nValue < nStep Then
+                If nStep = 0 Then
+                    nValue = m_nValue
+                ElseIf m_nValue < nStep Then
                     nValue = m_nStep
                 Else
                     If m_nValue Mod nStep = 0 Then
                         nValue = m_nValue + m_nStep
+                    Else
+                        nValue = (m_nValue \ nStep + 1) * nStep
                     End If
                 End If
             End If
@@ -255,10 +259,10 @@ Public Class bnNETProgressBar
         Dim pen As New Pen(MyBase.ForeColor)
 
         Dim rcFrom As Rectangle
-        ' Minimum is at least 0 and Maximum is above it, so Maximum is at least 1 and cannot
-        ' divide by zero. Example: Width 100, Maximum 100, nValue 60, Fixed3D border 1 gives
+        ' Maximum is above Minimum, so Maximum - Minimum is at least 1 and cannot divide by
+        ' zero. Example: Width 100, range 0 to 100, nValue 60, Fixed3D border 1 gives
         ' CInt(60 - 2) = 58 pixels.
-        rcFrom = New Rectangle(nBorder, nBorder, CInt(Width / m_nMaximum * nValue - nBorder * 2), Height - nBorder * 2)
+        rcFrom = New Rectangle(nBorder, nBorder, CInt(Width / (m_nMaximum - m_nMinimum) * (nValue - m_nMinimum) - nBorder * 2), Height - nBorder * 2)
         ' LinearGradientBrush rejects a zero-sized rectangle, so each dimension is at least 1.
         If rcFrom.Width = 0 Then rcFrom.Width = 1
         If rcFrom.Height = 0 Then rcFrom.Height = 1
@@ -283,6 +287,8 @@ Public Class bnNETProgressBar
         End Select
 
         gr.FillRectangle(brush, rcFrom)
+        brush.Dispose()
+        pen.Dispose()
 
         Dim sFillText As String = String.Empty
 
@@ -294,16 +300,16 @@ Public Class bnNETProgressBar
             Case enuStyle.ccPercentage
                 ' The percentage is based on the drawn, step-rounded nValue, not on Value.
                 ' Example: nValue 60, range 0 to 100 gives "60 %".
-                sFillText = CInt(nValue / (m_nMaximum - m_nMinimum) * 100).ToString & " %"
+                sFillText = CInt((nValue - m_nMinimum) / (m_nMaximum - m_nMinimum) * 100).ToString & " %"
             Case enuStyle.ccBoth
                 If m_sText = "" Then
-                    sFillText = CInt(nValue / (m_nMaximum - m_nMinimum) * 100).ToString & " %"
+                    sFillText = CInt((nValue - m_nMinimum) / (m_nMaximum - m_nMinimum) * 100).ToString & " %"
                 Else
                     Dim sSpace As String = ""
                     ' Adds exactly one space between caption and percentage unless the caption
                     ' already ends with one.
                     If m_sText.EndsWith(" ") = False Then sSpace = " "
-                    sFillText = m_sText & sSpace & CInt(nValue / (m_nMaximum - m_nMinimum) * 100).ToString & " %"
+                    sFillText = m_sText & sSpace & CInt((nValue - m_nMinimum) / (m_nMaximum - m_nMinimum) * 100).ToString & " %"
                 End If
         End Select
 
@@ -328,6 +334,7 @@ Public Class bnNETProgressBar
             End Select
 
             gr.DrawString(sFillText, Font, BColor, nXPos, nYPos)
+            BColor.Dispose()
         End If
 
     End Sub
