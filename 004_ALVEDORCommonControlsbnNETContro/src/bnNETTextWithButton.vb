@@ -66,7 +66,7 @@ Public Class bnNETTextWithButton
     End Property
     <ComponentModel.Description("Gibt die maximale Anzahl der Zeichen an, die im Bearbeitungsssteuerelement eingegeben werden können.")> _
     <ComponentModel.Category("Verhalten")> _
-    <ComponentModel.DefaultValue(0)> _
+    <ComponentModel.DefaultValue(32767)> _
     Property MaxLength() As Integer
         Get
             Return txtText.MaxLength
