@@ -111,13 +111,12 @@ Public Class bnNETUnitInput
         Call clsBnNETErrorLog.Init(m_oInit)
 
         Try
-            ' The units are read only on the first Init. A later reload goes through
-            ' btnUnitEdit_Click.
+            ' The units are read on each Init until they have loaded successfully. A later reload goes
+            ' through btnUnitEdit_Click.
             If Not bUnitsLoaded Then
                 Call EinheitenLaden()
-                bUnitsLoaded = True
             End If
-            Return True
+            Return bUnitsLoaded
 
         Catch ex As Exception
             ' After a failure the cursor is reset and the connection and recordset are dropped, so
@@ -158,8 +157,10 @@ Public Class bnNETUnitInput
             Cursor = Cursors.WaitCursor
             cboEinheit.Items.Clear()
             oUnits.Clear()
+            bUnitsLoaded = False
             Dim dbConn As New bnNETDbConnect.DBConnect
             If Not dbConn.Init(clsBnNETInit.AppPath, clsBnNETInit.LoginInfo, clsBnNETInit.EigeneGrundDaten) Then
+                Cursor = Cursors.Default
                 Exit Sub
             End If
             If Not dbOpenDatacVer(dbConn.GetDBPfad(bnNETDbConnect.DBArten.datacVer)) Then
@@ -190,10 +191,10 @@ Public Class bnNETUnitInput
                     tUnit.sHauptEinheit = sWertArr(0).Trim
                     If sWertArr.GetUpperBound(0) > 0 Then
                         For k = 1 To sWertArr.GetUpperBound(0)
-                            If k = 0 Then
+                            If k = 1 Then
                                 tUnit.sWeitereEinheiten = sWertArr(k).Trim
                             Else
-                                tUnit.sWeitereEinheiten = "; " & sWertArr(k).Trim
+                                tUnit.sWeitereEinheiten &= "; " & sWertArr(k).Trim
                             End If
                         Next
                     End If
@@ -205,14 +206,21 @@ Public Class bnNETUnitInput
             End While
             ' The list is sorted, so this picks the alphabetically first unit. It fires
             ' SelectedIndexChanged and bnUnitChanged during loading.
-            cboEinheit.SelectedIndex = 0
+            If cboEinheit.Items.Count > 0 Then cboEinheit.SelectedIndex = 0
             rsUnits = Nothing
             dbDatacVer.CloseDatabase()
             dbDatacVer = Nothing
             dbConn = Nothing
+            bUnitsLoaded = True
             Cursor = Cursors.Default
         Catch ex As Exception
+            Cursor = Cursors.Default
             Call clsBnNETErrorLog.ErrorLog(ex, APP_NAME, "Fehler beim Laden der Einheiten!", MessageBoxIcon.Error)
+            rsUnits = Nothing
+            If dbDatacVer IsNot Nothing Then
+                dbDatacVer.CloseDatabase()
+            End If
+            dbDatacVer = Nothing
         End Try
     End Sub
 
@@ -392,6 +400,7 @@ Public Class bnNETUnitInput
         ' connection.
         bUnitEdit.obnNETUnitInput = Me
         bUnitEdit.ShowDialog()
+        bUnitEdit.Dispose()
         bUnitEdit = Nothing
         EinheitenLaden()
         bnEinheit = sOldEinheit
