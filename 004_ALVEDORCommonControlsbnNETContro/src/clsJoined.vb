@@ -129,13 +129,13 @@ Public Class clsJoined
         ' Yields at most two rows: 'ja'/1 for a weight above zero, and 'nein'/0 for zero, negative
         ' or missing weight, because ISNULL maps a missing weight to -1.
         ListOfSQLAbfragen.Add("Select cast(0 as bit) as bitfeld,  CASE WHEN ISNULL(Gewicht, -1) > 0  THEN 'ja' ELSE 'nein' END AS genericfieldname1, CASE WHEN ISNULL(Gewicht, -1) > 0  THEN 1 ELSE 0 END AS genericfieldname2  from hptl_lagerartikelqualifikation LEFT JOIN hptl_LagerGewichtRohstoffe ON hptl_LagerArtikelQualifikation.LagerNr = hptl_LagerGewichtRohstoffe.LagerNr group by CASE WHEN ISNULL(Gewicht, -1) > 0  THEN 'ja' ELSE 'nein' END, CASE WHEN ISNULL(Gewicht, -1) > 0  THEN 1 ELSE 0  END   order by genericfieldname2 asc;")
-        ' In Access, IsNull returns -1 or 0, so IsNull(Gewicht)+1 is 0 for a missing weight and 1
-        ' for any stored weight.
-        ListOfAccessAbfragen.Add("SELECT 0 AS bitfeld, IIf(IsNull(Gewicht)+1>0,'ja','nein') AS Ausdr1, IsNull(Gewicht)+1 AS genericfieldname FROM hptl_lagerartikelqualifikation LEFT JOIN hptl_LagerGewichtRohstoffe ON hptl_lagerartikelqualifikation.LagerNr = hptl_LagerGewichtRohstoffe.LagerNr GROUP BY IsNull(Gewicht)+1 ORDER BY IsNull(Gewicht)+1;")
+        ' In Access, IIf(Gewicht>0,1,0) is 1 for a weight above zero and 0 for zero, negative
+        ' or missing weight, because a comparison with Null is not true.
+        ListOfAccessAbfragen.Add("SELECT 0 AS bitfeld, IIf(Gewicht>0,'ja','nein') AS Ausdr1, IIf(Gewicht>0,1,0) AS genericfieldname FROM hptl_lagerartikelqualifikation LEFT JOIN hptl_LagerGewichtRohstoffe ON hptl_lagerartikelqualifikation.LagerNr = hptl_LagerGewichtRohstoffe.LagerNr GROUP BY IIf(Gewicht>0,1,0), IIf(Gewicht>0,'ja','nein') ORDER BY IIf(Gewicht>0,1,0);")
 
         ' {0} takes the ticked keys, e.g. "0,1".
         ListOfSQLWhere.Add(" CASE WHEN ISNULL(Gewicht, -1) > 0  THEN 1 ELSE 0 END IN ({0}) ")
-        ListOfAccessWhere.Add(" (IsNull(Gewicht)+1) IN ({0}) ")
+        ListOfAccessWhere.Add(" (IIf(Gewicht>0,1,0)) IN ({0}) ")
 
     End Sub
 

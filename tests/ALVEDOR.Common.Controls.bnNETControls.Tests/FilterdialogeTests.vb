@@ -69,7 +69,7 @@ Public Class FilterdialogeTests
             Assert.Equal({"(Alles auswählen)", "nein", "ja"}, Enumerable.Range(0, oListe.Rows.Count).Select(Function(r) CStr(oListe.Rows(r)(2))))
             Haken(oListe, "nein")
             clsFenster.Ok(oDialog)
-            Assert.Equal(" (IsNull(Gewicht)+1) IN (1) ", f.sWhere)
+            Assert.Equal(" (IIf(Gewicht>0,1,0)) IN (1) ", f.sWhere)
             Assert.Equal({"Rohstoff=ja"}, f.Chips())
             Assert.Equal(2, Testdaten.Anzahl("Lagerbasis", "SELECT A.LagerNr FROM hptl_LagerArtikelQualifikation A LEFT JOIN hptl_LagerGewichtRohstoffe ON A.LagerNr = hptl_LagerGewichtRohstoffe.LagerNr WHERE " & f.sWhere))
         End Using
