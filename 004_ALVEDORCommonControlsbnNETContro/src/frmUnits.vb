@@ -64,7 +64,7 @@ Friend Class frmUnits
             obnNETUnitInput.rsUnits.MoveNext()
         End While
 
-        Me.C1fgEinheiten.Row = 1
+        If Me.C1fgEinheiten.Rows.Count > 1 Then Me.C1fgEinheiten.Row = 1
         Me.ShowEinheit()
 
         ' The database is only open while loading. Each save on Leave opens it again.
