@@ -43,6 +43,7 @@ Friend Class ucFilterLeistenElement
         Set(ByVal value As Boolean)
             _Locked = value
             chkActive.Enabled = Not (_Locked)
+            lblEntfernen.Visible = Not (_Locked)
         End Set
     End Property
 
