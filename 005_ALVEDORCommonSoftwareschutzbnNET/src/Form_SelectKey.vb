@@ -37,8 +37,8 @@ Friend Class Form_SelectKey
         'Show datatable in the datagridview, resize form correctly (-> scrollbar issue) and finally set disabled styles to it
         dgvSentinelKeys.DataSource = t
         ' The grid has no scrollbars, so it is sized to fit the header plus every row: a 23-pixel
-        ' header and three 22-pixel rows give 79.
-        Dim localHeight As Integer = dgvSentinelKeys.ColumnHeadersHeight - 10
+        ' header and three 22-pixel rows give 89.
+        Dim localHeight As Integer = dgvSentinelKeys.ColumnHeadersHeight
         i = 0
         Do
             localHeight += dgvSentinelKeys.Rows(i).Height
