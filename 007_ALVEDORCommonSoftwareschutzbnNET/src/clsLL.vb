@@ -257,14 +257,20 @@ Friend Class clsLL
         End If
         If IO.Directory.Exists(sPfad) = False Then
             IO.Directory.CreateDirectory(sPfad)
-            ' The .lsp files are copied only when the user folder is new, so an existing folder is
-            ' never refreshed. A missing Formular folder makes this throw from the constructor.
-            directoryDefault = IO.Directory.GetFiles(bnNETBasis.clsBnNETInit.AppPath & "Formular\", "*.lsp")
-            For Each Datei As String In directoryDefault
-                ' Substring keeps the leading backslash and TrimStart removes it. For example,
-                ' "...\Formular\a.lsp" becomes "a.lsp".
-                IO.File.Copy(Datei, sPfad + Datei.Substring(Datei.LastIndexOf("\")).TrimStart({"\"c}))
-            Next
+            Try
+                ' The .lsp files are copied only when the user folder is new, so an existing folder is
+                ' never refreshed. A missing Formular folder makes this throw from the constructor.
+                directoryDefault = IO.Directory.GetFiles(bnNETBasis.clsBnNETInit.AppPath & "Formular\", "*.lsp")
+                For Each Datei As String In directoryDefault
+                    ' Substring keeps the leading backslash and TrimStart removes it. For example,
+                    ' "...\Formular\a.lsp" becomes "a.lsp".
+                    IO.File.Copy(Datei, sPfad + Datei.Substring(Datei.LastIndexOf("\")).TrimStart({"\"c}))
+                Next
+            Catch
+                ' The incomplete user folder is removed so that the next run copies the forms again.
+                IO.Directory.Delete(sPfad, True)
+                Throw
+            End Try
         End If
 
         Return sPfad
