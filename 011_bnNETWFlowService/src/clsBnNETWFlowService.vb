@@ -23,6 +23,10 @@ Public Class clsBnNETWFlowService
 
 	Private MyFileSystemWatcher As FileSystemWatcher = Nothing
 
+	Private ReadOnly _SyncLock As New Object
+
+	Private _Stopped As Boolean = False
+
 	Private disposedValue As Boolean	' Dient zur Erkennung redundanter Aufrufe.
 
 	Function getDescription() As String Implements IServiceDll.getDescription
@@ -71,10 +75,13 @@ Public Class clsBnNETWFlowService
 	Sub startService() Implements IServiceDll.startService
 
 		Try
+			_Stopped = False
 			' The watcher only reports files created after it starts, so files already waiting are
 			' handled first.
 			ReadExistingXMLFiles()
-			StartFileSystemWatcher()
+			SyncLock _SyncLock
+				StartFileSystemWatcher()
+			End SyncLock
 
 		Catch ex As Exception
 			File.AppendAllText(AppDomain.CurrentDomain.BaseDirectory & LOGFILE_NAME, "Fehler beim Starten des Service!" & vbCrLf & vbCrLf & ex.ToString())
@@ -115,7 +122,11 @@ Public Class clsBnNETWFlowService
 			' This matches any name ending in "xml", with or without a dot, but never ".err"
 			' files.
 			If strFilePath.ToLower().EndsWith("xml") Then
-				EreignisAktivitätenAusXmlErzeugen(strFilePath)
+				SyncLock _SyncLock
+					If File.Exists(strFilePath) Then
+						EreignisAktivitätenAusXmlErzeugen(strFilePath)
+					End If
+				End SyncLock
 			End If
 		Next
 	End Sub
@@ -137,7 +148,11 @@ Public Class clsBnNETWFlowService
 			Return
 		End Try
 
-		EreignisAktivitätenAusXmlErzeugen(e.FullPath)
+		SyncLock _SyncLock
+			If File.Exists(e.FullPath) Then
+				EreignisAktivitätenAusXmlErzeugen(e.FullPath)
+			End If
+		End SyncLock
 	End Sub
 
 	Private Sub FileSystemWatcherXML_Error(sender As Object, e As ErrorEventArgs)
@@ -150,22 +165,30 @@ Public Class clsBnNETWFlowService
 	End Sub
 
 	Private Sub FileSystemWatcherXML_Reconnect()
-		StopFileSystemWatcher()
+		SyncLock _SyncLock
+			StopFileSystemWatcher()
+		End SyncLock
 
-		' This blocks the calling thread and returns only once a watcher exists. A new watcher is
-		' created only when the folder is found twice, 60 s apart.
+		' This blocks the calling thread and returns once a watcher exists or the service has been
+		' stopped. A new watcher is created only when the folder is found twice, 60 s apart.
 		Do
 			If Directory.Exists(_MeineEinstellungen.DbOutputPath) Then
 				Threading.Thread.Sleep(60000)
 
-				If Directory.Exists(_MeineEinstellungen.DbOutputPath) Then
-					StartFileSystemWatcher()
-				End If
+				SyncLock _SyncLock
+					If Not _Stopped AndAlso Directory.Exists(_MeineEinstellungen.DbOutputPath) Then
+						StartFileSystemWatcher()
+					End If
+				End SyncLock
 
 			Else
 				Threading.Thread.Sleep(60000)
 			End If
-		Loop Until MyFileSystemWatcher IsNot Nothing
+		Loop Until MyFileSystemWatcher IsNot Nothing OrElse _Stopped
+
+		If _Stopped Then
+			Return
+		End If
 
 		File.AppendAllText(AppDomain.CurrentDomain.BaseDirectory & LOGFILE_NAME, "FileSystemWatcher: Verbindung wiederhergestellt." & vbCrLf)
 
@@ -176,7 +199,10 @@ Public Class clsBnNETWFlowService
 
 	Sub stopService(sender As Object, timeToLive As Integer) Implements IServiceDll.stopService
 		Try
-			StopFileSystemWatcher()
+			SyncLock _SyncLock
+				_Stopped = True
+				StopFileSystemWatcher()
+			End SyncLock
 
 		Catch ex As Exception
 			File.AppendAllText(AppDomain.CurrentDomain.BaseDirectory & LOGFILE_NAME, "Fehler beim Beenden des Service!" & vbCrLf & vbCrLf & ex.ToString())
@@ -257,14 +283,20 @@ Public Class clsBnNETWFlowService
 		Catch ex As Exception
 			File.AppendAllText(AppDomain.CurrentDomain.BaseDirectory & LOGFILE_NAME, "Fehler beim Laden der XML-Datei '" & XmlFilePath & "'!" & vbCrLf & vbCrLf & ex.ToString())
 
-			' Rename throws if the target already exists, so an older .err file with the same name
-			' is removed first.
-			If File.Exists(XmlFilePath & ".err") Then
-				File.Delete(XmlFilePath & ".err")
-			End If
+			Try
+				' Rename throws if the target already exists, so an older .err file with the same name
+				' is removed first.
+				If File.Exists(XmlFilePath & ".err") Then
+					File.Delete(XmlFilePath & ".err")
+				End If
 
-			' The .err name no longer ends in "xml", so later folder scans skip this file.
-			Rename(XmlFilePath, XmlFilePath & ".err")
+				' The .err name no longer ends in "xml", so later folder scans skip this file.
+				Rename(XmlFilePath, XmlFilePath & ".err")
+
+			Catch exRename As Exception
+				File.AppendAllText(AppDomain.CurrentDomain.BaseDirectory & LOGFILE_NAME, "Fehler beim Umbenennen der XML-Datei '" & XmlFilePath & "'!" & vbCrLf & vbCrLf & exRename.ToString())
+
+			End Try
 
 			Return
 
