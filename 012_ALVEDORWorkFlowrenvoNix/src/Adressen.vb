@@ -230,13 +230,14 @@ Public Class Adressen
             Return True
         End If
 
-        AdressDataFromRecordset(m_oWorkFlowSrv.SQL.rsAdressen, -1)
+        Dim bOK As Boolean = AdressDataFromRecordset(m_oWorkFlowSrv.SQL.rsAdressen, -1)
+        If Not bOK Then m_nCount = 0
         If Not bDBOpen Then
             m_oWorkFlowSrv.SQL.rsAdressen = Nothing
             m_oWorkFlowSrv.SQL.dbWorkFlow.CloseDatabase()
             m_oWorkFlowSrv.SQL.dbWorkFlow = Nothing
         End If
-        Return True
+        Return bOK
     End Function
 
     Public Function Find(ByVal nAktivitätenId As Integer, _
@@ -269,13 +270,14 @@ Public Class Adressen
             Return True
         End If
 
-        AdressDataFromRecordset(m_oWorkFlowSrv.SQL.rsAdressen, -1)
+        Dim bOK As Boolean = AdressDataFromRecordset(m_oWorkFlowSrv.SQL.rsAdressen, -1)
+        If Not bOK Then m_nCount = 0
         If Not bDBOpen Then
             m_oWorkFlowSrv.SQL.rsAdressen = Nothing
             m_oWorkFlowSrv.SQL.dbWorkFlow.CloseDatabase()
             m_oWorkFlowSrv.SQL.dbWorkFlow = Nothing
         End If
-        Return True
+        Return bOK
     End Function
 
     Private Function AdressDataFromRecordset(ByVal RS As clsConnRS, _
