@@ -154,13 +154,18 @@ Public Class AktivitaetToAutoAktivitaeten
         For i = 0 To nAutoAktivitaetenIds.GetUpperBound(0)
             If Add(nAktivitaetenId, nAutoAktivitaetenIds(i)) = False Then
                 ' *** Fehler beim Add ***
+                If bIsTransm = False Then
+                    m_oWorkFlowSrv.SQL.rsAktivitätToAutoAktivität = Nothing
+                    m_oWorkFlowSrv.SQL.dbWorkFlow.CloseDatabase()
+                    m_oWorkFlowSrv.SQL.dbWorkFlow = Nothing
+                End If
                 Return False
             End If
         Next
 
         ' *** Datenbank freigeben ***
         If bIsTransm = False Then
-            m_oWorkFlowSrv.SQL.rsWorkFlowAutoAktivität = Nothing
+            m_oWorkFlowSrv.SQL.rsAktivitätToAutoAktivität = Nothing
             m_oWorkFlowSrv.SQL.dbWorkFlow.CloseDatabase()
             m_oWorkFlowSrv.SQL.dbWorkFlow = Nothing
         End If
@@ -328,7 +333,16 @@ Public Class AktivitaetToAutoAktivitaeten
 
         Else
             ' *** Daten in die Collection laden ***
-            AktivitätToAutoAktivitätDataFromRecordset(m_oWorkFlowSrv.SQL.rsAktivitätToAutoAktivitäten)
+            If AktivitätToAutoAktivitätDataFromRecordset(m_oWorkFlowSrv.SQL.rsAktivitätToAutoAktivitäten) = False Then
+                ' *** Fehler beim Auslesen ***
+                m_oAktiviätToAutoAktivitäten.Clear()
+                If bIsTransm = False Then
+                    m_oWorkFlowSrv.SQL.rsAktivitätToAutoAktivitäten = Nothing
+                    m_oWorkFlowSrv.SQL.dbWorkFlow.CloseDatabase()
+                    m_oWorkFlowSrv.SQL.dbWorkFlow = Nothing
+                End If
+                Return False
+            End If
 
             ' *** Datenbank freigeben ***
             If bIsTransm = False Then
