@@ -297,7 +297,7 @@ Public Class Aktivitaeten
             m_oAktivitäten(nIndex).ArchivId = nArchivId
 
         Finally
-            If bDBopen = False Then
+            If bDBopen = False AndAlso Not m_oWorkFlowSrv.SQL.dbWorkFlow Is Nothing Then
                 m_oWorkFlowSrv.SQL.dbWorkFlow.CloseDatabase()
                 m_oWorkFlowSrv.SQL.dbWorkFlow = Nothing
             End If
@@ -324,7 +324,7 @@ Public Class Aktivitaeten
             m_oAktivitäten(nIndex).WorkItemId = WorkItemId
 
         Finally
-            If bDBopen = False Then
+            If bDBopen = False AndAlso Not m_oWorkFlowSrv.SQL.dbWorkFlow Is Nothing Then
                 m_oWorkFlowSrv.SQL.dbWorkFlow.CloseDatabase()
                 m_oWorkFlowSrv.SQL.dbWorkFlow = Nothing
             End If
@@ -529,7 +529,7 @@ Public Class Aktivitaeten
 
         Finally
             m_oWorkFlowSrv.SQL.rsAktivität = Nothing
-            If bDBopen = False Then
+            If bDBopen = False AndAlso Not m_oWorkFlowSrv.SQL.dbWorkFlow Is Nothing Then
                 m_oWorkFlowSrv.SQL.dbWorkFlow.CloseDatabase()
                 m_oWorkFlowSrv.SQL.dbWorkFlow = Nothing
             End If
@@ -808,6 +808,8 @@ Public Class Aktivitaeten
                                 ' The second ')' closes the bracket that the date clause left
                                 ' open.
                                 sWHERE = sWHERE & "AND Status <> 300 AND Status <> 210)) "
+                            Else
+                                sWHERE = sWHERE & ") "
                             End If
                         Else
                             sAND = CType(IIf(sWHERE = "", "WHERE ", sOR & " "), String)
@@ -854,6 +856,8 @@ Public Class Aktivitaeten
                                 sAND = CType(IIf(sWHERE = "", "WHERE ", sOR & " "), String)
                                 sWHERE = sWHERE & sAND & "(Eigentuemer = '" & SqlText(sUsers(0)) & "' "
                                 sWHERE = sWHERE & "AND Status <> 300 AND Status <> 210)) "
+                            Else
+                                sWHERE = sWHERE & ") "
                             End If
                         Else
                             sAND = CType(IIf(sWHERE = "", "WHERE ", sOR & " "), String)
@@ -893,6 +897,8 @@ Public Class Aktivitaeten
                                 sAND = CType(IIf(sWHERE = "", "WHERE ", sOR & " "), String)
                                 sWHERE = sWHERE & sAND & "(VorherigerEigentuemer = '" & SqlText(sUsers(0)) & "' "
                                 sWHERE = sWHERE & "AND Status < 300)) "
+                            Else
+                                sWHERE = sWHERE & ") "
                             End If
                         Else
                             sAND = CType(IIf(sWHERE = "", "WHERE ", sOR & " "), String)
@@ -953,7 +959,7 @@ Public Class Aktivitaeten
             ' Same own-activities group as in the Find by Vorgang, with Users.Find called for
             ' dtDatum.
             If m_oWorkFlowSrv.bNurEigeneAktivitäten = True Then
-                sWHERE = sWHERE & " AND (Eigentuemer = '" & SqlText(m_oWorkFlowSrv.oDefDim.BenutzerID) & "' "
+                sWHERE = "WHERE (" & sWHERE.Substring(6) & ") AND (Eigentuemer = '" & SqlText(m_oWorkFlowSrv.oDefDim.BenutzerID) & "' "
 
                 Dim sDus(0) As String
                 sDus(0) = m_oWorkFlowSrv.oDefDim.BenutzerID
@@ -979,6 +985,10 @@ Public Class Aktivitaeten
             ' Only errors while building the clause are logged here. Query errors return False
             ' below.
             modErrorLog.ErrorLog(ex, "Fehler beim Erstellen der WHERE-Klausel!", modErrorLog.enuLogType.Full, modErrorLog.enuMessageType.MessageOnly, MessageBoxIcon.Exclamation, m_oWorkFlowSrv.oDefDim.LoginInfo, m_oWorkFlowSrv.APP_NAME, m_oWorkFlowSrv.sLogFile)
+            If bDBopen = False Then
+                m_oWorkFlowSrv.SQL.dbWorkFlow.CloseDatabase()
+                m_oWorkFlowSrv.SQL.dbWorkFlow = Nothing
+            End If
             Return False
         End Try
 
@@ -1066,7 +1076,9 @@ Public Class Aktivitaeten
                 sWHERE = sWHERE & sAND & "Kategorie = '" & SqlText(Filter.Kategorie) & "' "
             End If
 
-            m_oWorkFlowSrv.SQL.QueryProjektAmpelAktivitäten(sWHERE)
+            If m_oWorkFlowSrv.SQL.QueryProjektAmpelAktivitäten(sWHERE) = False Then
+                Return
+            End If
 
             If m_oWorkFlowSrv.SQL.rsProjektAmpelAktivitäten.RecordCount = 0 Then                
                 Return
@@ -1076,7 +1088,7 @@ Public Class Aktivitaeten
 
         Finally
             m_oWorkFlowSrv.SQL.rsProjektAmpelAktivitäten = Nothing
-            If bDBopen = False Then
+            If bDBopen = False AndAlso Not m_oWorkFlowSrv.SQL.dbWorkFlow Is Nothing Then
                 m_oWorkFlowSrv.SQL.dbWorkFlow.CloseDatabase()
                 m_oWorkFlowSrv.SQL.dbWorkFlow = Nothing
             End If
@@ -1426,6 +1438,10 @@ Public Class Aktivitaeten
 
         Catch ex As Exception
             modErrorLog.ErrorLog(ex, "Fehler beim Erstellen der WHERE-Klausel!", modErrorLog.enuLogType.Full, modErrorLog.enuMessageType.MessageOnly, MessageBoxIcon.Exclamation, m_oWorkFlowSrv.oDefDim.LoginInfo, m_oWorkFlowSrv.APP_NAME, m_oWorkFlowSrv.sLogFile)
+            If bDBopen = False Then
+                m_oWorkFlowSrv.SQL.dbWorkFlow.CloseDatabase()
+                m_oWorkFlowSrv.SQL.dbWorkFlow = Nothing
+            End If
             Return False
         End Try
 
@@ -1779,7 +1795,7 @@ Public Class Aktivitaeten
         Finally
             m_oWorkFlowSrv.SQL.rsAktivitäten = Nothing
 
-            If bDBopen = False Then
+            If bDBopen = False AndAlso Not m_oWorkFlowSrv.SQL.dbWorkFlow Is Nothing Then
                 m_oWorkFlowSrv.SQL.dbWorkFlow.CloseDatabase()
                 m_oWorkFlowSrv.SQL.dbWorkFlow = Nothing
             End If
