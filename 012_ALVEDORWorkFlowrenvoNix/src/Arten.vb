@@ -366,7 +366,7 @@ Public Class Arten
 
 
     ''' <summary>
-    ''' Loads all activity types. Returns False only if opening or querying fails; an empty result
+    ''' Loads all activity types. Returns False if opening, querying or reading fails; an empty result
     ''' returns True with Count 0.
     ''' </summary>
     Public Function Find() As Boolean
@@ -410,7 +410,16 @@ Public Class Arten
             Exit Function
         End If
 
-        ArtDataFromRecordset(m_oWorkFlowSrv.SQL.rsArten, -1)
+        If Not (ArtDataFromRecordset(m_oWorkFlowSrv.SQL.rsArten, -1)) Then
+            m_nCount = 0
+            If Not (bTransaction) Then
+                m_oWorkFlowSrv.SQL.rsArten = Nothing
+                m_oWorkFlowSrv.SQL.dbWorkFlow.CloseDatabase()
+                m_oWorkFlowSrv.SQL.dbWorkFlow = Nothing
+            End If
+            Find = False
+            Exit Function
+        End If
 
         '-------------------------------------------------
         ' Datenbank schliessen
@@ -466,7 +475,16 @@ Public Class Arten
             Exit Function
         End If
 
-        ArtDataFromRecordset(m_oWorkFlowSrv.SQL.rsArt, -1)
+        If Not (ArtDataFromRecordset(m_oWorkFlowSrv.SQL.rsArt, -1)) Then
+            m_nCount = 0
+            If Not (bTransaction) Then
+                m_oWorkFlowSrv.SQL.rsArt = Nothing
+                m_oWorkFlowSrv.SQL.dbWorkFlow.CloseDatabase()
+                m_oWorkFlowSrv.SQL.dbWorkFlow = Nothing
+            End If
+            Find = False
+            Exit Function
+        End If
 
         '-------------------------------------------------
         ' Datenbank schliessen
@@ -522,7 +540,16 @@ Public Class Arten
             Exit Function
         End If
 
-        ArtDataFromRecordset(m_oWorkFlowSrv.SQL.rsArten, -1)
+        If Not (ArtDataFromRecordset(m_oWorkFlowSrv.SQL.rsArten, -1)) Then
+            m_nCount = 0
+            If Not (bTransaction) Then
+                m_oWorkFlowSrv.SQL.rsArten = Nothing
+                m_oWorkFlowSrv.SQL.dbWorkFlow.CloseDatabase()
+                m_oWorkFlowSrv.SQL.dbWorkFlow = Nothing
+            End If
+            Find = False
+            Exit Function
+        End If
 
         '-------------------------------------------------
         ' Datenbank schliessen
