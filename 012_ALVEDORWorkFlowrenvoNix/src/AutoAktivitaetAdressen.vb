@@ -228,7 +228,16 @@ Public Class AutoAktivitaetAdressen
 			Exit Function
 		End If
 
-		Call AdressDataFromRecordset(m_oWorkFlowSrv.SQL.rsAutoAktivitaetAdressen, -1)
+		If Not AdressDataFromRecordset(m_oWorkFlowSrv.SQL.rsAutoAktivitaetAdressen, -1) Then
+			m_nCount = 0
+			If Not bDBOpenOK Then
+				m_oWorkFlowSrv.SQL.rsAutoAktivitaetAdressen = Nothing
+				m_oWorkFlowSrv.SQL.dbWorkFlow.CloseDatabase()
+				m_oWorkFlowSrv.SQL.dbWorkFlow = Nothing
+			End If
+			Find = False
+			Exit Function
+		End If
 
 		If Not bDBOpenOK Then
 			m_oWorkFlowSrv.SQL.rsAutoAktivitaetAdressen = Nothing
