@@ -295,7 +295,15 @@ Public Class AutoAktivitaeten
             Find = True
             Exit Function
         End If
-        AutoAktivitätDataFromRecordset(m_oWorkFlowSrv.SQL.rsAutoAktivitäten, -1)
+        If Not AutoAktivitätDataFromRecordset(m_oWorkFlowSrv.SQL.rsAutoAktivitäten, -1) Then
+            m_nCount = 0
+            If Not bDbAlreadyOpen Then
+                m_oWorkFlowSrv.SQL.rsAutoAktivitäten = Nothing
+                m_oWorkFlowSrv.SQL.dbWorkFlow.CloseDatabase()
+                m_oWorkFlowSrv.SQL.dbWorkFlow = Nothing
+            End If
+            Exit Function
+        End If
         If Not bDbAlreadyOpen Then
             m_oWorkFlowSrv.SQL.rsAutoAktivitäten = Nothing
             m_oWorkFlowSrv.SQL.dbWorkFlow.CloseDatabase()
