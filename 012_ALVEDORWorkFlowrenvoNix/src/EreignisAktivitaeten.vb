@@ -304,8 +304,8 @@ Public Class EreignisAktivitaeten
 
     ''' <summary>
     ''' Each Find first resets the list to one blank slot with Count 0, so earlier results are never
-    ''' counted after a new search. The result is True also when no rows match, and False only when
-    ''' opening the connection or running the query fails.
+    ''' counted after a new search. The result is True also when no rows match, and False when
+    ''' opening the connection, running the query or reading the records fails.
     ''' </summary>
     Public Function Find() As Boolean
 
@@ -356,7 +356,20 @@ Public Class EreignisAktivitaeten
         End If
 
         ' Daten aus RecordSet in die Klasse übertragen
-        EreignisAktivitätDataFromRecordset(m_oWorkFlowSrv.SQL.rsEreignisAktivitäten, -1)
+        If Not EreignisAktivitätDataFromRecordset(m_oWorkFlowSrv.SQL.rsEreignisAktivitäten, -1) Then
+
+            m_nCount = 0
+
+            ' Vorhandene RS-Objekte der DB-Klasse löschen
+            If Not bInScope Then
+                m_oWorkFlowSrv.SQL.rsEreignisAktivitäten = Nothing
+                m_oWorkFlowSrv.SQL.dbWorkFlow.CloseDatabase()
+                m_oWorkFlowSrv.SQL.dbWorkFlow = Nothing
+            End If
+
+            Exit Function
+
+        End If
 
         ' Vorhandene RS-Objekte der DB-Klasse löschen
         If Not bInScope Then
@@ -371,7 +384,7 @@ Public Class EreignisAktivitaeten
 
     ''' <summary>
     ''' Loads the activities whose ids are in the array. Count and the return value follow the same
-    ''' rules as the parameterless Find.
+    ''' rules as the parameterless Find, except that a failed read of the records is not reported.
     ''' </summary>
     Public Function Find(ByVal nEreignisAktivitätenIds() As Integer) As Boolean
 
@@ -580,7 +593,9 @@ Public Class EreignisAktivitaeten
                 bInScope = True
             End If
 
-            m_oWorkFlowSrv.SQL.QueryEreignisAktivitäten(sAktion)
+            If Not m_oWorkFlowSrv.SQL.QueryEreignisAktivitäten(sAktion) Then
+                Exit Function
+            End If
 
             If m_oWorkFlowSrv.SQL.rsEreignisAktivitätenAktion.RecordCount = 0 Then
                 Find = True
