@@ -253,8 +253,9 @@ Public Class Infos
     End Function
 
     ''' <summary>
-    ''' Loads all notes of the given activity. Count is 0 after a failed open or query and also when
-    ''' the activity has no notes. True means the query ran, even when it returned no rows.
+    ''' Loads all notes of the given activity. Count is 0 after a failed open, query or read and also
+    ''' when the activity has no notes. True means the query ran and its rows were read, even when it
+    ''' returned no rows.
     ''' </summary>
     Public Function Find(ByVal nAktivitätenId As Integer) As Boolean
 
@@ -301,7 +302,10 @@ Public Class Infos
 
             Else
 
-                InfoDataFromRecordset(m_oWorkFlowSrv.SQL.rsInfos, -1)
+                Dim bLoaded As Boolean = InfoDataFromRecordset(m_oWorkFlowSrv.SQL.rsInfos, -1)
+                If Not bLoaded Then
+                    m_nCount = 0
+                End If
 
                 If Not bOpen Then
                     m_oWorkFlowSrv.SQL.rsInfos = Nothing
@@ -309,7 +313,7 @@ Public Class Infos
                     m_oWorkFlowSrv.SQL.dbWorkFlow = Nothing
                 End If
 
-                Return True
+                Return bLoaded
             End If
 
         End If
