@@ -134,7 +134,7 @@ Public Class Prioritäten
 
     ''' <summary>
     ''' Loads all priorities. Count is 0 after a failure or when the table is empty. True means the
-    ''' query ran.
+    ''' query ran and its rows were read.
     ''' </summary>
     Public Function Find() As Boolean
 
@@ -182,7 +182,8 @@ Public Class Prioritäten
 
             Else
 
-                PrioritätDataFromRecordset(m_oWorkFlowSrv.SQL.rsPrioritäten, -1)
+                Dim bRead As Boolean = PrioritätDataFromRecordset(m_oWorkFlowSrv.SQL.rsPrioritäten, -1)
+                If Not bRead Then m_nCount = 0
 
                 If Not bOpen Then
                     m_oWorkFlowSrv.SQL.rsPrioritäten = Nothing
@@ -190,7 +191,7 @@ Public Class Prioritäten
                     m_oWorkFlowSrv.SQL.dbWorkFlow = Nothing
                 End If
 
-                Return True
+                Return bRead
             End If
 
         End If
@@ -244,7 +245,8 @@ Public Class Prioritäten
                 Return True
 
             Else
-                PrioritätDataFromRecordset(m_oWorkFlowSrv.SQL.rsPriorität, -1)
+                Dim bRead As Boolean = PrioritätDataFromRecordset(m_oWorkFlowSrv.SQL.rsPriorität, -1)
+                If Not bRead Then m_nCount = 0
 
                 If Not bOpen Then
                     m_oWorkFlowSrv.SQL.rsPriorität = Nothing
@@ -252,7 +254,7 @@ Public Class Prioritäten
                     m_oWorkFlowSrv.SQL.dbWorkFlow = Nothing
                 End If
 
-                Return True
+                Return bRead
 
             End If
 
