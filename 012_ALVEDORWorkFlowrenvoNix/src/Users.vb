@@ -249,15 +249,19 @@ Public Class Users
             Exit Function
         End If
 
-        UserDataFromRecordset(m_oWorkFlowSrv.SQL.rsUsers, -1)
+        If UserDataFromRecordset(m_oWorkFlowSrv.SQL.rsUsers, -1) Then
+            Find = True
+        Else
+            NewUser(0)
+            m_nCount = 0
+            Find = False
+        End If
 
         If bOpendDB = False Then
             m_oWorkFlowSrv.SQL.rsUsers = Nothing
             m_oWorkFlowSrv.SQL.dbWorkFlow.CloseDatabase()
             m_oWorkFlowSrv.SQL.dbWorkFlow = Nothing
         End If
-
-        Return True
     End Function
 
     Public Function Find(ByVal sUserId As String) As Boolean
@@ -339,15 +343,19 @@ Public Class Users
             Exit Function
         End If
 
-        UserDataFromRecordset(m_oWorkFlowSrv.SQL.rsUsers, -1)
+        If UserDataFromRecordset(m_oWorkFlowSrv.SQL.rsUsers, -1) Then
+            Find = True
+        Else
+            NewUser(0)
+            m_nCount = 0
+            Find = False
+        End If
 
         If bOpendDB = False Then
             m_oWorkFlowSrv.SQL.rsUsers = Nothing
             m_oWorkFlowSrv.SQL.dbWorkFlow.CloseDatabase()
             m_oWorkFlowSrv.SQL.dbWorkFlow = Nothing
         End If
-
-        Return True
     End Function
 
     Public Function Find(ByVal sUsers() As String) As Boolean
