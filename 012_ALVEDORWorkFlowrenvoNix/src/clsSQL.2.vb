@@ -227,6 +227,7 @@ Partial Friend Class clsSQL
         Dim sSQL As String = "UPDATE wflowAktivitaeten SET ArchivId = " & nArchivId.ToString _
                                                   & " WHERE AktivitaetenId = " & nAktiviätenId.ToString
         dbWorkFlow.ExecuteSQL(sSQL, Nothing)
+        UpdateArchivId = True
     End Function
 
 
