@@ -346,6 +346,7 @@ Partial Friend Class clsSQL
 		' rolled back.
 		Dim sSQL As String = "UPDATE wflowAktivitaeten SET WorkItemId = " & WorkItemId.ToString & " WHERE AktivitaetenId = " & nAktiviätenId.ToString
         dbWorkFlow.ExecuteSQL(sSQL, Nothing)
+        Return True
 
 	End Function
 
