@@ -446,7 +446,7 @@ Partial Friend Class clsSQL
 					sWhere &= "," & nAutoAktivitätenIds(i).ToString
 				End If
 			Next
-			sWhere &= ") "
+			If sWhere = "" Then sWhere = "WHERE 1 = 0 " Else sWhere &= ") "
 			sSql = "SELECT * FROM wflowAutoAktivitaeten " & sWhere & "ORDER BY AutoAktivitaetenId"
 
 			rsAutoAktivitäten.SQL(sSql, "GetAutoAktivitätenByIds", lRet, 1)
