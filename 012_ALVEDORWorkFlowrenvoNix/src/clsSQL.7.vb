@@ -340,7 +340,7 @@ Partial Friend Class clsSQL
 
     End Function
 
-    Friend Sub QueryEreignisAktivitäten(ByVal sAktion As String)
+    Friend Function QueryEreignisAktivitäten(ByVal sAktion As String) As Boolean
 
         Dim sSQL As String
         Dim nErr As Short
@@ -353,7 +353,9 @@ Partial Friend Class clsSQL
 
         rsEreignisAktivitätenAktion.SQL(sSQL, "GetEreignisAktivitätenAktion", nErr, 1)
 
-    End Sub
+        Return nErr = 0
+
+    End Function
 
     Friend Function InsertEreignisAktivität(ByRef oNewEreignisAktivität As EreignisAktivitaet) As Boolean
 
@@ -541,7 +543,7 @@ Partial Friend Class clsSQL
             dbWorkFlow.Begintrans()
 
             sSQL = "DELETE FROM wflowEreignisAktivitaeten" & _
-                    " WHERE ArtId = " & nArtId.ToString
+                    " WHERE Art = " & nArtId.ToString
 
             dbWorkFlow.ExecuteSQL(sSQL, Nothing)
 
