@@ -406,8 +406,10 @@ Partial Friend Class clsSQL
     ' Parameter:
     '   [in]      sWhere: Where-Bedingung
     '
+    ' Returns:  Fehler, Erfolg
+    '
     '************************************************************************
-    Friend Sub QueryProjektAmpelAktivitäten(ByVal sWhere As String)
+    Friend Function QueryProjektAmpelAktivitäten(ByVal sWhere As String) As Boolean
 
         Dim nStatus As Short
 
@@ -416,12 +418,17 @@ Partial Friend Class clsSQL
 
         ' sWhere must start with WHERE and end with a space, and it must hold a condition,
         ' because "AND prj.AuftragStatus" follows it directly. The own-activities filter is
-        ' not applied here. No status is returned, and exceptions from the query reach the
-        ' caller.
+        ' not applied here. Exceptions from the query reach the caller.
         Dim sSQL As String = "SELECT AM.* FROM wflowAktivitaeten AS AM INNER JOIN Projekt AS prj ON AM.VorgangsNr = prj.ProjNr " & sWhere & "AND prj.AuftragStatus = 8 ORDER BY AM.VorgangsNr desc, AM.ProjektAmpelKennzeichen asc, AM.ProjektAmpelSortierung asc"
         rsProjektAmpelAktivitäten.SQL(sSQL, "GetProjektAmpelAktivitäten", nStatus, 1)
+        If nStatus <> 0 Then
+            ErrorLog(Err.GetException, "Fehler beim Abfragen der Projekt-Ampel-Aktivitäten!", enuLogType.Full, enuMessageType.MessageOnly, MessageBoxIcon.Warning, oWorkFlowSrv.oDefDim.LoginInfo, oWorkFlowSrv.APP_NAME, oWorkFlowSrv.sLogFile)
+            Return False
+        End If
 
-    End Sub
+        Return True
+
+    End Function
 
     '************************************************************************
     ' Funktion:  Abfrage der Aktivität
