@@ -189,7 +189,14 @@ Public Class WorkFlowAutoAktivitaeten
 		' The loop stops at the first failed child, and children inserted before it stay in the
 		' database and in memory.
 		For i = 0 To nChilds.GetUpperBound(0) Step 1
-			If Not Add(nParent, nChilds(i)) Then Return False
+			If Not Add(nParent, nChilds(i)) Then
+				If Not bDbOpenAlready Then
+					m_oWorkFlowSrv.SQL.rsWorkFlowAutoAktivität = Nothing
+					m_oWorkFlowSrv.SQL.dbWorkFlow.CloseDatabase()
+					m_oWorkFlowSrv.SQL.dbWorkFlow = Nothing
+				End If
+				Return False
+			End If
 		Next i
 		
 		If Not bDbOpenAlready Then
