@@ -419,7 +419,7 @@ Public Class Selekts
                 m_oWorkFlowSrv.SQL.dbWorkFlow.CloseDatabase()
                 m_oWorkFlowSrv.SQL.dbWorkFlow = Nothing
             End If
-            Return True
+            Return False
 
         End If
 
@@ -595,8 +595,8 @@ Public Class UnterAktivitaeten
 
             Call UnterAktivitätDataFromRecordset(_WorkFlowSrv.SQL.rsUnterAktivitäten)
         Finally
-            _WorkFlowSrv.SQL.rsAktivitäten = Nothing
-            If bOpenDb = False Then
+            _WorkFlowSrv.SQL.rsUnterAktivitäten = Nothing
+            If bOpenDb = False AndAlso _WorkFlowSrv.SQL.dbWorkFlow IsNot Nothing Then
                 _WorkFlowSrv.SQL.dbWorkFlow.CloseDatabase()
                 _WorkFlowSrv.SQL.dbWorkFlow = Nothing
             End If
@@ -648,7 +648,7 @@ Public Class UnterAktivitaeten
             Return _WorkFlowSrv.SQL.rsHauptAktivitätenId.Field("HauptAktivitaetenId")
         Finally
             _WorkFlowSrv.SQL.rsHauptAktivitätenId = Nothing
-            If bOpenDb = False Then
+            If bOpenDb = False AndAlso _WorkFlowSrv.SQL.dbWorkFlow IsNot Nothing Then
                 _WorkFlowSrv.SQL.dbWorkFlow.CloseDatabase()
                 _WorkFlowSrv.SQL.dbWorkFlow = Nothing
             End If
@@ -683,7 +683,7 @@ Public Class UnterAktivitaeten
             End With
         Finally
             _WorkFlowSrv.SQL.rsUnterAktivität = Nothing
-            If bOpenDb = False Then
+            If bOpenDb = False AndAlso _WorkFlowSrv.SQL.dbWorkFlow IsNot Nothing Then
                 _WorkFlowSrv.SQL.dbWorkFlow.CloseDatabase()
                 _WorkFlowSrv.SQL.dbWorkFlow = Nothing
             End If
@@ -707,7 +707,7 @@ Public Class UnterAktivitaeten
                 Add(HauptAktivitaetenId, UnterAktivitaetenIds(i))
             Next
         Finally
-            If bOpenDb = False Then
+            If bOpenDb = False AndAlso _WorkFlowSrv.SQL.dbWorkFlow IsNot Nothing Then
                 _WorkFlowSrv.SQL.dbWorkFlow.CloseDatabase()
                 _WorkFlowSrv.SQL.dbWorkFlow = Nothing
             End If
