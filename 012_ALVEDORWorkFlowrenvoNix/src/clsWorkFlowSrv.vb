@@ -83,15 +83,16 @@ Public Class clsWorkFlowSrv
     End Sub
 
     ''' <summary>
-    ''' Init's result is dropped here. If a step fails, only the fields set before that step are
-    ''' filled.
+    ''' If Init returns False, the constructor throws an InvalidOperationException.
     ''' </summary>
     Public Sub New(ByVal AppPath As String, _
                    ByVal sLoginInfo As String, _
                    ByVal bBenutztEigeneGrdDaten As Boolean, _
                    ByVal bDemoVersion As Boolean)
 
-        Init(AppPath, sLoginInfo, bBenutztEigeneGrdDaten, bDemoVersion)
+        If Not Init(AppPath, sLoginInfo, bBenutztEigeneGrdDaten, bDemoVersion) Then
+            Throw New InvalidOperationException("Fehler beim Initialisieren des Workflow-Servers!")
+        End If
 
     End Sub
 
