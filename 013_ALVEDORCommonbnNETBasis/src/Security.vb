@@ -41,7 +41,7 @@ Public Class Security
             Dim oEncoding As System.Text.Encoding = System.Text.Encoding.UTF8
             Return oEncoding.GetString(ms.ToArray())
         Catch ex As Exception
-            Return ex.Message
+            Throw
         End Try
     End Function
 End Class
