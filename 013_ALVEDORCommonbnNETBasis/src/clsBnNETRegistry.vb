@@ -522,7 +522,7 @@ Public Class clsBnNETRegistry
 
                 ' die Styles-Font setzen, anhand des Control-Fonts
                 For iColIndex = 0 To .Styles.Count - 1
-                    .Styles(iColIndex).Font = New Font(CStr(.Styles(iColIndex).Font.FontFamily.Name), oFont.Size, CType(.Styles(iColIndex).Font.Style, FontStyle))
+                    .Styles(iColIndex).Font = New Font(CStr(.Styles(iColIndex).Font.FontFamily.Name), oNewFont.Size, CType(.Styles(iColIndex).Font.Style, FontStyle))
                 Next iColIndex
 
                 ' -------- Spalten aus der Registry lesen --------
@@ -544,6 +544,7 @@ Public Class clsBnNETRegistry
                 ' BeginInit defers layout until EndInit, so moves and width changes are drawn
                 ' once.
                 .BeginInit()
+                Try
 
                 '-----------------------------------
                 ' RowHeights aus der Registry lesen
@@ -579,9 +580,9 @@ Public Class clsBnNETRegistry
 
                         ' Reihenfolge in der Grid-Spalten setzen nur wenn Dragging erlaubt ist
                         If oColumns.AllowDragging = True Then
-                            ' A stored index beyond the column count moves the column to the last
-                            ' position.
-                            If CInt(arrValues(0)) > .Cols.Count Then
+                            ' A stored index at or beyond the column count moves the column to the
+                            ' last position.
+                            If CInt(arrValues(0)) >= .Cols.Count Then
                                 ' Spalten-Reihenfolge kann nur bis maximal Anzahl der Spalten gesetzt werden
                                 oColumns.Move(.Cols.Count - 1)
                             ' If another column sits at the stored position, that column first
@@ -599,8 +600,10 @@ Public Class clsBnNETRegistry
                         oColumns.Visible = CBool(arrValues(2))
                     End If
                 Next iColIndex
+                Finally
                 ' UI neu darstellen
                 .EndInit()
+                End Try
             End With
         ElseIf TypeName(oCtrl) = "ListView" Or TypeName(oCtrl) = "ListviewSorted" Then
             With CType(oCtrl, ListView)
