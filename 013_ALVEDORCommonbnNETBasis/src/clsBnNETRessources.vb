@@ -45,22 +45,12 @@ Friend Class clsBnNETRessources
 	End Property
 	Public ReadOnly Property APP_ICON16x16() As Icon
 		Get
-			Dim oBitmap As Bitmap = CType(GetIcon(enuIconSize.Icon16x16), Bitmap)
-			If oBitmap Is Nothing Then
-				Return Nothing
-			Else
-				Return Icon.FromHandle(oBitmap.GetHicon)
-			End If
+			Return GetAppIcon(enuIconSize.Icon16x16)
 		End Get
 	End Property
 	Public ReadOnly Property APP_ICON32x32() As Icon
 		Get
-			Dim oBitmap As Bitmap = CType(GetIcon(enuIconSize.Icon32x32), Bitmap)
-			If oBitmap Is Nothing Then
-				Return Nothing
-			Else
-				Return Icon.FromHandle(oBitmap.GetHicon)
-			End If
+			Return GetAppIcon(enuIconSize.Icon32x32)
 		End Get
 	End Property
 	Public ReadOnly Property APP_ICON16x16AsImage() As Image
@@ -84,6 +74,16 @@ Friend Class clsBnNETRessources
 		End Get
 	End Property
 	Private Function GetIcon(ByVal nIconSize As enuIconSize) As Image
+		Dim oIcon As Icon = GetAppIcon(nIconSize)
+		If oIcon Is Nothing Then
+			Return Nothing
+		End If
+		Using oIcon
+			Return oIcon.ToBitmap
+		End Using
+	End Function
+	''' <summary>Liest das Symbol aus den Ressourcen; es hält die Daten selbst, ohne Handle von Windows.</summary>
+	Private Function GetAppIcon(ByVal nIconSize As enuIconSize) As Icon
 		Dim oAssembly As Assembly = Me.GetType.Assembly
 		Dim oManifestStream As UnmanagedMemoryStream
 
@@ -96,14 +96,13 @@ Friend Class clsBnNETRessources
 		oManifestStream = oAssembly.GetManifestResourceStream("ALVEDOR.Common.bnNETBasis." & sFileName)
 
 		If Not oManifestStream Is Nothing Then
-			Dim oIcon As Icon
-			If nIconSize = enuIconSize.Icon16x16 Then
-				oIcon = New Icon(oManifestStream, 16, 16)
-			Else
-				oIcon = New Icon(oManifestStream, 32, 32)
-			End If
-
-			Return oIcon.ToBitmap
+			Using oManifestStream
+				If nIconSize = enuIconSize.Icon16x16 Then
+					Return New Icon(oManifestStream, 16, 16)
+				Else
+					Return New Icon(oManifestStream, 32, 32)
+				End If
+			End Using
 		Else
 			Return Nothing
 		End If
