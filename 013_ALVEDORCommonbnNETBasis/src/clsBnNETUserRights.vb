@@ -174,7 +174,7 @@ Friend Class clsBnNETUserRights
 		Catch ex As Exception
 			clsBnNETErrorLog.ErrorLog(ex, "Adresseinschränkungen auslesen", "Fehler beim Auslesen der Adresseinschränkungen!" & vbCrLf & "Bei: " & sLoggingText & vbCrLf & _
 										"bnwinlocal-Pfad = '" & sBnwinLocalPath & "'", MessageBoxIcon.Hand)
-			Return ""
+			Throw
 		End Try
 	End Function
 #End Region
