@@ -156,6 +156,7 @@ Friend Class frmErrorMessage
 
         ' Text without a space is returned unchanged, however wide it is.
         If sText.Trim = "" Or sText.Trim.IndexOf(" ") = -1 Then
+            oDraw.Dispose()
             Return sText
         Else
             sArr = sText.Trim.Split(CChar(" "))
@@ -174,6 +175,7 @@ Friend Class frmErrorMessage
                     sTemp = ""
                 End If
             Next
+            oDraw.Dispose()
             Return sNew
         End If
     End Function
