@@ -40,10 +40,11 @@ Partial Public Class clsbnNETArchivSrv
         ' TOP counts grouped rows, so it limits headers, not file or relation rows.
         szSelect = "SELECT TOP " & iAnzeigeMax.ToString & " "
         szSelect = szSelect & "ArchivHeader.ID, ArchivHeader.Betreff, ArchivHeader.Bemerkung, ArchivHeader.DokumentTyp, ArchivHeader.StrukturFix, ArchivHeader.HVorgangsArt, ArchivHeader.HVorgangsNr, ArchivHeader.HAdrNrGes1, ArchivHeader.HAdrNrGes2, ArchivHeader.HAdrNrGes3, ArchivHeader.HBezugsArt1, ArchivHeader.HBezugsNr1, ArchivHeader.HBezugsArt2, ArchivHeader.HBezugsNr2, ArchivHeader.Kategorie, ArchivHeader.Benutzerfeld1, ArchivHeader.Benutzerfeld2, ArchivHeader.Benutzerfeld3, ArchivHeader.Benutzerfeld4, ArchivHeader.Benutzerfeld5, ArchivHeader.Privat, ArchivHeader.ManuellArchiviert, ArchivHeader.Geloescht, ArchivHeader.GeaendertVon, ArchivHeader.GeaendertAm, ArchivHeader.ErstelltVon, ArchivHeader.ErstelltAm, "
-        szSelect = szSelect & "COUNT(ArchivFiles.ID) AS AnzArchivFiles, MAX(ArchivFilesRevision.Revision) AS MaxArchivFilesRevision, MAX(ArchivFilesRevision.Dateiendung) AS ArchivFileRevisionDateiendung, MAX(ArchivVerzeichnisLink.fkArchivVerzeichnis) AS ArchivVerzeichnisLinkID "
+        szSelect = szSelect & "(SELECT COUNT(*) FROM ArchivFiles AS AF WHERE AF.fkArchivHeader = ArchivHeader.ID) AS AnzArchivFiles, MAX(ArchivFilesRevision.Revision) AS MaxArchivFilesRevision, MAX(ArchivFilesRevision.Dateiendung) AS ArchivFileRevisionDateiendung, MAX(ArchivVerzeichnisLink.fkArchivVerzeichnis) AS ArchivVerzeichnisLinkID "
         ' The LEFT JOINs keep headers without files, relations or folder links. The joins repeat a
         ' header per matching row, so the GROUP BY over all header columns collapses them back to
-        ' one row, and the counts and maxima are taken over those rows.
+        ' one row, and the maxima are taken over those rows. The file count comes from its own
+        ' subquery, so it counts each file once.
         szSelect = szSelect & "FROM (((ArchivHeader LEFT JOIN ArchivFiles ON ArchivHeader.ID = ArchivFiles.fkArchivHeader) LEFT JOIN ArchivFilesRevision ON ArchivFiles.ID = ArchivFilesRevision.fkArchivFiles) LEFT JOIN ArchivRelations ON ArchivHeader.ID = ArchivRelations.fkArchivHeader) LEFT JOIN ArchivVerzeichnisLink ON ArchivHeader.ID = ArchivVerzeichnisLink.fkArchivHeader "
 
         If bMitGeloeschten Then
