@@ -217,6 +217,7 @@ Partial Public Class clsbnNETArchivSrv
                             objConnRS.MoveNext()
                         Next
                     End If
+                    getArchivItemsVorhandenFuerSeriennummer = True
 
                 Catch ex As Exception
                     clsBnNETErrorLog.ErrorLog(ex, "bnNETArchivSrv", My.Resources.txtNachrichten.clsArchivSvrErr100, MessageBoxIcon.Error)
