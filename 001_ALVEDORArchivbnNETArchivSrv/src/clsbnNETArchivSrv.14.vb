@@ -486,8 +486,9 @@ Partial Public Class clsbnNETArchivSrv
         Dim strIDs As String = "("
         Dim i As Integer = 0
 
-        ' Builds the IN list, e.g. [3, 7] becomes (3, 7). An empty list gives IN (), and
-        ' duplicates are written as given.
+        ' Builds the IN list, e.g. [3, 7] becomes (3, 7). An empty list returns True without
+        ' touching the database, and duplicates are written as given.
+        If lIDs.Count = 0 Then Return bolRetVal
         For Each iID As Integer In lIDs
             If i > 0 Then
                 strIDs = strIDs & ", "
@@ -572,7 +573,8 @@ Partial Public Class clsbnNETArchivSrv
         Dim i As Integer = 0
 
         ' Same IN list as in entsperreArchivItems: [3, 7] becomes (3, 7), and an empty list
-        ' gives IN ().
+        ' returns True.
+        If lIDs.Count = 0 Then Return bolRetVal
         For Each iID As Integer In lIDs
             If i > 0 Then
                 strIDs = strIDs & ", "
@@ -655,6 +657,7 @@ Partial Public Class clsbnNETArchivSrv
         SQL = "UPDATE ArchivHeader SET ArchivHeader.StrukturFix = " & iStrukturFix.ToString() & " " &
               "WHERE ArchivHeader.ID IN ("
 
+        If iIDs.Count = 0 Then Return bolRetVal
         For Each iID In iIDs
             If i > 0 Then SQL = SQL & ","
             SQL = SQL & iID.ToString
