@@ -146,6 +146,8 @@ Partial Public Class clsbnNETArchivSrv
         ' closes it, and the MAX read and the insert both run on that connection. Numbering
         ' follows the same rules as insertArchivFilesRevision.
         Dim bSuccessDB As Boolean = True
+        Dim nOldDateiLfdNr As Integer = 0
+        Dim strOldZipName As String = Nothing
         Dim nResCount As Integer = -1
         Dim nTErr As Short = 0
         Dim bDefaultDB As Boolean = False
@@ -157,6 +159,8 @@ Partial Public Class clsbnNETArchivSrv
         strSQL = "SELECT MAX(ArchivFilesRevision.DateiLfdNr) AS MaxDateiLfdNr FROM ArchivFilesRevision "
         Using oConnRS As New ALVEDOR.Basics.bnNETDbConn.clsConnRS
             Try
+                nOldDateiLfdNr = oArchivFilesRevision.DateiLfdNr
+                strOldZipName = oArchivFilesRevision.ZipName
                 oConnRS.Database = objConnDB
                 oConnRS.SQL(strSQL, "ArchFileRevMAXNr", nTErr, 0)
                 If oConnRS.RecordCount > 0 Then
@@ -216,6 +220,10 @@ Partial Public Class clsbnNETArchivSrv
 
             Catch ex As Exception
                 bSuccessDB = False
+                If oArchivFilesRevision IsNot Nothing Then
+                    oArchivFilesRevision.DateiLfdNr = nOldDateiLfdNr
+                    oArchivFilesRevision.ZipName = strOldZipName
+                End If
                 ' Unlike the self-opening variant, the connection is not closed here. Cleanup
                 ' after a failure is left to the caller that owns it.
                 Call ALVEDOR.Basics.bnNETBasis.clsBnNETErrorLog.ErrorLog(ex, "bnNETArchivSrv", My.Resources.txtNachrichten.clsArchivSrvErr50, MessageBoxIcon.Error)
