@@ -365,6 +365,7 @@ Partial Public Class clsbnNETArchivSrv
         Catch ex As Exception
             bState = False
             sMessage = "Fehler beim DELETE der bestehenden Zeilen - Systemmeldung: " & ex.Message
+            If objConnection IsNot Nothing Then objConnection.Close()
         End Try
 
         Return iCountDel
@@ -452,6 +453,8 @@ Partial Public Class clsbnNETArchivSrv
         Catch ex As Exception
             bState = False
             sMessage = "Fehler beim COUNT des BLOB's - Systemmeldung: " & ex.Message
+            If objReader IsNot Nothing Then objReader.Close()
+            If objConnection IsNot Nothing Then objConnection.Close()
         End Try
 
         Return bExists
