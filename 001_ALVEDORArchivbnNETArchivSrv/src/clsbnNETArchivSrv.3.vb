@@ -295,6 +295,12 @@ Partial Public Class clsbnNETArchivSrv
         ' files in arrPDFKeywords are removed on failure.
         Dim arrDeleteFiles As New List(Of FileInfo)
         connDB.OpenDatabase(Path2ArchiveDB, lTmp, bkeineTransaction, sTmp, sMsg)
+        If lTmp <> 0 Then
+            archiveFilesExt.sMessage = My.Resources.txtNachrichten.clsArchivSrvErr20
+            archiveFilesExt.state = False
+            connDB.Dispose()
+            Return archiveFilesExt
+        End If
         connDB.Begintrans()
         Try
             If archiveFilesExt.state Then
