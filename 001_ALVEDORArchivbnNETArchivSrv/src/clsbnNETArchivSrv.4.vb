@@ -171,11 +171,11 @@ Partial Public Class clsbnNETArchivSrv
                         If clsALVEDOR2DWMapping.DokuwarePfad.Length > 0 Then
                             objALVEDOR2DWMapping = New clsALVEDOR2DWMapping
 
-                            ' A failed DW link only shows a message. It does not clear state, so
-                            ' the revision is still stored and committed.
+                            ' A failed DW link only shows a message, unless display is suppressed.
+                            ' It does not clear state, so the revision is still stored and committed.
                             If Not objALVEDOR2DWMapping.ExportDWArchivDateienTransactionSafe(objArchivFileRevisionInserted.ID, FileInfo.FullName, objArchivItem, Me, conndb, lstDeleteFile) Then
                                 ' Fehlermeldung, dass die Relationierung der Datei auf ein Dokuware Dokument nicht erfolgreich war
-                                MsgBox(My.Resources.txtNachrichten.DokuwareKeineRelations2)
+                                If Not bUnterdrückeAnzeige Then MsgBox(My.Resources.txtNachrichten.DokuwareKeineRelations2)
 
                             End If
                         End If
@@ -295,6 +295,11 @@ Partial Public Class clsbnNETArchivSrv
                 End If
 
 
+                ' This runs whether or not archiving succeeded. The key marks the previous
+                ' revision: header 42, new revision 3 gives "42_2" followed by FirmenID. If no
+                ' revision was set up, Revision is still 0 and the key ends in "_-1".
+                SetRegistry(objArchivFile.fkArchivHeader.ToString & "_" & (objArchivFileRevision.Revision - 1).ToString & clsBnNETInit.FirmenID)
+
                 If objArchivResult.state Then
                     ' The source is deleted only after a successful archive, and before the
                     ' transaction commits. A failed delete is ignored and does not change the
@@ -308,23 +313,18 @@ Partial Public Class clsbnNETArchivSrv
                     End If
                 End If
 
-                ' This runs whether or not archiving succeeded. The key marks the previous
-                ' revision: header 42, new revision 3 gives "42_2" followed by FirmenID. If no
-                ' revision was set up, Revision is still 0 and the key ends in "_-1".
-                SetRegistry(objArchivFile.fkArchivHeader.ToString & "_" & (objArchivFileRevision.Revision - 1).ToString & clsBnNETInit.FirmenID)
-
             Else
                 objArchivResult.sMessage = My.Resources.txtNachrichten.clsArchivSrv014
                 objArchivResult.state = False
             End If
 
         Catch ex As Exception
-
+            objArchivResult.state = False
             Throw ex
 
         Finally
             ' Commit or rollback depends only on state, so every failing step must set state to
-            ' False before this point. An exception that leaves state True still commits.
+            ' False before this point; an exception sets it as well.
             If Not conndb Is Nothing Then
                 If Not objArchivResult.state Then
                     conndb.RollBack()
