@@ -437,8 +437,8 @@ Public Class Aktivitaeten
     End Function
 
     ''' <summary>
-    ''' Loads every activity. Returns True even when none exist (Count 0), and False only when the
-    ''' database cannot be opened or queried.
+    ''' Loads every activity. Returns True even when none exist (Count 0), and False when the
+    ''' database cannot be opened or queried or a row cannot be read (Count 0).
     ''' </summary>
     Public Function Find() As Boolean
         Dim bDBopen As Boolean
@@ -477,7 +477,8 @@ Public Class Aktivitaeten
         End If
 
 
-        AktivitätDataFromRecordset(m_oWorkFlowSrv.SQL.rsAktivitäten, -1)
+        Dim bOK As Boolean = AktivitätDataFromRecordset(m_oWorkFlowSrv.SQL.rsAktivitäten, -1)
+        If Not bOK Then m_nCount = 0
 
 
         If bDBopen = False Then
@@ -486,7 +487,7 @@ Public Class Aktivitaeten
             m_oWorkFlowSrv.SQL.dbWorkFlow = Nothing
         End If
 
-        Return True
+        Return bOK
     End Function
 
     Public Function Find(ByVal nAktivitätenId As Integer) As Boolean
@@ -640,14 +641,15 @@ Public Class Aktivitaeten
         End If
 
 
-        AktivitätDataFromRecordset(m_oWorkFlowSrv.SQL.rsAktivitäten, -1)
+        Dim bOK As Boolean = AktivitätDataFromRecordset(m_oWorkFlowSrv.SQL.rsAktivitäten, -1)
+        If Not bOK Then m_nCount = 0
 
         If bDBopen = False Then
             m_oWorkFlowSrv.SQL.rsAktivitäten = Nothing
             m_oWorkFlowSrv.SQL.dbWorkFlow.CloseDatabase()
             m_oWorkFlowSrv.SQL.dbWorkFlow = Nothing
         End If
-        Return True
+        Return bOK
     End Function
     Public Function Find(ByVal nVorgang As clsWorkFlowSrv.enuVorgang, ByVal sVorgangsNr As String) As Boolean
         Return Find(nVorgang, sVorgangsNr, -1)
@@ -716,14 +718,15 @@ Public Class Aktivitaeten
         End If
 
 
-        AktivitätDataFromRecordset(m_oWorkFlowSrv.SQL.rsAktivitäten, -1)
+        Dim bOK As Boolean = AktivitätDataFromRecordset(m_oWorkFlowSrv.SQL.rsAktivitäten, -1)
+        If Not bOK Then m_nCount = 0
 
         If bDBopen = False Then
             m_oWorkFlowSrv.SQL.rsAktivitäten = Nothing
             m_oWorkFlowSrv.SQL.dbWorkFlow.CloseDatabase()
             m_oWorkFlowSrv.SQL.dbWorkFlow = Nothing
         End If
-        Return True
+        Return bOK
     End Function
 
     Public Function Find(ByVal dtDatum As Date, ByVal sUser As String, ByVal nPrioritaet As Integer, ByVal nUserType As enuUserType) As Boolean
@@ -1084,7 +1087,7 @@ Public Class Aktivitaeten
                 Return
             End If
 
-            AktivitätDataFromRecordset(m_oWorkFlowSrv.SQL.rsProjektAmpelAktivitäten, -1)
+            If Not AktivitätDataFromRecordset(m_oWorkFlowSrv.SQL.rsProjektAmpelAktivitäten, -1) Then m_nCount = 0
 
         Finally
             m_oWorkFlowSrv.SQL.rsProjektAmpelAktivitäten = Nothing

@@ -344,13 +344,13 @@ Public Class AutoAktivitaeten
             Find = True
             Exit Function
         End If
-        AutoAktivitätDataFromRecordset(m_oWorkFlowSrv.SQL.rsAutoAktivitäten, -1)
+        Find = AutoAktivitätDataFromRecordset(m_oWorkFlowSrv.SQL.rsAutoAktivitäten, -1)
+        If Not Find Then m_nCount = 0
         If Not bDbAlreadyOpen Then
             m_oWorkFlowSrv.SQL.rsAutoAktivitäten = Nothing
             m_oWorkFlowSrv.SQL.dbWorkFlow.CloseDatabase()
             m_oWorkFlowSrv.SQL.dbWorkFlow = Nothing
         End If
-        Find = True
 
     End Function
 
@@ -385,13 +385,13 @@ Public Class AutoAktivitaeten
             Find = True
             Exit Function
         End If
-        AutoAktivitätDataFromRecordset(m_oWorkFlowSrv.SQL.rsAutoAktivität, -1)
+        Find = AutoAktivitätDataFromRecordset(m_oWorkFlowSrv.SQL.rsAutoAktivität, -1)
+        If Not Find Then m_nCount = 0
         If Not bDbAlreadyOpen Then
             m_oWorkFlowSrv.SQL.rsAutoAktivität = Nothing
             m_oWorkFlowSrv.SQL.dbWorkFlow.CloseDatabase()
             m_oWorkFlowSrv.SQL.dbWorkFlow = Nothing
         End If
-        Find = True
 
     End Function
 
@@ -427,13 +427,13 @@ Public Class AutoAktivitaeten
             Find = True
             Exit Function
         End If
-        AutoAktivitätDataFromRecordset(m_oWorkFlowSrv.SQL.rsAutoAktivitäten, -1)
+        Find = AutoAktivitätDataFromRecordset(m_oWorkFlowSrv.SQL.rsAutoAktivitäten, -1)
+        If Not Find Then m_nCount = 0
         If Not bDbAlreadyOpen Then
             m_oWorkFlowSrv.SQL.rsAutoAktivitäten = Nothing
             m_oWorkFlowSrv.SQL.dbWorkFlow.CloseDatabase()
             m_oWorkFlowSrv.SQL.dbWorkFlow = Nothing
         End If
-        Find = True
 
     End Function
 
@@ -469,13 +469,13 @@ Public Class AutoAktivitaeten
             Find = True
             Exit Function
         End If
-        AutoAktivitätDataFromRecordset(m_oWorkFlowSrv.SQL.rsAutoAktivitäten, -1)
+        Find = AutoAktivitätDataFromRecordset(m_oWorkFlowSrv.SQL.rsAutoAktivitäten, -1)
+        If Not Find Then m_nCount = 0
         If Not bDbAlreadyOpen Then
             m_oWorkFlowSrv.SQL.rsAutoAktivitäten = Nothing
             m_oWorkFlowSrv.SQL.dbWorkFlow.CloseDatabase()
             m_oWorkFlowSrv.SQL.dbWorkFlow = Nothing
         End If
-        Find = True
 
     End Function
     ''' <summary>

@@ -384,7 +384,7 @@ Public Class EreignisAktivitaeten
 
     ''' <summary>
     ''' Loads the activities whose ids are in the array. Count and the return value follow the same
-    ''' rules as the parameterless Find, except that a failed read of the records is not reported.
+    ''' rules as the parameterless Find.
     ''' </summary>
     Public Function Find(ByVal nEreignisAktivitätenIds() As Integer) As Boolean
 
@@ -432,7 +432,8 @@ Public Class EreignisAktivitaeten
         End If
 
         ' Daten aus RecordSet in die Klasse übertragen
-        EreignisAktivitätDataFromRecordset(m_oWorkFlowSrv.SQL.rsEreignisAktivitäten, -1)
+        Find = EreignisAktivitätDataFromRecordset(m_oWorkFlowSrv.SQL.rsEreignisAktivitäten, -1)
+        If Not Find Then m_nCount = 0
 
         ' Vorhandene RS-Objekte der DB-Klasse löschen
         If Not bInScope Then
@@ -440,8 +441,6 @@ Public Class EreignisAktivitaeten
             m_oWorkFlowSrv.SQL.dbWorkFlow.CloseDatabase()
             m_oWorkFlowSrv.SQL.dbWorkFlow = Nothing
         End If
-
-        Find = True
 
     End Function
 
@@ -495,7 +494,8 @@ Public Class EreignisAktivitaeten
         End If
 
         ' Daten aus RecordSet in die Klasse übertragen
-        EreignisAktivitätDataFromRecordset(m_oWorkFlowSrv.SQL.rsEreignisAktivität, -1)
+        Find = EreignisAktivitätDataFromRecordset(m_oWorkFlowSrv.SQL.rsEreignisAktivität, -1)
+        If Not Find Then m_nCount = 0
 
         ' Vorhandene RS-Objekte der DB-Klasse löschen
         If Not bInScope Then
@@ -503,8 +503,6 @@ Public Class EreignisAktivitaeten
             m_oWorkFlowSrv.SQL.dbWorkFlow.CloseDatabase()
             m_oWorkFlowSrv.SQL.dbWorkFlow = Nothing
         End If
-
-        Find = True
 
     End Function
 
@@ -556,7 +554,8 @@ Public Class EreignisAktivitaeten
         End If
 
         ' Daten aus RecordSet in die Klasse übertragen
-        EreignisAktivitätDataFromRecordset(m_oWorkFlowSrv.SQL.rsEreignisAktivitäten, -1)
+        Find = EreignisAktivitätDataFromRecordset(m_oWorkFlowSrv.SQL.rsEreignisAktivitäten, -1)
+        If Not Find Then m_nCount = 0
 
         ' Vorhandene RS-Objekte der DB-Klasse löschen
         If Not bInScope Then
@@ -564,8 +563,6 @@ Public Class EreignisAktivitaeten
             m_oWorkFlowSrv.SQL.dbWorkFlow.CloseDatabase()
             m_oWorkFlowSrv.SQL.dbWorkFlow = Nothing
         End If
-
-        Find = True
 
     End Function
 
@@ -603,9 +600,8 @@ Public Class EreignisAktivitaeten
             End If
 
             ' Daten aus RecordSet in die Klasse übertragen
-            EreignisAktivitätDataFromRecordset(m_oWorkFlowSrv.SQL.rsEreignisAktivitätenAktion, -1)
-
-            Find = True
+            Find = EreignisAktivitätDataFromRecordset(m_oWorkFlowSrv.SQL.rsEreignisAktivitätenAktion, -1)
+            If Not Find Then m_nCount = 0
 
         Finally
 

@@ -279,8 +279,8 @@ Public Class WorkFlowAutoAktivitaeten
 	Public Function Find(nParent As Integer) As Boolean
 		Dim bDbOpenAlready As Boolean
 		
-		' The collection is cleared before the query, so it is left empty when opening or querying
-		' fails.
+		' The collection is cleared before the query, so it is left empty when opening, querying
+		' or reading fails.
 		m_oWorkFlowAutoAktivitäten.Clear()
 		
 		If (m_oWorkFlowSrv.SQL.dbWorkFlow Is Nothing) Then
@@ -305,14 +305,15 @@ Public Class WorkFlowAutoAktivitaeten
 			End If
 			Return True
 		End If
-		Call WorkFlowAutoAktivitätDataFromRecordset(m_oWorkFlowSrv.SQL.rsWorkFlowAutoAktivitäten)
+		Dim bOK As Boolean = WorkFlowAutoAktivitätDataFromRecordset(m_oWorkFlowSrv.SQL.rsWorkFlowAutoAktivitäten)
+		If Not bOK Then m_oWorkFlowAutoAktivitäten.Clear()
 		If Not bDbOpenAlready Then
 			m_oWorkFlowSrv.SQL.rsWorkFlowAutoAktivitäten = Nothing
 			m_oWorkFlowSrv.SQL.dbWorkFlow.CloseDatabase()
 			m_oWorkFlowSrv.SQL.dbWorkFlow = Nothing
 		End If
 		
-		Return True
+		Return bOK
 	End Function
 	''' <summary>
 	''' Fills the collection from the current recordset position to EOF. Loaded entries have Changed
