@@ -100,6 +100,23 @@ Public Class AktivitaetenTests
     End Sub
 
     <Fact>
+    Public Sub Termine_ohne_Benutzer_je_Eigentuemerart()
+        Dim nFaellig As Integer = Anlegen("fällig", clsWorkFlowSrv.enuVorgang.Sonstiges, "", "", "MUE", Now.AddDays(-1).ToString)
+        Dim nOhneDatum As Integer = Anlegen("ohne Datum", clsWorkFlowSrv.enuVorgang.Sonstiges, "", "", "SCH", "")
+        Anlegen("später", clsWorkFlowSrv.enuVorgang.Sonstiges, "", "", "MUE", Now.AddDays(2).ToString)
+
+        ' Ein Fehler der Abfrage käme als Meldungsfenster; es wird geschlossen, wie ein Bediener es täte.
+        Using oMeldungen As New Windows.Forms.Timer With {.Interval = 300, .Enabled = True}
+            AddHandler oMeldungen.Tick, Sub() Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form)().FirstOrDefault(Function(f) f.GetType.Name.Contains("MessageBox"))?.Close()
+            For Each nArt In {Aktivitaeten.enuUserType.NurEigentuemer, Aktivitaeten.enuUserType.TeilnehmerUndEigentuemer, Aktivitaeten.enuUserType.DelegiertUndUnerledigt}
+                Dim aAkt As New Aktivitaeten(m_oSrv)
+                Assert.True(aAkt.Find(Now, "", -1, nArt), nArt.ToString)
+                Assert.Equal({nFaellig, nOhneDatum}, Ids(aAkt))
+            Next
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Je_Adresse_auch_ueber_Mitbearbeiter()
         Dim nEigene As Integer = Anlegen("eigene", clsWorkFlowSrv.enuVorgang.Adresse, "10001", "10001", "MUE", "")
         Dim nMit As Integer = Anlegen("mit", clsWorkFlowSrv.enuVorgang.Projekt, "P1001", "20002", "MUE", "")
