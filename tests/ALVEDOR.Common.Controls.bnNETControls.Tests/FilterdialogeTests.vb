@@ -43,6 +43,7 @@ Public Class FilterdialogeTests
             Haken(Liste(oDialog), "Stammkunde")
             clsFenster.Ok(oDialog)
             Assert.Equal("(cast(Bemerkung as varchar(500)) in ('','Rahmenvertrag') or Bemerkung is null)", f.sWhere)
+            Assert.Equal({"Bemerkung=Rahmenvertrag,ohne Wert"}, f.Chips())
             Assert.Equal(4, Testdaten.AnzahlAdressen(f.sWhere))
         End Using
     End Sub
@@ -108,6 +109,23 @@ Public Class FilterdialogeTests
     End Sub
 
     <Fact>
+    Public Sub Datumsbaum_Suchtext_waehlt_nur_die_gefundenen_Tage()
+        Using f As New clsFenster
+            Dim oDialog As Form = f.FilterOeffnen("Angelegt")
+            Dim txtFilter As TextBox = clsFenster.Steuerelement(Of TextBox)(oDialog, "txtFilter")
+            ' Gefundenes Jahr abgewählt: nichts ist mehr gewählt, OK ist gesperrt.
+            txtFilter.Text = "2023"
+            Haken(Liste(oDialog), "2023")
+            Assert.False(DirectCast(oDialog.AcceptButton, Button).Enabled)
+            ' Nur ein Monat gefunden: der Filter gilt diesem Monat, nicht dem ganzen Jahr.
+            txtFilter.Text = "Mai"
+            clsFenster.Ok(oDialog)
+            Assert.Equal("((Angelegt>=#05/01/2024# AND Angelegt < #06/01/2024#))", f.sWhere)
+            Assert.Equal(1, Testdaten.AnzahlAdressen(f.sWhere))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Alte_Grunddaten_Monat_wird_zum_Datumsfilter()
         Using f As New clsFenster
             f.oManager.ConvertOldGrunddatenFuerProjekt("Angelegt", "3", "2024")
@@ -125,6 +143,7 @@ Public Class FilterdialogeTests
             Assert.False(clsFenster.Steuerelement(Of CheckBox)(oChip, "chkActive").Enabled)
             f.oManager.serializeStringFromGrundDaten("")
             Assert.Equal("Ort in ('Berlin')", f.oManager.sSQLWhere)
+            Assert.Equal({"Ort=Berlin"}, f.Chips())
         End Using
     End Sub
 

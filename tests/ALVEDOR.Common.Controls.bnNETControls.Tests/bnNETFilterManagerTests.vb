@@ -61,6 +61,22 @@ Public Class bnNETFilterManagerTests
     End Sub
 
     <Fact>
+    Public Sub Klick_unter_den_Zeilen_oder_rechts_der_Spalten_tut_nichts()
+        Using f As New clsFenster
+            Dim iDialoge As Integer = Application.OpenForms.Count
+            Dim oOrt = f.oGrid.Cols("Ort")
+            Dim oLetzte = f.oGrid.Cols(f.oGrid.Cols.Count - 1)
+            ' Unter der letzten Zeile am Filterknopf von Ort, und im Kopf rechts der letzten Spalte.
+            For Each p As Point In {New Point(oOrt.Left + oOrt.WidthDisplay - 8, 200), New Point(oLetzte.Left + oLetzte.WidthDisplay + 20, 5)}
+                GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
+                    .Invoke(f.oGrid, New Object() {New MouseEventArgs(MouseButtons.Left, 1, p.X, p.Y, 0)})
+            Next
+            Application.DoEvents()
+            Assert.Equal(iDialoge, Application.OpenForms.Count)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Filterzustand_als_XML_speichern_und_wieder_laden()
         Dim sXml As String
         Dim sWhere As String
@@ -95,6 +111,15 @@ Public Class bnNETFilterManagerTests
             Assert.Equal("(Name LIKE 'M%')", f.sWhere)
             f.oManager.setSQLSuchen("", False)
             Assert.Equal("(AdrNrGes>=5)", f.sWhere)
+
+            ' Eine ausgeglichene Suche mit doppelt geklammertem Anfang bleibt ausgeglichen.
+            f.oManager.setSQLSuchen("((Name LIKE 'M%')) or (Ort = 'Berlin')", True)
+            Assert.Equal("(((Name LIKE 'M%')) or (Ort = 'Berlin')) and (AdrNrGes>=5)", f.oManager.sSQLWhere)
+            ' Ohne Hauptfilter parkt disable die Suche, enable holt sie zurück.
+            f.oManager.disableFilterWithoutFilterChangedEvent()
+            Assert.Equal("(AdrNrGes>=5)", f.oManager.sSQLWhere)
+            f.oManager.enableFilterWithoutFilterChangedEvent()
+            Assert.Equal("(((Name LIKE 'M%')) or (Ort = 'Berlin')) and (AdrNrGes>=5)", f.oManager.sSQLWhere)
         End Using
     End Sub
 
