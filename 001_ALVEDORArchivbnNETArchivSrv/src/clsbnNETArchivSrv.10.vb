@@ -421,7 +421,7 @@ Partial Public Class clsbnNETArchivSrv
     ''' <summary>
     ''' Lists all non-deleted headers with at least one revision in archive iArchivID. The condition
     ''' on ArchivFilesRevision in WHERE drops headers without revisions despite the LEFT JOIN. The
-    ''' counts and maxima therefore cover only that archive's revisions. There is no ORDER BY, so
+    ''' file count and maxima therefore cover only that archive's files and revisions. There is no ORDER BY, so
     ''' row order is not fixed.
     ''' </summary>
     Public Function getArchivItemsListAlleInArchiv(iArchivID As Integer) As List(Of clsArchivItem)
@@ -430,7 +430,7 @@ Partial Public Class clsbnNETArchivSrv
 
         szSelect = "SELECT "
         szSelect = szSelect & "ArchivHeader.ID, ArchivHeader.Betreff, ArchivHeader.Bemerkung, ArchivHeader.DokumentTyp, ArchivHeader.StrukturFix, ArchivHeader.HVorgangsArt, ArchivHeader.HVorgangsNr, ArchivHeader.HAdrNrGes1, ArchivHeader.HAdrNrGes2, ArchivHeader.HAdrNrGes3, ArchivHeader.HBezugsArt1, ArchivHeader.HBezugsNr1, ArchivHeader.HBezugsArt2, ArchivHeader.HBezugsNr2, ArchivHeader.Kategorie, ArchivHeader.Benutzerfeld1, ArchivHeader.Benutzerfeld2, ArchivHeader.Benutzerfeld3, ArchivHeader.Benutzerfeld4, ArchivHeader.Benutzerfeld5, ArchivHeader.Privat, ArchivHeader.ManuellArchiviert, ArchivHeader.Geloescht, ArchivHeader.GeaendertVon, ArchivHeader.GeaendertAm, ArchivHeader.ErstelltVon, ArchivHeader.ErstelltAm, "
-        szSelect = szSelect & "COUNT(ArchivFiles.ID) AS AnzArchivFiles, MAX(ArchivFilesRevision.Revision) AS MaxArchivFilesRevision, MAX(ArchivFilesRevision.Dateiendung) AS ArchivFileRevisionDateiendung, MAX(ArchivVerzeichnisLink.fkArchivVerzeichnis) AS ArchivVerzeichnisLinkID  "
+        szSelect = szSelect & "(SELECT COUNT(*) FROM ArchivFiles AS AF WHERE AF.fkArchivHeader = ArchivHeader.ID AND AF.ID IN (SELECT AFR.fkArchivFiles FROM ArchivFilesRevision AS AFR WHERE AFR.fkArchive = " & iArchivID.ToString & ")) AS AnzArchivFiles, MAX(ArchivFilesRevision.Revision) AS MaxArchivFilesRevision, MAX(ArchivFilesRevision.Dateiendung) AS ArchivFileRevisionDateiendung, MAX(ArchivVerzeichnisLink.fkArchivVerzeichnis) AS ArchivVerzeichnisLinkID  "
         szSelect = szSelect & "FROM (((ArchivHeader LEFT JOIN ArchivFiles ON ArchivHeader.ID = ArchivFiles.fkArchivHeader) LEFT JOIN ArchivFilesRevision ON ArchivFiles.ID = ArchivFilesRevision.fkArchivFiles) LEFT JOIN ArchivRelations ON ArchivHeader.ID = ArchivRelations.fkArchivHeader) LEFT JOIN ArchivVerzeichnisLink ON ArchivHeader.ID = ArchivVerzeichnisLink.fkArchivHeader "
         szSelect = szSelect & "WHERE ArchivFilesRevision.fkArchive = " & iArchivID.ToString & " AND ArchivHeader.Geloescht = 0 "
 
@@ -454,7 +454,7 @@ Partial Public Class clsbnNETArchivSrv
 
         szSelect = "SELECT TOP " & iTop.ToString & " "
         szSelect = szSelect & "ArchivHeader.ID, ArchivHeader.Betreff, ArchivHeader.Bemerkung, ArchivHeader.DokumentTyp, ArchivHeader.StrukturFix, ArchivHeader.HVorgangsArt, ArchivHeader.HVorgangsNr, ArchivHeader.HAdrNrGes1, ArchivHeader.HAdrNrGes2, ArchivHeader.HAdrNrGes3, ArchivHeader.HBezugsArt1, ArchivHeader.HBezugsNr1, ArchivHeader.HBezugsArt2, ArchivHeader.HBezugsNr2, ArchivHeader.Kategorie, ArchivHeader.Benutzerfeld1, ArchivHeader.Benutzerfeld2, ArchivHeader.Benutzerfeld3, ArchivHeader.Benutzerfeld4, ArchivHeader.Benutzerfeld5, ArchivHeader.Privat, ArchivHeader.ManuellArchiviert, ArchivHeader.Geloescht, ArchivHeader.GeaendertVon, ArchivHeader.GeaendertAm, ArchivHeader.ErstelltVon, ArchivHeader.ErstelltAm, "
-        szSelect = szSelect & "COUNT(ArchivFiles.ID) AS AnzArchivFiles, MAX(ArchivFilesRevision.Revision) AS MaxArchivFilesRevision, MAX(ArchivFilesRevision.Dateiendung) AS ArchivFileRevisionDateiendung, MAX(ArchivVerzeichnisLink.fkArchivVerzeichnis) AS ArchivVerzeichnisLinkID  "
+        szSelect = szSelect & "(SELECT COUNT(*) FROM ArchivFiles AS AF WHERE AF.fkArchivHeader = ArchivHeader.ID AND AF.ID IN (SELECT AFR.fkArchivFiles FROM ArchivFilesRevision AS AFR WHERE AFR.fkArchive = " & iArchivID.ToString & ")) AS AnzArchivFiles, MAX(ArchivFilesRevision.Revision) AS MaxArchivFilesRevision, MAX(ArchivFilesRevision.Dateiendung) AS ArchivFileRevisionDateiendung, MAX(ArchivVerzeichnisLink.fkArchivVerzeichnis) AS ArchivVerzeichnisLinkID  "
         szSelect = szSelect & "FROM (((ArchivHeader LEFT JOIN ArchivFiles ON ArchivHeader.ID = ArchivFiles.fkArchivHeader) LEFT JOIN ArchivFilesRevision ON ArchivFiles.ID = ArchivFilesRevision.fkArchivFiles) LEFT JOIN ArchivRelations ON ArchivHeader.ID = ArchivRelations.fkArchivHeader) LEFT JOIN ArchivVerzeichnisLink ON ArchivHeader.ID = ArchivVerzeichnisLink.fkArchivHeader "
         ' Filtering on ID rather than skipping a row count keeps a batch from repeating rows at or
         ' below iFromID. As in the full archive list, only revisions in this archive are joined

@@ -256,7 +256,7 @@ Partial Public Class clsbnNETArchivSrv
                             & "ArchivHeader.ErstelltVon, ArchivHeader.ErstelltAm, "
         ' These aggregates require the GROUP BY below to list every selected ArchivHeader column.
         ' Add any new column in both places.
-        sQuery &= "COUNT(ArchivFiles.ID) AS AnzArchivFiles, " _
+        sQuery &= "(SELECT COUNT(*) FROM ArchivFiles AS AF WHERE AF.fkArchivHeader = ArchivHeader.ID) AS AnzArchivFiles, " _
                             & "MAX(ArchivFilesRevision.Revision) AS MaxArchivFilesRevision, " _
                             & "MAX(ArchivFilesRevision.Dateiendung) AS ArchivFileRevisionDateiendung, " _
                             & "MAX(ArchivVerzeichnisLink.fkArchivVerzeichnis) AS ArchivVerzeichnisLinkID "

@@ -343,28 +343,6 @@ Partial Public Class clsbnNETArchivSrv : Implements clsBnNETInit.IBnInit
                                 If Integer.Parse(rsDb.Field("AnzArchivFiles").ToString()) > 1 Then
                                     file._tempCountFiles = Integer.Parse(rsDb.Field("AnzArchivFiles").ToString())
                                     If Not rsDb.Field("ArchivFileRevisionDateiendung") Is DBNull.Value Then file._tempLastDateiendung = rsDb.Field("ArchivFileRevisionDateiendung").ToString()
-
-                                    'Max-Revisionsanzahl checken
-                                    If Not rsDb.Field("MaxArchivFilesRevision") Is DBNull.Value Then
-                                        Dim maxRevisionsAnzahl = 0
-                                        maxRevisionsAnzahl = Integer.Parse(rsDb.Field("MaxArchivFilesRevision").ToString())
-
-                                        If maxRevisionsAnzahl = 0 Then
-                                            '0 = kein Revisionsaufbewahrung---------------------------
-                                            '-> Revisionsanzahl in FilesCount darstellen
-                                        Else
-                                            ' Example: MaxArchivFilesRevision 3 and AnzArchivFiles
-                                            ' 4 (original plus 3 revisions) gives a count of 1,
-                                            ' while AnzArchivFiles 3 keeps 3. Revisions used up by
-                                            ' deletion remove files but not the link row, so the
-                                            ' count is reset to 1 rather than reduced by one.
-                                            If file._tempCountFiles = maxRevisionsAnzahl + 1 Then
-                                                'wenn FilesCount = max Revisionsanzahl + Original-> 
-                                                'Revisionen aufbrauchen bei Löschvorgang -> löscht Dateien aber keinen Relationsatz -> daher nicht -1
-                                                file._tempCountFiles = 1
-                                            End If
-                                        End If
-                                    End If
                                 Else
                                     file._tempCountFiles = 1
                                     If Not rsDb.Field("ArchivFileRevisionDateiendung") Is DBNull.Value Then file._tempLastDateiendung = rsDb.Field("ArchivFileRevisionDateiendung").ToString()
