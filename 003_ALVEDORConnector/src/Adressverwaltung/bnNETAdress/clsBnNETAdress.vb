@@ -710,9 +710,8 @@ Public Class clsBnNETAdress
 			End If
 
 #Region "Wire up Events: Connector to BnNETAdresse"
-			' If any step of this wiring throws, oBnNETAdress keeps the new instance with only the
-			' handlers attached so far. Every later initObject call then returns True at the first
-			' check without attaching the rest.
+			' If any step of this wiring throws, oBnNETAdress is cleared in the Catch, so a later
+			' initObject call creates and wires a fresh instance.
 			Dim oEvent As System.Reflection.EventInfo
 			Dim oD As [Delegate]
 
@@ -757,6 +756,7 @@ Public Class clsBnNETAdress
 			Return True
 		Catch ex As Exception
 			ErrorLog(ex, "Fehler in der BnNETAdress-init.", "", MessageBoxIcon.Hand)
+			Me.oBnNETAdress = Nothing
 			Return False
 		End Try
 	End Function

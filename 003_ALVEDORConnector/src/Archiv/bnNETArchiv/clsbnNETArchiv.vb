@@ -697,6 +697,7 @@ Public Class clsbnNETArchiv
                 Return True
             Catch ex As Exception
                 clsBnNETErrorLog.ErrorLog(ex, "Fehler in der BnNETArchiv-init.")
+                oBnNETArchiv = Nothing
                 Return False
             End Try
         End If

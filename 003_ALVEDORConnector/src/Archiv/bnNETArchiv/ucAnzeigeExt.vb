@@ -1722,6 +1722,7 @@ Namespace Archiv.bnNETArchiv
                 Return True
             Catch ex As Exception
                 clsBnNETErrorLog.ErrorLog(ex, "Fehler in der UcAnzeigeExt-init.")
+                oUcAnzeigeExt = Nothing
                 Return False
             End Try
         End Function

@@ -944,6 +944,7 @@ Namespace Artikel.bnNetArtikelAuswahl
                 Return True
             Catch ex As Exception
                 clsBnNETErrorLog.ErrorLog(ex, "Fehler in der ArtAusw-init.", "", MessageBoxIcon.Hand)
+                oArtAusw = Nothing
                 Return False
             End Try
         End Function

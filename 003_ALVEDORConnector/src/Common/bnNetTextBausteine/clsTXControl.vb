@@ -2297,9 +2297,8 @@ Public Class clsTXControl
             'Leave
             Dim ei As System.Reflection.EventInfo = oTypeTXControl.GetEvent("Leave")
             ' The handler is bound by the method name as a string. Renaming _Leave or changing its
-            ' parameters fails only at runtime, here, and initObject then logs and returns False.
-            ' oTXControl is already assigned by then, so after such a failure the instance stays
-            ' set and every later initObject returns True without wiring Leave.
+            ' parameters fails only at runtime, here, and initObject then logs, clears oTXControl
+            ' and returns False.
             Dim dl As System.Delegate = System.Delegate.CreateDelegate(ei.EventHandlerType, Me, "_Leave")
             ' From here the loaded object holds a reference to this wrapper through the delegate
             ' until DisposeTXControl removes it.
@@ -2307,9 +2306,8 @@ Public Class clsTXControl
 
             Return True
         Catch ex As Exception
-            ' On this path oTXControl may already hold the new instance even though False is
-            ' returned.
             ALVEDOR.Basics.bnNETBasis.clsBnNETErrorLog.ErrorLog(ex, "Fehler in der TXControl-init.", "", MessageBoxIcon.Hand)
+            oTXControl = Nothing
             Return False
         End Try
 

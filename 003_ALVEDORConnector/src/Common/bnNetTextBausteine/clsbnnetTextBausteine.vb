@@ -1168,9 +1168,8 @@ Public Class clsbnnetTextBausteine
             Dim eventinfo As System.Reflection.EventInfo = oTypeBnnetTextBausteine.GetEvent("FormGeschlossen")
             ' CreateDelegate binds to _FormGeschlossen by name at run time. Renaming that Sub or
             ' changing its parameter list still compiles but fails here. The module's
-            ' FormGeschlossen handler type must fit a parameterless Sub. A failure here is logged
-            ' and Init reports False, although the module instance has already been created. A
-            ' later Init then returns True at the early exit without subscribing.
+            ' FormGeschlossen handler type must fit a parameterless Sub. A failure here is logged,
+            ' the instance is cleared and Init reports False, so a later Init tries again.
             Dim del As System.Delegate = System.Delegate.CreateDelegate(eventinfo.EventHandlerType, Me, "_FormGeschlossen")
             eventinfo.AddEventHandler(oBnnetTextBausteine, del)
 
@@ -1178,6 +1177,7 @@ Public Class clsbnnetTextBausteine
 
         Catch ex As System.Exception
             Call ALVEDOR.Basics.bnNETBasis.clsBnNETErrorLog.ErrorLog(ex, "Fehler in der BnnetTextBausteine-init.", "", MessageBoxIcon.Hand)
+            oBnnetTextBausteine = Nothing
             Return False
         End Try
     End Function

@@ -1137,6 +1137,7 @@ Namespace Eingangsrechnungsbuch.bnNETERBuch
 
             Catch ex As Exception
                 clsBnNETErrorLog.ErrorLog(ex, "Fehler in der ERBuch-init.", , MessageBoxIcon.Error)
+                oERBuch = Nothing
                 Return False
             End Try
         End Function

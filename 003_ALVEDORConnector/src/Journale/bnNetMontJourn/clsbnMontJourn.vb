@@ -1014,13 +1014,14 @@ Namespace Journale.bnNetMontJourn
                 ' Creates a delegate to this wrapper's _AuftragOeffnen, bound to Me, of the
                 ' module's event handler type.
                 Dim EventHandlerNewTermin As [Delegate] = [Delegate].CreateDelegate(EventInfo.EventHandlerType, Me, "_AuftragOeffnen")
-                ' If this fails after the object was created, oBnMontJourn stays set, so a later
-                ' call returns True at the top without trying the attach again.
+                ' If this fails after the object was created, the Catch clears oBnMontJourn, so a
+                ' later call tries the attach again.
                 EventInfo.AddEventHandler(oBnMontJourn, EventHandlerNewTermin)
 
                 Return True
             Catch ex As Exception
                 ALVEDOR.Basics.bnNETBasis.clsBnNETErrorLog.ErrorLog(ex, "Fehler in der BnMontJourn-init.", , System.Windows.Forms.MessageBoxIcon.Error)
+                oBnMontJourn = Nothing
                 Return False
             End Try
         End Function

@@ -384,6 +384,7 @@ Private Function initObject(Optional ByVal oTypeArraySubClass() As Object = Noth
             Return True
         Catch ex As Exception
             clsBnNETErrorLog.ErrorLog(ex, "Fehler in der BstlgKomplettKonvert-init.", "", MessageBoxIcon.Error)
+            oBstlgKomplettKonvert = Nothing
             Return False
         End Try
     End If

@@ -601,6 +601,7 @@ Public Class clsBnNETPosition
             Return True
         Catch ex As Exception
             clsBnNETErrorLog.ErrorLog(ex, "Fehler in der BnNETPosition-init.", "", MessageBoxIcon.Hand)
+            Me.oBnNETPosition = Nothing
             Return False
         End Try
     End Function

@@ -598,6 +598,7 @@ Public Class clsbnNetRegieverwaltung
             Return True
         Catch ex As Exception
             clsBnNETErrorLog.ErrorLog(ex, "Fehler in der BnNetRegieverwaltung-init.")
+            oBnNetRegieverwaltung = Nothing
             Return False
         End Try
     End Function

@@ -529,6 +529,7 @@ Public Class clsbnnetEPost
             Return (True)
         Catch ex As Exception
             Call clsBnNETErrorLog.ErrorLog(ex, "Fehler in der BnnetEPost-init.")
+            oBnnetEPost = Nothing
             Return (False)
         End Try
     End Function

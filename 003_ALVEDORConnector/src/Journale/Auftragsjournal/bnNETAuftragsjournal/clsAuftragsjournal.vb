@@ -989,6 +989,7 @@ Namespace Journale.Auftragsjournal.bnNETAuftragsjournal
                 Return True
             Catch ex As Exception
                 ALVEDOR.Basics.bnNETBasis.clsBnNETErrorLog.ErrorLog(ex, "Fehler in der Auftragsjournal-init.", , MessageBoxIcon.Error)
+                oAuftragsjournal = Nothing
                 Return False
             End Try
         End Function

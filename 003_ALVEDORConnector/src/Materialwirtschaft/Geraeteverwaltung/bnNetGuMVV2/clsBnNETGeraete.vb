@@ -602,6 +602,7 @@ Public Class clsBnNETGeraete
             Return True
         Catch ex As Exception
             clsBnNETErrorLog.ErrorLog(ex, "Fehler in der BnNETGeraete-init.")
+            oBnNETGeraete = Nothing
             Return False
         End Try
     End Function

@@ -592,6 +592,7 @@ Public Class clsBnNETGeraete
             Return True
         Catch ex As Exception
             clsBnNETErrorLog.ErrorLog(ex, "Fehler in der BnNETGeraete-init.", , MessageBoxIcon.Error)
+            oBnNETGeraete = Nothing
             Return False
         End Try
 

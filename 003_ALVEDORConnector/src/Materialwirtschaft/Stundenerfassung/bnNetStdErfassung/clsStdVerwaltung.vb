@@ -347,6 +347,7 @@ Namespace Materialwirtschaft.Stundenerfassung.bnNetStdErfassung
 
             Catch ex As Exception
                 clsBnNETErrorLog.ErrorLog(ex, "Fehler in der StdVerwaltung-init.", "", MessageBoxIcon.Hand)
+                oStdVerwaltung = Nothing
                 Return False
             End Try
         End Function

@@ -600,6 +600,7 @@ Public Class clsbnNetProjektverwaltung
             Return True
         Catch exp As Exception
             Call clsBnNETErrorLog.ErrorLog(exp, "Fehler in der BnNetProjektverwaltung-init.", "", MessageBoxIcon.Error)
+            oBnNetProjektverwaltung = Nothing
             Return False
         End Try
 

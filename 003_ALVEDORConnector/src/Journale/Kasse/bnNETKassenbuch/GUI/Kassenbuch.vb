@@ -490,6 +490,7 @@ Namespace Journale.Kasse.bnNETKassenbuch.GUI
                 Return True
             Catch ex As Exception
                 clsBnNETErrorLog.ErrorLog(ex, "Fehler in der Kassenbuch-init.", "", MessageBoxIcon.Hand)
+                oKassenbuch = Nothing
                 Return False
             End Try
 
