@@ -81,6 +81,30 @@ Public Class ConnectorTests
     End Sub
 
     <Fact>
+    Public Sub Artikelverwaltung_gibt_die_Positionsart_des_Hosts_an_die_Komponente_zurueck()
+        Dim o = Neu(Of Artikel.bnNetArtikelVerwaltung.clsArtikelverwaltung)()
+        AddHandler o.Auswahl, Sub(sDDEText As String, slangtext As String, iMenge As Double, oArtikel As ALVEDOR.Artikel.bnNetArtikelServer.clsArtikelBasis, ByRef sPosart As String) sPosart = "T"
+        Dim oAuswahl As [Delegate] = CType(o.oArtikelverwaltung.GetType.GetField("AuswahlEvent", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(o.oArtikelverwaltung), [Delegate])
+        Dim aArgumente() As Object = {"", "", 1.0, Nothing, "N"}
+        oAuswahl.DynamicInvoke(aArgumente)
+        Assert.Equal("T", aArgumente(4))
+        o._Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub Textbausteine_um_ein_vorhandenes_Objekt_melden_Schliessen()
+        Dim bGeschlossen As Boolean
+        Dim oErster = Neu(Of Common.bnNetTextBausteine.clsbnnetTextBausteine)()
+        Dim o As New Common.bnNetTextBausteine.clsbnnetTextBausteine(oErster.oBnnetTextBausteine, enumDummy.dummy)
+        AddHandler o.FormGeschlossen, Sub() bGeschlossen = True
+        Assert.True(CBool(CallByName(o, "Init", CallType.Method, New clsBnNETInit)))
+        Assert.True(o.Show(False, Common.bnNetTextBausteine.clsbnnetTextBausteine.Vorgangsart.Projekt, "P-1", "", ""))
+        Application.OpenForms.Cast(Of Form).Last.Close()
+        Assert.True(bGeschlossen)
+        o.Dispose()
+    End Sub
+
+    <Fact>
     Public Sub Eingangsrechnungsbuch_setzt_Zahlstatus_und_meldet_Schliessen()
         Dim bGeschlossen As Boolean
         Dim o = Neu(Of Eingangsrechnungsbuch.bnNETERBuch.clsERBuch)()
