@@ -98,8 +98,7 @@ Public Class clsbnNETArchiv
     End Sub
     ''' <summary>
     ''' Wraps an object created elsewhere. enumDummy only separates this overload from the others.
-    ''' initObject is not called, so no handlers are attached and the four events are not forwarded
-    ''' for a wrapped object.
+    ''' initObject is not called, so the four event handlers are attached here.
     ''' </summary>
     Public Sub New(ByRef oObject As Object, e As enumDummy)
         oBnNETArchiv = Nothing
@@ -109,6 +108,20 @@ Public Class clsbnNETArchiv
             ' Reading the property loads the assembly and caches the type now, so a load failure
             ' is logged at wrap time.
             Dim oType As Type = oTypeBnNETArchiv
+            If Not IsNothing(oBnNETArchiv) Then
+                Dim oEventInfo As System.Reflection.EventInfo = oTypeBnNETArchiv.GetEvent("ArchivFormClosed")
+                Dim _oDelegate As [Delegate] = [Delegate].CreateDelegate(oEventInfo.EventHandlerType, Me, "_ArchivFormClosed")
+                oEventInfo.AddEventHandler(oBnNETArchiv, _oDelegate)
+                oEventInfo = oTypeBnNETArchiv.GetEvent("ArchivNeuaufnahmeFormClosed")
+                _oDelegate = [Delegate].CreateDelegate(oEventInfo.EventHandlerType, Me, "_ArchivNeuaufnahmeFormClosed")
+                oEventInfo.AddEventHandler(oBnNETArchiv, _oDelegate)
+                oEventInfo = oTypeBnNETArchiv.GetEvent("ArchivNeuaufnahme_VorUebernahme")
+                _oDelegate = [Delegate].CreateDelegate(oEventInfo.EventHandlerType, Me, "_ArchivNeuaufnahme_VorUebernahme")
+                oEventInfo.AddEventHandler(oBnNETArchiv, _oDelegate)
+                oEventInfo = oTypeBnNETArchiv.GetEvent("ArchivFileUebernahme")
+                _oDelegate = [Delegate].CreateDelegate(oEventInfo.EventHandlerType, Me, "_ArchivFileUebernahme")
+                oEventInfo.AddEventHandler(oBnNETArchiv, _oDelegate)
+            End If
         Catch ex As Exception
             clsBnNETErrorLog.ErrorLog(ex, "Fehler in der Selektionskriterien-New-WrapObject.", , System.Windows.Forms.MessageBoxIcon.Error)
         End Try

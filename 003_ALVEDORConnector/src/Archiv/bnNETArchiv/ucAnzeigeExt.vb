@@ -1282,8 +1282,7 @@ Namespace Archiv.bnNETArchiv
         ''' <summary>
         ''' Wraps an object that already exists instead of creating one. The enumDummy argument only
         ''' tells this overload apart from the parameterless one and is never read. An object passed
-        ''' in here is not subscribed to ArchivEintraegeVorhanden, and initObject returns early for
-        ''' it. This wrapper therefore raises that event only for instances it created itself.
+        ''' in here is subscribed to ArchivEintraegeVorhanden here, as initObject returns early for it.
         ''' </summary>
         Public Sub New(ByRef oObject As Object, ByVal e As enumDummy)
             oUcAnzeigeExt = Nothing
@@ -1294,6 +1293,13 @@ Namespace Archiv.bnNETArchiv
                 ' library is logged at construction rather than on first use. The local variable
                 ' is not used further.
                 Dim oType As Type = Me.oTypeUcAnzeigeExt
+                If Not IsNothing(oUcAnzeigeExt) Then
+                    Dim oEventDelegate As System.Delegate
+                    Dim oEventInfo As System.Reflection.EventInfo
+                    oEventInfo = Me.oTypeUcAnzeigeExt.GetEvent("ArchivEintraegeVorhanden")
+                    oEventDelegate = [Delegate].CreateDelegate(oEventInfo.EventHandlerType, Me, "_ArchivEintraegeVorhanden")
+                    oEventInfo.AddEventHandler(oUcAnzeigeExt, oEventDelegate)
+                End If
             Catch ex As Exception
                 clsBnNETErrorLog.ErrorLog(ex, "Fehler in der Selektionskriterien-New-WrapObject.")
             End Try
@@ -1687,8 +1693,8 @@ Namespace Archiv.bnNETArchiv
 
         Private Function initObject(Optional ByVal oTypeArraySubClass() As System.Object = Nothing) As Boolean
             ' This returns early when an object is already held. Repeated Init calls therefore
-            ' reuse the same instance and never subscribe the event handler twice. It also means
-            ' an object handed in through the wrapping constructor is never subscribed here.
+            ' reuse the same instance and never subscribe the event handler twice. An object handed
+            ' in through the wrapping constructor is subscribed there.
             If Not IsNothing(oUcAnzeigeExt) Then Return True
             Try
                 ' Nothing selects the parameterless constructor; an array is treated as

@@ -1295,6 +1295,11 @@ Public Class clsTXControl
             ' A missing module is then logged here instead of surfacing at the first property
             ' access. The local tp is not used further.
             Dim tp As System.Type = oTypeTXControl
+            If Not IsNothing(oTXControl) Then
+                Dim ei As System.Reflection.EventInfo = oTypeTXControl.GetEvent("Leave")
+                Dim dl As System.Delegate = System.Delegate.CreateDelegate(ei.EventHandlerType, Me, "_Leave")
+                ei.AddEventHandler(oTXControl, dl)
+            End If
         Catch ex As Exception
             ' Errors are only logged. The constructor still completes and oTXControl keeps
             ' whatever oObject was.
@@ -2269,8 +2274,8 @@ Public Class clsTXControl
     Private Function initObject(Optional ByVal oTypeArraySubClass() As Object = Nothing) As Boolean
 
         ' When an instance already exists, this returns True without wiring Leave. A second Init
-        ' therefore does not attach a second handler, which would raise Leave twice. It also means
-        ' an object handed to the wrapping constructor never has its Leave forwarded.
+        ' therefore does not attach a second handler, which would raise Leave twice. An object
+        ' handed to the wrapping constructor has Leave wired there.
         If Not IsNothing(oTXControl) Then Return True
 
         Try

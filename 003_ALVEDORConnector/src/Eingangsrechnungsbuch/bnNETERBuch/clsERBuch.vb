@@ -128,6 +128,16 @@ Namespace Eingangsrechnungsbuch.bnNETERBuch
                 ' Reading the type forces the assembly load now, so a missing or broken module is
                 ' logged when the wrapper is built rather than on the first call.
                 iObjERBuch = oTypeERBuch
+                If Not IsNothing(oERBuch) Then
+                    Dim pEvent As EventInfo
+                    Dim oDelegate As [Delegate]
+                    pEvent = oTypeERBuch.GetEvent("FiBuUebergabeGeloescht")
+                    oDelegate = [Delegate].CreateDelegate(pEvent.EventHandlerType, Me, "_FiBuUebergabeGeloescht")
+                    pEvent.AddEventHandler(oERBuch, oDelegate)
+                    pEvent = oTypeERBuch.GetEvent("Closed")
+                    oDelegate = [Delegate].CreateDelegate(pEvent.EventHandlerType, Me, "_Closed")
+                    pEvent.AddEventHandler(oERBuch, oDelegate)
+                End If
 
             Catch ex As Exception
                 clsBnNETErrorLog.ErrorLog(ex, "Fehler in der Selektionskriterien-New-WrapObject.", , MessageBoxIcon.Error)
@@ -1101,7 +1111,7 @@ Namespace Eingangsrechnungsbuch.bnNETERBuch
         ''' <summary>
         ''' Returns at once when an instance already exists, so repeated Init calls never create a
         ''' second module object or attach the event handlers twice. An object handed to the
-        ''' wrapping constructor also takes this early return, so its events are not hooked here.
+        ''' wrapping constructor also takes this early return; its events are hooked there.
         ''' </summary>
         Private Function initObject(Optional ByVal oTypeArraySubClass() As Object = Nothing) As Boolean
             If Not IsNothing(oERBuch) Then Return True

@@ -153,6 +153,12 @@ Namespace Journale.bnNetMontJourn
                 ' Reading the property forces the assembly load and type lookup now, so a failure
                 ' is logged at construction rather than at the first call.
                 Dim o As Type = oTypeBnMontJourn
+                If Not IsNothing(oBnMontJourn) Then
+                    Dim EventInfo As EventInfo
+                    EventInfo = oTypeBnMontJourn.GetEvent("AuftragOeffnen")
+                    Dim EventHandlerNewTermin As [Delegate] = [Delegate].CreateDelegate(EventInfo.EventHandlerType, Me, "_AuftragOeffnen")
+                    EventInfo.AddEventHandler(oBnMontJourn, EventHandlerNewTermin)
+                End If
             Catch ex As Exception
                 ALVEDOR.Basics.bnNETBasis.clsBnNETErrorLog.ErrorLog(ex, "Fehler in der Selektionskriterien-New-WrapObject.", , System.Windows.Forms.MessageBoxIcon.Error)
             End Try
@@ -992,8 +998,8 @@ Namespace Journale.bnNetMontJourn
         ''' </summary>
         Private Function initObject(Optional oTypeArraySubClass As Object() = Nothing) As Boolean
             ' Stops repeat Init calls from creating a second object or attaching the handler
-            ' twice. An object passed to the wrapping constructor also ends here, so its event is
-            ' not attached by Init.
+            ' twice. An object passed to the wrapping constructor also ends here; its event is
+            ' attached there.
             If Not IsNothing(oBnMontJourn) Then
                 Return True
             End If

@@ -129,6 +129,11 @@ Public Class clsBnNETPosition
 
             'prüfen ob Type Ok
             Dim oType As Type = Me.oTypeBnNETPosition
+            If Not IsNothing(Me.oBnNETPosition) Then
+                Dim oEvent = Me.oTypeBnNETPosition.GetEvent("Closed")
+                Dim oEventHandler As [Delegate] = [Delegate].CreateDelegate(oEvent.EventHandlerType, Me, "_Closed")
+                oEvent.AddEventHandler(Me.oBnNETPosition, oEventHandler)
+            End If
         Catch ex As Exception
             clsBnNETErrorLog.ErrorLog(ex, "Fehler in der Selektionskriterien-New-WrapObject.", "", MessageBoxIcon.Hand)
         End Try
@@ -566,8 +571,7 @@ Public Class clsBnNETPosition
     Private Function initObject(Optional ByVal oTypeArraySubClass() As Object = Nothing) As Boolean
 
         ' Once an object exists, later Init calls reuse it and the Closed handler is not added
-        ' twice. An object passed to the wrapping constructor is therefore never subscribed, and
-        ' its Closed is not forwarded.
+        ' twice. An object passed to the wrapping constructor is subscribed there.
         If Not IsNothing(Me.oBnNETPosition) Then Return True
 
         Try

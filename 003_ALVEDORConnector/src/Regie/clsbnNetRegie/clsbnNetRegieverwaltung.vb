@@ -91,9 +91,8 @@ Public Class clsbnNetRegieverwaltung
     End Sub
 
     ''' <summary>
-    ''' Wraps a module object that already exists. enumDummy only tells this overload apart. No
-    ''' event handlers are attached, and initObject returns early once the object is set, so a
-    ''' wrapped object's events are never relayed.
+    ''' Wraps a module object that already exists. enumDummy only tells this overload apart. The
+    ''' event handlers are attached here, as initObject returns early once the object is set.
     ''' </summary>
     Public Sub New(ByRef oObject As Object, ByVal e As enumDummy)
         oBnNetRegieverwaltung = Nothing
@@ -102,6 +101,17 @@ Public Class clsbnNetRegieverwaltung
             ' Reading the property loads the assembly and caches the type that the reflective
             ' calls below need.
             Dim oType As Type = oTypeBnNetRegieverwaltung
+            If Not IsNothing(oBnNetRegieverwaltung) Then
+                Dim eventInfo = oTypeBnNetRegieverwaltung.GetEvent("Close")
+                Dim delegateMethod = System.Delegate.CreateDelegate(eventInfo.EventHandlerType, Me, "_Close")
+                eventInfo.AddEventHandler(oBnNetRegieverwaltung, delegateMethod)
+                eventInfo = oTypeBnNetRegieverwaltung.GetEvent("RefreshBackground")
+                delegateMethod = System.Delegate.CreateDelegate(eventInfo.EventHandlerType, Me, "_RefreshBackground")
+                eventInfo.AddEventHandler(oBnNetRegieverwaltung, delegateMethod)
+                eventInfo = oTypeBnNetRegieverwaltung.GetEvent("CallPositionsverwaltung")
+                delegateMethod = System.Delegate.CreateDelegate(eventInfo.EventHandlerType, Me, "_CallPositionsverwaltung")
+                eventInfo.AddEventHandler(oBnNetRegieverwaltung, delegateMethod)
+            End If
         Catch ex As Exception
             clsBnNETErrorLog.ErrorLog(ex, "Fehler in der Selektionskriterien-New-WrapObject.")
         End Try

@@ -72,8 +72,8 @@ Namespace Materialwirtschaft.Stundenerfassung.bnNetStdErfassung
         End Sub
 
         ''' <summary>
-        ''' Wraps an existing target object; no Changed handler is attached here, and a later Init
-        ''' returns early in initObject, so Changed is not raised for a wrapped object.
+        ''' Wraps an existing target object and attaches the Changed handler here, as a later Init
+        ''' returns early in initObject.
         ''' </summary>
         Public Sub New(ByRef oObject As Object, e As enumDummy)
             Try
@@ -81,6 +81,12 @@ Namespace Materialwirtschaft.Stundenerfassung.bnNetStdErfassung
                 ' Reading the property loads the assembly and resolves the type now, so a missing
                 ' DLL is logged at construction.
                 Dim oType As Type = oTypeStdVerwaltung
+                If Not IsNothing(oStdVerwaltung) Then
+                    Dim ei As EventInfo = oTypeStdVerwaltung.GetEvent("Changed")
+                    Dim d As [Delegate]
+                    d = [Delegate].CreateDelegate(ei.EventHandlerType, Me, "_Changed")
+                    ei.AddEventHandler(oStdVerwaltung, d)
+                End If
             Catch ex As Exception
                 clsBnNETErrorLog.ErrorLog(ex, "Fehler in der Selektionskriterien-New-WrapObject.", "", MessageBoxIcon.Hand)
             End Try
