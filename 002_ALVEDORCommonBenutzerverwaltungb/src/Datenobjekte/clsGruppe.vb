@@ -634,12 +634,9 @@ Public Class clsGruppe
         End If
         rs.Field("Zugriff") = Me.myBeschAdressen
         rs.Update()
-      Else
+      ElseIf Me.myBeschAdressen IsNot Nothing Then
         'löschen wenn vorhanden
         strSQL = String.Format("DELETE FROM logZugriffe WHERE BenutzerID = {0} AND Typ = 2 AND Gruppenzugang <> 0;", Me.myID)
-        ' Reached when the field is Nothing or empty. If no restriction property was read or set
-        ' since construction, the field is still Nothing, so saving removes the group's stored
-        ' restriction of this type.
         rs.SQL(strSQL, "RechteSetzten")
       End If
 
@@ -661,7 +658,7 @@ Public Class clsGruppe
         End If
         rs.Field("Zugriff") = Me.myBeschProjekte
         rs.Update()
-      Else
+      ElseIf Me.myBeschProjekte IsNot Nothing Then
         'löschen wenn vorhanden
         strSQL = String.Format("DELETE FROM logZugriffe WHERE BenutzerID = {0} AND Typ = 0 AND Gruppenzugang <> 0;", Me.myID)
         rs.SQL(strSQL, "RechteSetzten")
@@ -685,7 +682,7 @@ Public Class clsGruppe
         End If
         rs.Field("Zugriff") = Me.myBeschAufmass
         rs.Update()
-      Else
+      ElseIf Me.myBeschAufmass IsNot Nothing Then
 
         strSQL = String.Format("DELETE FROM logZugriffe WHERE BenutzerID = {0} AND Typ = 1 AND Gruppenzugang <> 0;", Me.myID)
         rs.SQL(strSQL, "RechteSetzten")
