@@ -65,6 +65,32 @@ Public Class BenutzerverwaltungTests
     End Sub
 
     <Fact>
+    Public Sub Speichern_behaelt_Gruppenrechte_und_Zugriffe_getrennt()
+        Dim oUser As clsUser = Datenverzeichnis.NeuerBenutzer("S1")
+        oUser.RechtSetzten(Recht(0), enumRechte.Lesen)
+        oUser.BeschränkterZurgriffAdressen = "1*"
+        oUser.speichern()
+        Dim oGruppe As clsGruppe = NeueGruppe("S-Gruppe")
+        oGruppe.RechtSetzten(Recht(0), enumRechte.Schreiben)
+        oGruppe.RechtSetzten(Recht(1), enumRechte.Lesen)
+        oGruppe.Speichern()
+        oGruppe.BenutzerHinzu(oUser)
+
+        ' Gespeichert ohne die Zugriffe je gelesen zu haben, mit den Rechten der Gruppe im Rechte-Cache.
+        Dim oGeladen As clsUser = New clsSrvUser().Benutzer("S1")
+        oGeladen.LoginInfo = "F01" & vbTab & "S1"
+        Assert.Equal(enumRechte.Schreiben, oGeladen.Rechte()(0))
+        oGeladen.speichern()
+        oGruppe.BenuzterEntfernen(oGeladen)
+
+        oGeladen = New clsSrvUser().Benutzer("S1")
+        Assert.Equal("F01" & vbTab & "S1", oGeladen.LoginInfo)
+        Assert.Equal({0}, oGeladen.Rechte.Keys)
+        Assert.Equal(enumRechte.Lesen, oGeladen.Rechte()(0))
+        Assert.Equal("1*", oGeladen.BeschränkterZurgriffAdressen)
+    End Sub
+
+    <Fact>
     Public Sub Passwort_als_SHA1_des_Grossgeschriebenen()
         Assert.Equal("1FF0D8FBA82E9B1200B", SrvGrd.clsSrvUser.ConvertPasswort("geheim"))
         Assert.Equal("1FF0D8FBA82E9B1200B", SrvGrd.clsSrvUser.ConvertPasswort("GeHeIm"))
@@ -141,6 +167,11 @@ Public Class BenutzerverwaltungTests
         Assert.Equal("P*", oGeladen.BeschränkterZurgriffProjekte)
         Assert.Equal(enumRechte.Lesen, oGeladen.Rechte()(0))
         Assert.Equal("G1U", oGeladen.Benutzer.Single.Anmeldekürzel)
+        ' Umbenennen, ohne die Zugriffe gelesen zu haben, lässt sie stehen.
+        Dim oUmbenannt As clsGruppe = New clsSrvGruppen().Gruppen.Single(Function(g) g.Name = "G1")
+        oUmbenannt.Beschreibung = "zweite"
+        oUmbenannt.Speichern()
+        Assert.Equal("P*", New clsSrvGruppen().Gruppen.Single(Function(g) g.Name = "G1").BeschränkterZurgriffProjekte)
 
         oGeladen.BenuzterEntfernen(oGeladen.Benutzer.Single)
         Assert.Empty(oGeladen.Benutzer)
