@@ -22,6 +22,24 @@ Public Class clsBnNETInitTests
         Dim sGeheim As String = Security.encryptString("Hallo Welt")
         Assert.NotEqual("Hallo Welt", sGeheim)
         Assert.Equal("Hallo Welt", Security.decryptString(sGeheim))
+        ' Was sich nicht entschlüsseln lässt, ist ein Fehler und kein Klartext.
+        Assert.Throws(Of FormatException)(Function() Security.decryptString("kein Base64"))
+    End Sub
+
+    <Fact>
+    Public Sub Adresseinschraenkung_ohne_Benutzerverwaltung_ist_ein_Fehler()
+        Dim sVorher As String = Environment.GetEnvironmentVariable("ProgramFiles")
+        Environment.SetEnvironmentVariable("ProgramFiles", IO.Path.Combine(IO.Path.GetTempPath(), "ohneBenVerw-" & Guid.NewGuid.ToString("N")))
+        clsBnNETInit.ResetLoginInfo()
+        clsBnNETInit.LoginInfo = "F01" & vbTab & "U7"
+        clsBnNETErrorLog.SilentMode = True
+        Try
+            ' Ohne bin\bnNETBenVerwSrv.dll ist die Einschränkung unbekannt, nicht leer (= alle Adressen).
+            Assert.Throws(Of IO.FileNotFoundException)(Function() clsBnNETUserRights.GetAdressEinschraenkung())
+        Finally
+            clsBnNETErrorLog.SilentMode = False
+            Environment.SetEnvironmentVariable("ProgramFiles", sVorher)
+        End Try
     End Sub
 
     <Fact>
