@@ -112,6 +112,18 @@ Public Class LizenzierungTests
     End Sub
 
     <Fact>
+    Public Sub Fehlen_die_Formulare_beim_ersten_Druck_kopiert_der_naechste_sie()
+        Dim ordner As String = Datenordner("")
+        Directory.Delete(ordner & "Formular", True)
+        Assert.Throws(Of DirectoryNotFoundException)(Function() New clsDrucker)
+        Directory.CreateDirectory(ordner & "Formular")
+        File.WriteAllText(Path.Combine(ordner, "Formular", "Drucker.lsp"), "")
+        Using drucker As New clsDrucker
+        End Using
+        Assert.True(File.Exists(Path.Combine(ordner, "Printdef", "admin", "Drucker.lsp")))
+    End Sub
+
+    <Fact>
     Public Sub Kein_Weg_aktiviert_eine_Lizenz()
         Datenordner("")
         Using mirage As New MirageConnect
