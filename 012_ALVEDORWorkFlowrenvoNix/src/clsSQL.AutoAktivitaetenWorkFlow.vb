@@ -384,7 +384,7 @@ Partial Friend Class clsSQL
             ' The recordset object is created once and reused. Later calls only point it at
             ' dbWorkFlow again and reload it.
             If rsWorkFlowAutoAktivität Is Nothing Then _
-                rsWorkFlowAutoAktivität = New ALVEDOR.Basics.fenlaVioDbConn.clsConnRS()
+                rsWorkFlowAutoAktivität = New ALVEDOR.Basics.bnNETDbConn.clsConnRS()
 
             ' Set on every call so the reused recordset always runs on the current workflow
             ' connection.
@@ -440,7 +440,7 @@ Partial Friend Class clsSQL
         Try
 
             If rsWorkFlowAutoAktivitäten Is Nothing Then _
-                rsWorkFlowAutoAktivitäten = New ALVEDOR.Basics.fenlaVioDbConn.clsConnRS()
+                rsWorkFlowAutoAktivitäten = New ALVEDOR.Basics.bnNETDbConn.clsConnRS()
 
             rsWorkFlowAutoAktivitäten.Database = dbWorkFlow
 
@@ -637,7 +637,7 @@ Partial Friend Class clsSQL
         Try
 
             If rsAktivitätToAutoAktivität Is Nothing Then _
-                rsAktivitätToAutoAktivität = New ALVEDOR.Basics.fenlaVioDbConn.clsConnRS()
+                rsAktivitätToAutoAktivität = New ALVEDOR.Basics.bnNETDbConn.clsConnRS()
 
             rsAktivitätToAutoAktivität.Database = dbWorkFlow
 
@@ -687,7 +687,7 @@ Partial Friend Class clsSQL
         Try
 
             If rsAktivitätToAutoAktivitäten Is Nothing Then _
-                rsAktivitätToAutoAktivitäten = New ALVEDOR.Basics.fenlaVioDbConn.clsConnRS()
+                rsAktivitätToAutoAktivitäten = New ALVEDOR.Basics.bnNETDbConn.clsConnRS()
 
             rsAktivitätToAutoAktivitäten.Database = dbWorkFlow
 
