@@ -221,8 +221,7 @@ Friend Class clsConnectorBasis
     ''' Nothing is inserted between the parts, so BNWINLOCAL_PATH must end with a backslash.
     ''' </summary>
     Public Shared Function getBinPath() As String
-        Dim BINPath As String = clsBnNETRessources.BNWINLOCAL_PATH & "bin\"
-        Return BINPath
+        Return clsBnNETRessources.BNWINLOCAL_PATH & "bin\"
     End Function
 
     ''' <summary>

@@ -34,38 +34,31 @@ Namespace Global.ALVEDOR.Adressverwaltung.bnNETAdress
         End Function
 
         Public Function AdressVerwaltung(ByVal bModal As Boolean) As Boolean
-            Dim bOk As Boolean = Komponente.Fenster(Me, "AdressVerwaltung", bModal, AddressOf Me.Geschlossen, "bModal", bModal)
-            Return bOk
+            Return Komponente.Fenster(Me, "AdressVerwaltung", bModal, AddressOf Me.Geschlossen, "bModal", bModal)
         End Function
 
         Public Function AdressVerwaltung(ByVal bModal As Boolean, ByVal sAdressen As String) As Boolean
-            Dim bOk As Boolean = Komponente.Fenster(Me, "AdressVerwaltung", bModal, AddressOf Me.Geschlossen, "bModal", bModal, "sAdressen", sAdressen)
-            Return bOk
+            Return Komponente.Fenster(Me, "AdressVerwaltung", bModal, AddressOf Me.Geschlossen, "bModal", bModal, "sAdressen", sAdressen)
         End Function
 
         Public Function AdressVerwaltung(ByVal bModal As Boolean, ByVal sAdressen As String, ByVal bÜbernahme As Boolean) As Boolean
-            Dim bOk As Boolean = Komponente.Fenster(Me, "AdressVerwaltung", bModal, AddressOf Me.Geschlossen, "bModal", bModal, "sAdressen", sAdressen, "bÜbernahme", bÜbernahme)
-            Return bOk
+            Return Komponente.Fenster(Me, "AdressVerwaltung", bModal, AddressOf Me.Geschlossen, "bModal", bModal, "sAdressen", sAdressen, "bÜbernahme", bÜbernahme)
         End Function
 
         Public Function AdressVerwaltung(ByVal bModal As Boolean, ByVal sAdressen As String, ByVal bÜbernahme As Boolean, ByVal bTerminAnzeige As Boolean) As Boolean
-            Dim bOk As Boolean = Komponente.Fenster(Me, "AdressVerwaltung", bModal, AddressOf Me.Geschlossen, "bModal", bModal, "sAdressen", sAdressen, "bÜbernahme", bÜbernahme, "bTerminAnzeige", bTerminAnzeige)
-            Return bOk
+            Return Komponente.Fenster(Me, "AdressVerwaltung", bModal, AddressOf Me.Geschlossen, "bModal", bModal, "sAdressen", sAdressen, "bÜbernahme", bÜbernahme, "bTerminAnzeige", bTerminAnzeige)
         End Function
 
         Public Function AdressVerwaltung(ByVal bModal As Boolean, ByVal bÜbernahme As Boolean) As Boolean
-            Dim bOk As Boolean = Komponente.Fenster(Me, "AdressVerwaltung", bModal, AddressOf Me.Geschlossen, "bModal", bModal, "bÜbernahme", bÜbernahme)
-            Return bOk
+            Return Komponente.Fenster(Me, "AdressVerwaltung", bModal, AddressOf Me.Geschlossen, "bModal", bModal, "bÜbernahme", bÜbernahme)
         End Function
 
         Public Function AdressVerwaltung(ByVal bModal As Boolean, ByVal bÜbernahme As Boolean, ByVal bTerminAnzeige As Boolean) As Boolean
-            Dim bOk As Boolean = Komponente.Fenster(Me, "AdressVerwaltung", bModal, AddressOf Me.Geschlossen, "bModal", bModal, "bÜbernahme", bÜbernahme, "bTerminAnzeige", bTerminAnzeige)
-            Return bOk
+            Return Komponente.Fenster(Me, "AdressVerwaltung", bModal, AddressOf Me.Geschlossen, "bModal", bModal, "bÜbernahme", bÜbernahme, "bTerminAnzeige", bTerminAnzeige)
         End Function
 
         Public Function AdressVerwaltung(ByVal bModal As Boolean, ByVal bÜbernahme As Boolean, ByVal bAufragsAufruf As Boolean, ByVal sParam As String) As Boolean
-            Dim bOk As Boolean = Komponente.Fenster(Me, "AdressVerwaltung", bModal, AddressOf Me.Geschlossen, "bModal", bModal, "bÜbernahme", bÜbernahme, "bAufragsAufruf", bAufragsAufruf, "sParam", sParam)
-            Return bOk
+            Return Komponente.Fenster(Me, "AdressVerwaltung", bModal, AddressOf Me.Geschlossen, "bModal", bModal, "bÜbernahme", bÜbernahme, "bAufragsAufruf", bAufragsAufruf, "sParam", sParam)
         End Function
 
         Public Function AdressUebernahme(ByVal sAdressen As String) As Global.ALVEDOR.Adressverwaltung.bnNETAdrSrv.Adresse
@@ -80,8 +73,7 @@ Namespace Global.ALVEDOR.Adressverwaltung.bnNETAdress
         End Function
 
         Public Function ShowKonditionen() As Boolean
-            Dim bOk As Boolean = Komponente.Fenster(Me, "ShowKonditionen", False, AddressOf Me.Geschlossen)
-            Return bOk
+            Return Komponente.Fenster(Me, "ShowKonditionen", False, AddressOf Me.Geschlossen)
         End Function
 
         Public Function ShowKonditionen(ByVal nKonditionsNr As Integer) As Boolean

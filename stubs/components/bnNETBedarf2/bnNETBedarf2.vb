@@ -38,28 +38,23 @@ Namespace Global.ALVEDOR.Journale.Bedarfsmeldung2
         End Sub
 
         Public Function ShowBedarfsmeldung(ByRef sParam As String) As Boolean
-            Dim bOk As Boolean = Komponente.Fenster(Me, "ShowBedarfsmeldung", False, Nothing, "sParam", sParam)
-            Return bOk
+            Return Komponente.Fenster(Me, "ShowBedarfsmeldung", False, Nothing, "sParam", sParam)
         End Function
 
         Public Function ShowBedarfsmeldung(ByVal oInitBedarfAnzeige As Global.ALVEDOR.Journale.bnNETBedarfSrv.clsInitBedarfAnzeige, ByVal oBedarfNeuanlageDefaultBelegung As Global.ALVEDOR.Journale.bnNETBedarfSrv.clsBedarfNeuanlageDefaultBelegung, ByRef sParam As String) As Boolean
-            Dim bOk As Boolean = Komponente.Fenster(Me, "ShowBedarfsmeldung", False, Nothing, "oInitBedarfAnzeige", oInitBedarfAnzeige, "oBedarfNeuanlageDefaultBelegung", oBedarfNeuanlageDefaultBelegung, "sParam", sParam)
-            Return bOk
+            Return Komponente.Fenster(Me, "ShowBedarfsmeldung", False, Nothing, "oInitBedarfAnzeige", oInitBedarfAnzeige, "oBedarfNeuanlageDefaultBelegung", oBedarfNeuanlageDefaultBelegung, "sParam", sParam)
         End Function
 
         Public Function ShowBedarfsmeldung(ByVal Vorgangsart As Global.ALVEDOR.Journale.bnNETBedarfSrv.EnuVorgangsart, ByVal Vorgangsnummer As String, ByVal sWartanlagennummer As String, ByRef sParam As String) As Boolean
-            Dim bOk As Boolean = Komponente.Fenster(Me, "ShowBedarfsmeldung", False, Nothing, "Vorgangsart", Vorgangsart, "Vorgangsnummer", Vorgangsnummer, "sWartanlagennummer", sWartanlagennummer, "sParam", sParam)
-            Return bOk
+            Return Komponente.Fenster(Me, "ShowBedarfsmeldung", False, Nothing, "Vorgangsart", Vorgangsart, "Vorgangsnummer", Vorgangsnummer, "sWartanlagennummer", sWartanlagennummer, "sParam", sParam)
         End Function
 
         Public Function ShowBedarfsmeldungPOS(ByVal Vorgangsart As Global.ALVEDOR.Journale.bnNETBedarfSrv.EnuVorgangsart, ByVal Vorgangsnummer As String, ByVal sWartanlagennummer As String, ByRef sParam As String) As Boolean
-            Dim bOk As Boolean = Komponente.Fenster(Me, "ShowBedarfsmeldungPOS", False, Nothing, "Vorgangsart", Vorgangsart, "Vorgangsnummer", Vorgangsnummer, "sWartanlagennummer", sWartanlagennummer, "sParam", sParam)
-            Return bOk
+            Return Komponente.Fenster(Me, "ShowBedarfsmeldungPOS", False, Nothing, "Vorgangsart", Vorgangsart, "Vorgangsnummer", Vorgangsnummer, "sWartanlagennummer", sWartanlagennummer, "sParam", sParam)
         End Function
 
         Public Function ShowBedarfsmeldungPOS(ByVal oInitBedarfAnzeige As Global.ALVEDOR.Journale.bnNETBedarfSrv.clsInitBedarfAnzeige, ByVal oBedarfNeuanlageDefaultBelegung As Global.ALVEDOR.Journale.bnNETBedarfSrv.clsBedarfNeuanlageDefaultBelegung, ByRef sParam As String) As Boolean
-            Dim bOk As Boolean = Komponente.Fenster(Me, "ShowBedarfsmeldungPOS", False, Nothing, "oInitBedarfAnzeige", oInitBedarfAnzeige, "oBedarfNeuanlageDefaultBelegung", oBedarfNeuanlageDefaultBelegung, "sParam", sParam)
-            Return bOk
+            Return Komponente.Fenster(Me, "ShowBedarfsmeldungPOS", False, Nothing, "oInitBedarfAnzeige", oInitBedarfAnzeige, "oBedarfNeuanlageDefaultBelegung", oBedarfNeuanlageDefaultBelegung, "sParam", sParam)
         End Function
 
     End Class

@@ -14,23 +14,19 @@ Namespace Global.ALVEDOR.Schnittstellen.GAEB
         End Sub
 
         Public Function EditGAEPBietertextByPosition(ByRef oPosition As Global.ALVEDOR.Positionserfassung.bnNETPosSrv.Position, ByVal sVorgangsBezeichnung As String, ByVal sVorgangsadresse As String, ByVal bOENORM As Boolean) As Boolean
-            Dim bOk As Boolean = Komponente.Fenster(Me, "EditGAEPBietertextByPosition", False, Nothing, "oPosition", oPosition, "sVorgangsBezeichnung", sVorgangsBezeichnung, "sVorgangsadresse", sVorgangsadresse, "bOENORM", bOENORM)
-            Return bOk
+            Return Komponente.Fenster(Me, "EditGAEPBietertextByPosition", False, Nothing, "oPosition", oPosition, "sVorgangsBezeichnung", sVorgangsBezeichnung, "sVorgangsadresse", sVorgangsadresse, "bOENORM", bOENORM)
         End Function
 
         Public Function EditGAEPBietertextByPosition(ByRef oTextPosition As Global.ALVEDOR.Positionserfassung.bnNETPosSrv.TextPosition, ByVal sVorgangsBezeichnung As String, ByVal sVorgangsadresse As String, ByVal bOENORM As Boolean) As Boolean
-            Dim bOk As Boolean = Komponente.Fenster(Me, "EditGAEPBietertextByPosition", False, Nothing, "oTextPosition", oTextPosition, "sVorgangsBezeichnung", sVorgangsBezeichnung, "sVorgangsadresse", sVorgangsadresse, "bOENORM", bOENORM)
-            Return bOk
+            Return Komponente.Fenster(Me, "EditGAEPBietertextByPosition", False, Nothing, "oTextPosition", oTextPosition, "sVorgangsBezeichnung", sVorgangsBezeichnung, "sVorgangsadresse", sVorgangsadresse, "bOENORM", bOENORM)
         End Function
 
         Public Function EditGAEPBietertextByPosition(ByRef sVorgangsNr As String, ByVal enuVorgangsart As Global.ALVEDOR.Schnittstellen.GAEB.Vorgangsart, ByVal sVorgangsBezeichnung As String, ByVal sVorgangsadresse As String, ByVal sPosKey As String, ByVal bOENORM As Boolean) As Boolean
-            Dim bOk As Boolean = Komponente.Fenster(Me, "EditGAEPBietertextByPosition", False, Nothing, "sVorgangsNr", sVorgangsNr, "enuVorgangsart", enuVorgangsart, "sVorgangsBezeichnung", sVorgangsBezeichnung, "sVorgangsadresse", sVorgangsadresse, "sPosKey", sPosKey, "bOENORM", bOENORM)
-            Return bOk
+            Return Komponente.Fenster(Me, "EditGAEPBietertextByPosition", False, Nothing, "sVorgangsNr", sVorgangsNr, "enuVorgangsart", enuVorgangsart, "sVorgangsBezeichnung", sVorgangsBezeichnung, "sVorgangsadresse", sVorgangsadresse, "sPosKey", sPosKey, "bOENORM", bOENORM)
         End Function
 
         Public Function EditGAEPBietertextByProjekt(ByVal sVorgangsnr As String, ByVal enuVorgangsart As Global.ALVEDOR.Schnittstellen.GAEB.Vorgangsart, ByVal sVorgangsBezeichnung As String, ByVal sVorgangsadresse As String, ByVal bOENORM As Boolean) As Boolean
-            Dim bOk As Boolean = Komponente.Fenster(Me, "EditGAEPBietertextByProjekt", False, Nothing, "sVorgangsnr", sVorgangsnr, "enuVorgangsart", enuVorgangsart, "sVorgangsBezeichnung", sVorgangsBezeichnung, "sVorgangsadresse", sVorgangsadresse, "bOENORM", bOENORM)
-            Return bOk
+            Return Komponente.Fenster(Me, "EditGAEPBietertextByProjekt", False, Nothing, "sVorgangsnr", sVorgangsnr, "enuVorgangsart", enuVorgangsart, "sVorgangsBezeichnung", sVorgangsBezeichnung, "sVorgangsadresse", sVorgangsadresse, "bOENORM", bOENORM)
         End Function
 
         Public Function EnthaeltLangTextBieterergaenzungen(ByVal sLangText As String) As Boolean

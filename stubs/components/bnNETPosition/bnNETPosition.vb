@@ -39,28 +39,23 @@ Namespace Global.ALVEDOR.Positionserfassung.bnNETPosition
         End Function
 
         Public Function ShowGaebSchnellerfassung(ByVal bModal As Boolean, ByVal nProgrammTeil As Global.ALVEDOR.Positionserfassung.bnNETPosition.clsBnNETPosition.enuProgrammTeil, ByVal sVorgangsNummer As String) As Boolean
-            Dim bOk As Boolean = Komponente.Fenster(Me, "ShowGaebSchnellerfassung", bModal, AddressOf Me.Geschlossen, "bModal", bModal, "nProgrammTeil", nProgrammTeil, "sVorgangsNummer", sVorgangsNummer)
-            Return bOk
+            Return Komponente.Fenster(Me, "ShowGaebSchnellerfassung", bModal, AddressOf Me.Geschlossen, "bModal", bModal, "nProgrammTeil", nProgrammTeil, "sVorgangsNummer", sVorgangsNummer)
         End Function
 
         Public Function ShowGaebSchnellerfassung(ByVal bModal As Boolean, ByVal nProgrammTeil As Global.ALVEDOR.Positionserfassung.bnNETPosition.clsBnNETPosition.enuProgrammTeil, ByVal sVorgangsNummer As String, ByVal sPosKeys As String) As Boolean
-            Dim bOk As Boolean = Komponente.Fenster(Me, "ShowGaebSchnellerfassung", bModal, AddressOf Me.Geschlossen, "bModal", bModal, "nProgrammTeil", nProgrammTeil, "sVorgangsNummer", sVorgangsNummer, "sPosKeys", sPosKeys)
-            Return bOk
+            Return Komponente.Fenster(Me, "ShowGaebSchnellerfassung", bModal, AddressOf Me.Geschlossen, "bModal", bModal, "nProgrammTeil", nProgrammTeil, "sVorgangsNummer", sVorgangsNummer, "sPosKeys", sPosKeys)
         End Function
 
         Public Function ShowGaebSchnellerfassung(ByVal bModal As Boolean, ByVal nProgrammTeil As Global.ALVEDOR.Positionserfassung.bnNETPosition.clsBnNETPosition.enuProgrammTeil, ByVal sVorgangsNummer As String, ByVal sPosKeys As String()) As Boolean
-            Dim bOk As Boolean = Komponente.Fenster(Me, "ShowGaebSchnellerfassung", bModal, AddressOf Me.Geschlossen, "bModal", bModal, "nProgrammTeil", nProgrammTeil, "sVorgangsNummer", sVorgangsNummer, "sPosKeys", sPosKeys)
-            Return bOk
+            Return Komponente.Fenster(Me, "ShowGaebSchnellerfassung", bModal, AddressOf Me.Geschlossen, "bModal", bModal, "nProgrammTeil", nProgrammTeil, "sVorgangsNummer", sVorgangsNummer, "sPosKeys", sPosKeys)
         End Function
 
         Public Function ShowPostionserfassung(ByVal bModal As Boolean, ByVal nProgrammTeil As Global.ALVEDOR.Positionserfassung.bnNETPosition.clsBnNETPosition.enuProgrammTeil, ByVal sVorgangsNummer As String) As Boolean
-            Dim bOk As Boolean = Komponente.Fenster(Me, "ShowPostionserfassung", bModal, AddressOf Me.Geschlossen, "bModal", bModal, "nProgrammTeil", nProgrammTeil, "sVorgangsNummer", sVorgangsNummer)
-            Return bOk
+            Return Komponente.Fenster(Me, "ShowPostionserfassung", bModal, AddressOf Me.Geschlossen, "bModal", bModal, "nProgrammTeil", nProgrammTeil, "sVorgangsNummer", sVorgangsNummer)
         End Function
 
         Public Function ShowPostionserfassungMDI(ByRef oParentForm As System.Windows.Forms.Form, ByVal nProgrammTeil As Global.ALVEDOR.Positionserfassung.bnNETPosition.clsBnNETPosition.enuProgrammTeil, ByVal sVorgangsNummer As String) As Boolean
-            Dim bOk As Boolean = Komponente.Fenster(Me, "ShowPostionserfassungMDI", False, AddressOf Me.Geschlossen, "oParentForm", oParentForm, "nProgrammTeil", nProgrammTeil, "sVorgangsNummer", sVorgangsNummer)
-            Return bOk
+            Return Komponente.Fenster(Me, "ShowPostionserfassungMDI", False, AddressOf Me.Geschlossen, "oParentForm", oParentForm, "nProgrammTeil", nProgrammTeil, "sVorgangsNummer", sVorgangsNummer)
         End Function
 
         Private Sub Geschlossen()

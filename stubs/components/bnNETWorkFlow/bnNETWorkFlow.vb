@@ -59,33 +59,27 @@ Namespace Global.ALVEDOR.WorkFlow.bnNETWorkFlow
         End Function
 
         Public Function WorkFlowManagement(ByVal bModal As Boolean) As Boolean
-            Dim bOk As Boolean = Komponente.Fenster(Me, "WorkFlowManagement", bModal, Nothing, "bModal", bModal)
-            Return bOk
+            Return Komponente.Fenster(Me, "WorkFlowManagement", bModal, Nothing, "bModal", bModal)
         End Function
 
         Public Function WorkFlowManagement(ByVal bModal As Boolean, ByVal nAktivitätenId As Integer) As Boolean
-            Dim bOk As Boolean = Komponente.Fenster(Me, "WorkFlowManagement", bModal, Nothing, "bModal", bModal, "nAktivitätenId", nAktivitätenId)
-            Return bOk
+            Return Komponente.Fenster(Me, "WorkFlowManagement", bModal, Nothing, "bModal", bModal, "nAktivitätenId", nAktivitätenId)
         End Function
 
         Public Function WorkFlowManagement(ByVal bModal As Boolean, ByVal nVorgang As Global.ALVEDOR.WorkFlow.renvoNix.clsWorkFlowSrv.enuVorgang, ByVal sVorgangsNr As String) As Boolean
-            Dim bOk As Boolean = Komponente.Fenster(Me, "WorkFlowManagement", bModal, Nothing, "bModal", bModal, "nVorgang", nVorgang, "sVorgangsNr", sVorgangsNr)
-            Return bOk
+            Return Komponente.Fenster(Me, "WorkFlowManagement", bModal, Nothing, "bModal", bModal, "nVorgang", nVorgang, "sVorgangsNr", sVorgangsNr)
         End Function
 
         Public Function WorkFlowManagement(ByVal bModal As Boolean, ByVal nVorgang As Global.ALVEDOR.WorkFlow.renvoNix.clsWorkFlowSrv.enuVorgang, ByVal sVorgangsNr As String, ByVal nArtId As Integer) As Boolean
-            Dim bOk As Boolean = Komponente.Fenster(Me, "WorkFlowManagement", bModal, Nothing, "bModal", bModal, "nVorgang", nVorgang, "sVorgangsNr", sVorgangsNr, "nArtId", nArtId)
-            Return bOk
+            Return Komponente.Fenster(Me, "WorkFlowManagement", bModal, Nothing, "bModal", bModal, "nVorgang", nVorgang, "sVorgangsNr", sVorgangsNr, "nArtId", nArtId)
         End Function
 
         Public Function WorkFlowManagement(ByVal bModal As Boolean, ByVal sUser As String) As Boolean
-            Dim bOk As Boolean = Komponente.Fenster(Me, "WorkFlowManagement", bModal, Nothing, "bModal", bModal, "sUser", sUser)
-            Return bOk
+            Return Komponente.Fenster(Me, "WorkFlowManagement", bModal, Nothing, "bModal", bModal, "sUser", sUser)
         End Function
 
         Public Function WorkFlowManagement(ByVal bModal As Boolean, ByVal nAktivitätenId As Integer, ByVal sAdrNrGes As String) As Boolean
-            Dim bOk As Boolean = Komponente.Fenster(Me, "WorkFlowManagement", bModal, Nothing, "bModal", bModal, "nAktivitätenId", nAktivitätenId, "sAdrNrGes", sAdrNrGes)
-            Return bOk
+            Return Komponente.Fenster(Me, "WorkFlowManagement", bModal, Nothing, "bModal", bModal, "nAktivitätenId", nAktivitätenId, "sAdrNrGes", sAdrNrGes)
         End Function
 
     End Class

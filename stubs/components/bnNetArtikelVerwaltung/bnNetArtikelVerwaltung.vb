@@ -38,13 +38,11 @@ Namespace Global.ALVEDOR.Artikel.bnNetArtikelVerwaltung
         End Sub
 
         Public Function ShowArtikelverwaltung(ByVal Modal As Boolean, ByVal sKatalog As String, ByVal sArtikelNr As String, ByVal Vorgangsart As Global.ALVEDOR.Artikel.bnNetArtikelVerwaltung.clsArtikelverwaltung.Vorgangsart, ByVal sVorgangsNr As String, ByVal SADRNRGES As String, ByVal sParam As String, ByVal eArt As Global.ALVEDOR.Artikel.bnNetArtikelVerwaltung.clsArtikelverwaltung.Verwaltungsart) As Boolean
-            Dim bOk As Boolean = Komponente.Fenster(Me, "ShowArtikelverwaltung", Modal, Nothing, "Modal", Modal, "sKatalog", sKatalog, "sArtikelNr", sArtikelNr, "Vorgangsart", Vorgangsart, "sVorgangsNr", sVorgangsNr, "SADRNRGES", SADRNRGES, "sParam", sParam, "eArt", eArt)
-            Return bOk
+            Return Komponente.Fenster(Me, "ShowArtikelverwaltung", Modal, Nothing, "Modal", Modal, "sKatalog", sKatalog, "sArtikelNr", sArtikelNr, "Vorgangsart", Vorgangsart, "sVorgangsNr", sVorgangsNr, "SADRNRGES", SADRNRGES, "sParam", sParam, "eArt", eArt)
         End Function
 
         Public Function ShowArtikelDetailanzeige(ByVal Katalog As String, ByVal SArtNr As String, ByVal Vorgangsart As Global.ALVEDOR.Artikel.bnNetArtikelVerwaltung.clsArtikelverwaltung.Vorgangsart, ByVal sVorgangsNr As String, ByVal SADRNRGES As String, ByRef Artikel As Global.ALVEDOR.Artikel.bnNetArtikelServer.clsArtikelBasis, ByRef sDatacUebergabe As String, ByRef ArtikelVKDATAC As Global.ALVEDOR.Artikel.bnNetArtikelServer.clsArtikelVKWerte, ByVal bSilent As Boolean, ByVal bAusverwaltung As Boolean, ByVal iMenge As Decimal, ByRef PosArt As Global.ALVEDOR.Artikel.bnNetArtikelVerwaltung.clsArtikelverwaltung.Positionsart, ByVal dblRohstoff As Double, ByVal Herkunft As Global.ALVEDOR.Artikel.bnNetArtikelVerwaltung.clsArtikelverwaltung.Herkunft, ByVal bMehfachauswahl As Boolean) As Boolean
-            Dim bOk As Boolean = Komponente.Fenster(Me, "ShowArtikelDetailanzeige", False, Nothing, "Katalog", Katalog, "SArtNr", SArtNr, "Vorgangsart", Vorgangsart, "sVorgangsNr", sVorgangsNr, "SADRNRGES", SADRNRGES, "Artikel", Artikel, "sDatacUebergabe", sDatacUebergabe, "ArtikelVKDATAC", ArtikelVKDATAC, "bSilent", bSilent, "bAusverwaltung", bAusverwaltung, "iMenge", iMenge, "PosArt", PosArt, "dblRohstoff", dblRohstoff, "Herkunft", Herkunft, "bMehfachauswahl", bMehfachauswahl)
-            Return bOk
+            Return Komponente.Fenster(Me, "ShowArtikelDetailanzeige", False, Nothing, "Katalog", Katalog, "SArtNr", SArtNr, "Vorgangsart", Vorgangsart, "sVorgangsNr", sVorgangsNr, "SADRNRGES", SADRNRGES, "Artikel", Artikel, "sDatacUebergabe", sDatacUebergabe, "ArtikelVKDATAC", ArtikelVKDATAC, "bSilent", bSilent, "bAusverwaltung", bAusverwaltung, "iMenge", iMenge, "PosArt", PosArt, "dblRohstoff", dblRohstoff, "Herkunft", Herkunft, "bMehfachauswahl", bMehfachauswahl)
         End Function
 
         Public Function DisposeFuerMehrfachAuswahl() As Boolean

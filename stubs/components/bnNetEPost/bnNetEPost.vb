@@ -48,8 +48,7 @@ Namespace Global.ALVEDOR.Schnittstellen.bnNetEPost
         End Function
 
         Public Function ShowEPost(ByVal fkFilesRevisionID As Integer) As Boolean
-            Dim bOk As Boolean = Komponente.Fenster(Me, "ShowEPost", False, Nothing, "fkFilesRevisionID", fkFilesRevisionID)
-            Return bOk
+            Return Komponente.Fenster(Me, "ShowEPost", False, Nothing, "fkFilesRevisionID", fkFilesRevisionID)
         End Function
 
         Public Enum Vorgangsart

@@ -108,43 +108,35 @@ Namespace Global.ALVEDOR.Monteursteuerung.bnNetGantt
         End Function
 
         Public Function ShowDetailansicht(ByVal bModal As Boolean, ByVal ID As Integer) As Boolean
-            Dim bOk As Boolean = Komponente.Fenster(Me, "ShowDetailansicht", bModal, Nothing, "bModal", bModal, "ID", ID)
-            Return bOk
+            Return Komponente.Fenster(Me, "ShowDetailansicht", bModal, Nothing, "bModal", bModal, "ID", ID)
         End Function
 
         Public Function ShowKalender(ByVal bModal As Boolean, ByVal Art As Global.ALVEDOR.Monteursteuerung.bnNetGantt.clsGantt.enuBenMonstrg) As Boolean
-            Dim bOk As Boolean = Komponente.Fenster(Me, "ShowKalender", bModal, Nothing, "bModal", bModal, "Art", Art)
-            Return bOk
+            Return Komponente.Fenster(Me, "ShowKalender", bModal, Nothing, "bModal", bModal, "Art", Art)
         End Function
 
         Public Function ShowKalender(ByVal bModal As Boolean, ByVal BenutzerKuerzel As String, ByVal Art As Global.ALVEDOR.Monteursteuerung.bnNetGantt.clsGantt.enuBenMonstrg) As Boolean
-            Dim bOk As Boolean = Komponente.Fenster(Me, "ShowKalender", bModal, Nothing, "bModal", bModal, "BenutzerKuerzel", BenutzerKuerzel, "Art", Art)
-            Return bOk
+            Return Komponente.Fenster(Me, "ShowKalender", bModal, Nothing, "bModal", bModal, "BenutzerKuerzel", BenutzerKuerzel, "Art", Art)
         End Function
 
         Public Function ShowKalenderEXE(ByVal bModal As Boolean, ByVal Art As Global.ALVEDOR.Monteursteuerung.bnNetGantt.clsGantt.enuBenMonstrg) As Boolean
-            Dim bOk As Boolean = Komponente.Fenster(Me, "ShowKalenderEXE", bModal, Nothing, "bModal", bModal, "Art", Art)
-            Return bOk
+            Return Komponente.Fenster(Me, "ShowKalenderEXE", bModal, Nothing, "bModal", bModal, "Art", Art)
         End Function
 
         Public Function ShowListe(ByVal bModal As Boolean, ByVal Vorgang As Global.ALVEDOR.Monteursteuerung.bnNetGantt.clsGantt.enuBenMonstrgListe, ByVal VorgangsNummer As String) As Boolean
-            Dim bOk As Boolean = Komponente.Fenster(Me, "ShowListe", bModal, Nothing, "bModal", bModal, "Vorgang", Vorgang, "VorgangsNummer", VorgangsNummer)
-            Return bOk
+            Return Komponente.Fenster(Me, "ShowListe", bModal, Nothing, "bModal", bModal, "Vorgang", Vorgang, "VorgangsNummer", VorgangsNummer)
         End Function
 
         Public Function ShowListe(ByVal bModal As Boolean, ByVal startdate As Date, ByVal enddate As Date, ByVal Benutzerkürzel As String) As Boolean
-            Dim bOk As Boolean = Komponente.Fenster(Me, "ShowListe", bModal, Nothing, "bModal", bModal, "startdate", startdate, "enddate", enddate, "Benutzerkürzel", Benutzerkürzel)
-            Return bOk
+            Return Komponente.Fenster(Me, "ShowListe", bModal, Nothing, "bModal", bModal, "startdate", startdate, "enddate", enddate, "Benutzerkürzel", Benutzerkürzel)
         End Function
 
         Public Function ShowListe(ByVal Benutzerkürzel As String, ByVal startdate As Date, ByVal enddate As Date, ByRef Count As Integer) As Boolean
-            Dim bOk As Boolean = Komponente.Fenster(Me, "ShowListe", False, Nothing, "Benutzerkürzel", Benutzerkürzel, "startdate", startdate, "enddate", enddate, "Count", Count)
-            Return bOk
+            Return Komponente.Fenster(Me, "ShowListe", False, Nothing, "Benutzerkürzel", Benutzerkürzel, "startdate", startdate, "enddate", enddate, "Count", Count)
         End Function
 
         Public Function ShowMonteurauswahl(ByRef Personal As Global.ALVEDOR.Monteursteuerung.bnNetGanttSrv.clsUsers, ByVal sCaption As String) As Boolean
-            Dim bOk As Boolean = Komponente.Fenster(Me, "ShowMonteurauswahl", False, Nothing, "Personal", Personal, "sCaption", sCaption)
-            Return bOk
+            Return Komponente.Fenster(Me, "ShowMonteurauswahl", False, Nothing, "Personal", Personal, "sCaption", sCaption)
         End Function
 
         Public Function TerminezumVorgang(ByRef ObjTermin As Global.ALVEDOR.Monteursteuerung.bnNetGanttSrv.clsTermin, ByVal Vorgangsnummer As String, ByVal Art As Global.ALVEDOR.Monteursteuerung.bnNetGantt.clsGantt.enuBenMonstrg) As Boolean

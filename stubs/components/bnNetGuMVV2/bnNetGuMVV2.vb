@@ -50,13 +50,11 @@ Namespace Global.ALVEDOR.Materialwirtschaft.Geraeteverwaltung.bnNetGuMVV2
         End Function
 
         Public Function ShowGeraeteVerwaltung(ByVal bModal As Boolean, ByVal Vorgang As Global.ALVEDOR.Materialwirtschaft.Geraeteverwaltung.bnNetGuMVV2.clsBnNETGeraete.enuGeraeteVorgang, ByVal Vorgangsnummer As String) As Boolean
-            Dim bOk As Boolean = Komponente.Fenster(Me, "ShowGeraeteVerwaltung", bModal, Nothing, "bModal", bModal, "Vorgang", Vorgang, "Vorgangsnummer", Vorgangsnummer)
-            Return bOk
+            Return Komponente.Fenster(Me, "ShowGeraeteVerwaltung", bModal, Nothing, "bModal", bModal, "Vorgang", Vorgang, "Vorgangsnummer", Vorgangsnummer)
         End Function
 
         Public Function ShowGeraeteVerwaltungUebernahme(ByVal bModal As Boolean, ByVal Vorgang As Global.ALVEDOR.Materialwirtschaft.Geraeteverwaltung.bnNetGuMVV2.clsBnNETGeraete.enuGeraeteVorgang, ByVal Vorgangsnummer As String, ByRef Geraetenummer As String) As Boolean
-            Dim bOk As Boolean = Komponente.Fenster(Me, "ShowGeraeteVerwaltungUebernahme", bModal, Nothing, "bModal", bModal, "Vorgang", Vorgang, "Vorgangsnummer", Vorgangsnummer, "Geraetenummer", Geraetenummer)
-            Return bOk
+            Return Komponente.Fenster(Me, "ShowGeraeteVerwaltungUebernahme", bModal, Nothing, "bModal", bModal, "Vorgang", Vorgang, "Vorgangsnummer", Vorgangsnummer, "Geraetenummer", Geraetenummer)
         End Function
 
         Public Enum enuGeraeteVorgang

@@ -34,13 +34,11 @@ Namespace Global.ALVEDOR.Journale.bnNetMontJourn
         End Function
 
         Public Function showMontageauftraege(ByVal bModal As Boolean, ByVal Vorgangsart As Global.ALVEDOR.Journale.bnNetMontJourn.VorgangsartMontJourn, ByVal Vorgangsnummer As String, ByVal WartAuftragsNr As String, ByVal Adresskuerzel As String, ByVal Montageauftragsnummer As String, ByRef sParam As String) As Boolean
-            Dim bOk As Boolean = Komponente.Fenster(Me, "showMontageauftraege", bModal, Nothing, "bModal", bModal, "Vorgangsart", Vorgangsart, "Vorgangsnummer", Vorgangsnummer, "WartAuftragsNr", WartAuftragsNr, "Adresskuerzel", Adresskuerzel, "Montageauftragsnummer", Montageauftragsnummer, "sParam", sParam)
-            Return bOk
+            Return Komponente.Fenster(Me, "showMontageauftraege", bModal, Nothing, "bModal", bModal, "Vorgangsart", Vorgangsart, "Vorgangsnummer", Vorgangsnummer, "WartAuftragsNr", WartAuftragsNr, "Adresskuerzel", Adresskuerzel, "Montageauftragsnummer", Montageauftragsnummer, "sParam", sParam)
         End Function
 
         Public Function showStundenErfassung(ByVal bModal As Boolean, ByRef sParam As String) As Boolean
-            Dim bOk As Boolean = Komponente.Fenster(Me, "showStundenErfassung", bModal, Nothing, "bModal", bModal, "sParam", sParam)
-            Return bOk
+            Return Komponente.Fenster(Me, "showStundenErfassung", bModal, Nothing, "bModal", bModal, "sParam", sParam)
         End Function
 
         Public Function setStatus(ByVal MontageauftragsNr As String, ByVal WartAuftragsNr As String, ByVal Status As Global.ALVEDOR.Journale.bnNetMontJourn.clsbnMontJourn.Status, ByRef sParam As String) As Boolean
@@ -95,13 +93,11 @@ Namespace Global.ALVEDOR.Journale.bnNetMontJourn
         End Function
 
         Public Function showBuchungen(ByVal bModal As Boolean, ByVal IVorgangsart As Global.ALVEDOR.Journale.bnNetMontJourn.clsbnMontJourn.Vorgangsart, ByVal iVerarbeitungsart As Global.ALVEDOR.Journale.bnNetMontJourn.clsbnMontJourn.Verabeitungsart, ByVal sAuftragsnummer As String, ByVal sParam As String) As Boolean
-            Dim bOk As Boolean = Komponente.Fenster(Me, "showBuchungen", bModal, Nothing, "bModal", bModal, "IVorgangsart", IVorgangsart, "iVerarbeitungsart", iVerarbeitungsart, "sAuftragsnummer", sAuftragsnummer, "sParam", sParam)
-            Return bOk
+            Return Komponente.Fenster(Me, "showBuchungen", bModal, Nothing, "bModal", bModal, "IVorgangsart", IVorgangsart, "iVerarbeitungsart", iVerarbeitungsart, "sAuftragsnummer", sAuftragsnummer, "sParam", sParam)
         End Function
 
         Public Function showMontageauftraege(ByVal bModal As Boolean, ByVal bIsZeitmeldung As Boolean, ByVal bIsMitarbeiter As Boolean, ByVal value As String, ByRef sParam As String) As Boolean
-            Dim bOk As Boolean = Komponente.Fenster(Me, "showMontageauftraege", bModal, Nothing, "bModal", bModal, "bIsZeitmeldung", bIsZeitmeldung, "bIsMitarbeiter", bIsMitarbeiter, "value", value, "sParam", sParam)
-            Return bOk
+            Return Komponente.Fenster(Me, "showMontageauftraege", bModal, Nothing, "bModal", bModal, "bIsZeitmeldung", bIsZeitmeldung, "bIsMitarbeiter", bIsMitarbeiter, "value", value, "sParam", sParam)
         End Function
 
         Public Enum MontageVorgangsart
@@ -160,8 +156,7 @@ Namespace Global.ALVEDOR.Journale.bnNetMontJourn
         End Sub
 
         Public Function showDruckdialog(ByVal bModal As Boolean, ByVal Vorgangsart As Global.ALVEDOR.Journale.bnNetMontJourn.VorgangsartMontJourn, ByVal Vorgangsnummer As String, ByRef WartungaauftragsNr As String, ByVal bNurErzeugen As Boolean, ByVal Montageauftragsart As Global.ALVEDOR.Journale.bnNetMontJourn.clsbnMontJournDruckdialog.Montageauftragsart, ByRef sParam As String) As Boolean
-            Dim bOk As Boolean = Komponente.Fenster(Me, "showDruckdialog", bModal, Nothing, "bModal", bModal, "Vorgangsart", Vorgangsart, "Vorgangsnummer", Vorgangsnummer, "WartungaauftragsNr", WartungaauftragsNr, "bNurErzeugen", bNurErzeugen, "Montageauftragsart", Montageauftragsart, "sParam", sParam)
-            Return bOk
+            Return Komponente.Fenster(Me, "showDruckdialog", bModal, Nothing, "bModal", bModal, "Vorgangsart", Vorgangsart, "Vorgangsnummer", Vorgangsnummer, "WartungaauftragsNr", WartungaauftragsNr, "bNurErzeugen", bNurErzeugen, "Montageauftragsart", Montageauftragsart, "sParam", sParam)
         End Function
 
         Public Function Init(ByVal oInit As Global.ALVEDOR.Common.bnNETBasis.clsBnNETInit) As Boolean

@@ -50,8 +50,7 @@ Namespace Global.ALVEDOR.Regie.clsbnNetRegie
         End Function
 
         Public Function Neuanlage(ByVal MDI As Boolean, ByRef Parentform As System.Windows.Forms.Form, ByRef bModal As Boolean, ByRef sRegienummer As String, ByVal sBezeichnung As String, ByVal sAdrNrGES As String, ByRef sParam As String) As Boolean
-            Dim bOk As Boolean = Komponente.Fenster(Me, "Neuanlage", bModal, AddressOf Me.Geschlossen, "MDI", MDI, "Parentform", Parentform, "bModal", bModal, "sRegienummer", sRegienummer, "sBezeichnung", sBezeichnung, "sAdrNrGES", sAdrNrGES, "sParam", sParam)
-            Return bOk
+            Return Komponente.Fenster(Me, "Neuanlage", bModal, AddressOf Me.Geschlossen, "MDI", MDI, "Parentform", Parentform, "bModal", bModal, "sRegienummer", sRegienummer, "sBezeichnung", sBezeichnung, "sAdrNrGES", sAdrNrGES, "sParam", sParam)
         End Function
 
         Public Function Pos_Closed() As Boolean
@@ -60,8 +59,7 @@ Namespace Global.ALVEDOR.Regie.clsbnNetRegie
         End Function
 
         Public Function show(ByVal MDI As Boolean, ByRef Parentform As System.Windows.Forms.Form, ByRef bModal As Boolean, ByVal sUebergabeRegienummer As String, ByRef sParam As String) As Boolean
-            Dim bOk As Boolean = Komponente.Fenster(Me, "show", bModal, AddressOf Me.Geschlossen, "MDI", MDI, "Parentform", Parentform, "bModal", bModal, "sUebergabeRegienummer", sUebergabeRegienummer, "sParam", sParam)
-            Return bOk
+            Return Komponente.Fenster(Me, "show", bModal, AddressOf Me.Geschlossen, "MDI", MDI, "Parentform", Parentform, "bModal", bModal, "sUebergabeRegienummer", sUebergabeRegienummer, "sParam", sParam)
         End Function
 
         Private Sub Geschlossen()

@@ -145,43 +145,35 @@ Namespace Global.ALVEDOR.Common.bnNetTextBausteine
         End Sub
 
         Public Function Show(ByVal bModal As Boolean, ByVal vorgangsart As Global.ALVEDOR.Common.bnNetTextBausteine.clsbnnetTextBausteine.Vorgangsart, ByVal Vorgangsnummer As String, ByVal Caption As String, ByRef sParam As String) As Boolean
-            Dim bOk As Boolean = Komponente.Fenster(Me, "Show", bModal, AddressOf Me.Geschlossen, "bModal", bModal, "vorgangsart", vorgangsart, "Vorgangsnummer", Vorgangsnummer, "Caption", Caption, "sParam", sParam)
-            Return bOk
+            Return Komponente.Fenster(Me, "Show", bModal, AddressOf Me.Geschlossen, "bModal", bModal, "vorgangsart", vorgangsart, "Vorgangsnummer", Vorgangsnummer, "Caption", Caption, "sParam", sParam)
         End Function
 
         Public Function Show(ByVal bModal As Boolean, ByVal vorgangsart As Global.ALVEDOR.Common.bnNetTextBausteine.clsbnnetTextBausteine.Vorgangsart, ByVal Vorgangsnummer As String, ByVal Wartungsart As Global.ALVEDOR.Common.bnNetTextBausteine.clsbnnetTextBausteine.Wartungsarten, ByVal Wartungsvorgangsnummer As String, ByVal Caption As String, ByRef sParam As String) As Boolean
-            Dim bOk As Boolean = Komponente.Fenster(Me, "Show", bModal, AddressOf Me.Geschlossen, "bModal", bModal, "vorgangsart", vorgangsart, "Vorgangsnummer", Vorgangsnummer, "Wartungsart", Wartungsart, "Wartungsvorgangsnummer", Wartungsvorgangsnummer, "Caption", Caption, "sParam", sParam)
-            Return bOk
+            Return Komponente.Fenster(Me, "Show", bModal, AddressOf Me.Geschlossen, "bModal", bModal, "vorgangsart", vorgangsart, "Vorgangsnummer", Vorgangsnummer, "Wartungsart", Wartungsart, "Wartungsvorgangsnummer", Wartungsvorgangsnummer, "Caption", Caption, "sParam", sParam)
         End Function
 
         Public Function Show(ByVal bModal As Boolean, ByRef sUebergabetext As String, ByVal CursorPos As Integer, ByVal bIsRTF As Boolean, ByVal vorgangsart As Global.ALVEDOR.Common.bnNetTextBausteine.clsbnnetTextBausteine.Vorgangsart, ByVal Vorgangsnummer As String, ByVal Caption As String, ByRef sParam As String) As Boolean
-            Dim bOk As Boolean = Komponente.Fenster(Me, "Show", bModal, AddressOf Me.Geschlossen, "bModal", bModal, "sUebergabetext", sUebergabetext, "CursorPos", CursorPos, "bIsRTF", bIsRTF, "vorgangsart", vorgangsart, "Vorgangsnummer", Vorgangsnummer, "Caption", Caption, "sParam", sParam)
-            Return bOk
+            Return Komponente.Fenster(Me, "Show", bModal, AddressOf Me.Geschlossen, "bModal", bModal, "sUebergabetext", sUebergabetext, "CursorPos", CursorPos, "bIsRTF", bIsRTF, "vorgangsart", vorgangsart, "Vorgangsnummer", Vorgangsnummer, "Caption", Caption, "sParam", sParam)
         End Function
 
         Public Function Show(ByVal bModal As Boolean, ByRef sUebergabetext As String, ByVal CursorPos As Integer, ByVal bIsRTF As Boolean, ByVal vorgangsart As Global.ALVEDOR.Common.bnNetTextBausteine.clsbnnetTextBausteine.Vorgangsart, ByVal Vorgangsnummer As String, ByVal Wartungsart As Global.ALVEDOR.Common.bnNetTextBausteine.clsbnnetTextBausteine.Wartungsarten, ByVal Wartungsvorgangsnummer As String, ByVal Caption As String, ByRef sParam As String) As Boolean
-            Dim bOk As Boolean = Komponente.Fenster(Me, "Show", bModal, AddressOf Me.Geschlossen, "bModal", bModal, "sUebergabetext", sUebergabetext, "CursorPos", CursorPos, "bIsRTF", bIsRTF, "vorgangsart", vorgangsart, "Vorgangsnummer", Vorgangsnummer, "Wartungsart", Wartungsart, "Wartungsvorgangsnummer", Wartungsvorgangsnummer, "Caption", Caption, "sParam", sParam)
-            Return bOk
+            Return Komponente.Fenster(Me, "Show", bModal, AddressOf Me.Geschlossen, "bModal", bModal, "sUebergabetext", sUebergabetext, "CursorPos", CursorPos, "bIsRTF", bIsRTF, "vorgangsart", vorgangsart, "Vorgangsnummer", Vorgangsnummer, "Wartungsart", Wartungsart, "Wartungsvorgangsnummer", Wartungsvorgangsnummer, "Caption", Caption, "sParam", sParam)
         End Function
 
         Public Function ShowEditor(ByVal bModal As Boolean, ByRef sUebergabetext As String, ByVal bIsRTF As Boolean, ByVal vorgangsart As Global.ALVEDOR.Common.bnNetTextBausteine.clsbnnetTextBausteine.Vorgangsart, ByVal Vorgangsnummer As String, ByVal Caption As String, ByVal bReadonly As Boolean, ByRef sParam As String) As Boolean
-            Dim bOk As Boolean = Komponente.Fenster(Me, "ShowEditor", bModal, AddressOf Me.Geschlossen, "bModal", bModal, "sUebergabetext", sUebergabetext, "bIsRTF", bIsRTF, "vorgangsart", vorgangsart, "Vorgangsnummer", Vorgangsnummer, "Caption", Caption, "bReadonly", bReadonly, "sParam", sParam)
-            Return bOk
+            Return Komponente.Fenster(Me, "ShowEditor", bModal, AddressOf Me.Geschlossen, "bModal", bModal, "sUebergabetext", sUebergabetext, "bIsRTF", bIsRTF, "vorgangsart", vorgangsart, "Vorgangsnummer", Vorgangsnummer, "Caption", Caption, "bReadonly", bReadonly, "sParam", sParam)
         End Function
 
         Public Function ShowEditor(ByVal bModal As Boolean, ByRef sUebergabetext As String, ByVal bIsRTF As Boolean, ByVal vorgangsart As Global.ALVEDOR.Common.bnNetTextBausteine.clsbnnetTextBausteine.Vorgangsart, ByVal Vorgangsnummer As String, ByVal Wartungsart As Global.ALVEDOR.Common.bnNetTextBausteine.clsbnnetTextBausteine.Wartungsarten, ByVal Wartungsvorgangsnummer As String, ByVal Caption As String, ByVal bReadonly As Boolean, ByRef sParam As String) As Boolean
-            Dim bOk As Boolean = Komponente.Fenster(Me, "ShowEditor", bModal, AddressOf Me.Geschlossen, "bModal", bModal, "sUebergabetext", sUebergabetext, "bIsRTF", bIsRTF, "vorgangsart", vorgangsart, "Vorgangsnummer", Vorgangsnummer, "Wartungsart", Wartungsart, "Wartungsvorgangsnummer", Wartungsvorgangsnummer, "Caption", Caption, "bReadonly", bReadonly, "sParam", sParam)
-            Return bOk
+            Return Komponente.Fenster(Me, "ShowEditor", bModal, AddressOf Me.Geschlossen, "bModal", bModal, "sUebergabetext", sUebergabetext, "bIsRTF", bIsRTF, "vorgangsart", vorgangsart, "Vorgangsnummer", Vorgangsnummer, "Wartungsart", Wartungsart, "Wartungsvorgangsnummer", Wartungsvorgangsnummer, "Caption", Caption, "bReadonly", bReadonly, "sParam", sParam)
         End Function
 
         Public Function ShowEditor(ByVal bModal1 As Boolean, ByRef sUebergabetext1 As String, ByVal bIsRTF1 As Boolean, ByVal vorgangsart1 As Global.ALVEDOR.Common.bnNetTextBausteine.clsbnnetTextBausteine.Vorgangsart, ByVal Vorgangsnummer1 As String, ByVal Caption1 As String, ByVal bReadonly1 As Boolean, ByVal maxLengh As Integer, ByRef sParam1 As String) As Boolean
-            Dim bOk As Boolean = Komponente.Fenster(Me, "ShowEditor", bModal1, AddressOf Me.Geschlossen, "bModal1", bModal1, "sUebergabetext1", sUebergabetext1, "bIsRTF1", bIsRTF1, "vorgangsart1", vorgangsart1, "Vorgangsnummer1", Vorgangsnummer1, "Caption1", Caption1, "bReadonly1", bReadonly1, "maxLengh", maxLengh, "sParam1", sParam1)
-            Return bOk
+            Return Komponente.Fenster(Me, "ShowEditor", bModal1, AddressOf Me.Geschlossen, "bModal1", bModal1, "sUebergabetext1", sUebergabetext1, "bIsRTF1", bIsRTF1, "vorgangsart1", vorgangsart1, "Vorgangsnummer1", Vorgangsnummer1, "Caption1", Caption1, "bReadonly1", bReadonly1, "maxLengh", maxLengh, "sParam1", sParam1)
         End Function
 
         Public Function ShowEditor(ByVal bModal1 As Boolean, ByRef sUebergabetext1 As String, ByVal bIsRTF1 As Boolean, ByVal vorgangsart1 As Global.ALVEDOR.Common.bnNetTextBausteine.clsbnnetTextBausteine.Vorgangsart, ByVal Vorgangsnummer1 As String, ByVal Wartungsart1 As Global.ALVEDOR.Common.bnNetTextBausteine.clsbnnetTextBausteine.Wartungsarten, ByVal Wartungsvorgangsnummer1 As String, ByVal Caption1 As String, ByVal bReadonly1 As Boolean, ByVal maxLengh As Integer, ByRef sParam1 As String) As Boolean
-            Dim bOk As Boolean = Komponente.Fenster(Me, "ShowEditor", bModal1, AddressOf Me.Geschlossen, "bModal1", bModal1, "sUebergabetext1", sUebergabetext1, "bIsRTF1", bIsRTF1, "vorgangsart1", vorgangsart1, "Vorgangsnummer1", Vorgangsnummer1, "Wartungsart1", Wartungsart1, "Wartungsvorgangsnummer1", Wartungsvorgangsnummer1, "Caption1", Caption1, "bReadonly1", bReadonly1, "maxLengh", maxLengh, "sParam1", sParam1)
-            Return bOk
+            Return Komponente.Fenster(Me, "ShowEditor", bModal1, AddressOf Me.Geschlossen, "bModal1", bModal1, "sUebergabetext1", sUebergabetext1, "bIsRTF1", bIsRTF1, "vorgangsart1", vorgangsart1, "Vorgangsnummer1", Vorgangsnummer1, "Wartungsart1", Wartungsart1, "Wartungsvorgangsnummer1", Wartungsvorgangsnummer1, "Caption1", Caption1, "bReadonly1", bReadonly1, "maxLengh", maxLengh, "sParam1", sParam1)
         End Function
 
         Public Function TextBausteinNummer(ByVal p0 As Boolean, ByVal p1 As Global.ALVEDOR.Common.bnNetTextBausteine.clsbnnetTextBausteine.Vorgangsart, ByVal p2 As String, ByVal p3 As String, ByRef p4 As String, ByRef p5 As String) As Boolean

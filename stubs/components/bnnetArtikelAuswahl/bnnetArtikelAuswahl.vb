@@ -39,13 +39,11 @@ Namespace Global.ALVEDOR.Artikel.bnNetArtikelAuswahl
         End Sub
 
         Public Function showPosition(ByVal ssPosTitel As String, ByVal ssTitelBezeichnung As String, ByVal ssPosNr As String, ByVal ssPosUNr As String, ByVal ddMenge As Double, ByVal ssEinheit As String, ByVal ssPosArt As String, ByVal ssKT1 As String, ByVal ssKT2 As String, ByVal ssPosLangtext As String, ByVal sParan As String) As Boolean
-            Dim bOk As Boolean = Komponente.Fenster(Me, "showPosition", False, Nothing, "ssPosTitel", ssPosTitel, "ssTitelBezeichnung", ssTitelBezeichnung, "ssPosNr", ssPosNr, "ssPosUNr", ssPosUNr, "ddMenge", ddMenge, "ssEinheit", ssEinheit, "ssPosArt", ssPosArt, "ssKT1", ssKT1, "ssKT2", ssKT2, "ssPosLangtext", ssPosLangtext, "sParan", sParan)
-            Return bOk
+            Return Komponente.Fenster(Me, "showPosition", False, Nothing, "ssPosTitel", ssPosTitel, "ssTitelBezeichnung", ssTitelBezeichnung, "ssPosNr", ssPosNr, "ssPosUNr", ssPosUNr, "ddMenge", ddMenge, "ssEinheit", ssEinheit, "ssPosArt", ssPosArt, "ssKT1", ssKT1, "ssKT2", ssKT2, "ssPosLangtext", ssPosLangtext, "sParan", sParan)
         End Function
 
         Public Function showEinlesenExtern(ByVal bModal As Boolean, ByRef sParam As String) As Boolean
-            Dim bOk As Boolean = Komponente.Fenster(Me, "showEinlesenExtern", bModal, Nothing, "bModal", bModal, "sParam", sParam)
-            Return bOk
+            Return Komponente.Fenster(Me, "showEinlesenExtern", bModal, Nothing, "bModal", bModal, "sParam", sParam)
         End Function
 
         Public Function InitNeueArtverW(ByVal sAppPath As String, ByVal sLoginInfo As String, ByVal bBenutztEigeneGrdDaten As Boolean, ByRef sParam As String, ByVal bVorInitialisiert As Boolean, ByVal sVorgangsNummer As String, ByVal sAdresse As String, ByVal sVorgangsartArt As Global.ALVEDOR.Artikel.bnNetArtikelAuswahl.clsArtAusw.Vorgangsart1, ByVal dMenge As Double, ByVal sPosart As Global.ALVEDOR.Artikel.bnNetArtikelAuswahl.clsArtAusw.Positionsart1) As Boolean
@@ -54,13 +52,11 @@ Namespace Global.ALVEDOR.Artikel.bnNetArtikelAuswahl
         End Function
 
         Public Function show(ByVal bModal As Boolean, ByRef sKatalog As String) As Boolean
-            Dim bOk As Boolean = Komponente.Fenster(Me, "show", bModal, Nothing, "bModal", bModal, "sKatalog", sKatalog)
-            Return bOk
+            Return Komponente.Fenster(Me, "show", bModal, Nothing, "bModal", bModal, "sKatalog", sKatalog)
         End Function
 
         Public Function show(ByVal bModal As Boolean, ByRef sKatalog As String, ByVal sArtikelnummer As String, ByVal iMaxArtikel As Integer) As Boolean
-            Dim bOk As Boolean = Komponente.Fenster(Me, "show", bModal, Nothing, "bModal", bModal, "sKatalog", sKatalog, "sArtikelnummer", sArtikelnummer, "iMaxArtikel", iMaxArtikel)
-            Return bOk
+            Return Komponente.Fenster(Me, "show", bModal, Nothing, "bModal", bModal, "sKatalog", sKatalog, "sArtikelnummer", sArtikelnummer, "iMaxArtikel", iMaxArtikel)
         End Function
 
         Public Function showNoDetails(ByVal bModal As Boolean, ByRef sKatalog As String, ByVal bShowMenge As Boolean) As String

@@ -36,13 +36,11 @@ Namespace Global.ALVEDOR.Journale.Bedarfsmeldung
         End Sub
 
         Public Function ShowBedarfsmeldung(ByRef sParam As String) As Boolean
-            Dim bOk As Boolean = Komponente.Fenster(Me, "ShowBedarfsmeldung", False, Nothing, "sParam", sParam)
-            Return bOk
+            Return Komponente.Fenster(Me, "ShowBedarfsmeldung", False, Nothing, "sParam", sParam)
         End Function
 
         Public Function ShowBedarfsmeldung(ByVal Vorgangsart As Global.ALVEDOR.Journale.Bedarfsmeldung.clsbnnetBedarfsmeldung.EnuVorgangsart, ByVal Vorgangsnummer As String, ByVal sWartanlagennummer As String, ByRef sParam As String) As Boolean
-            Dim bOk As Boolean = Komponente.Fenster(Me, "ShowBedarfsmeldung", False, Nothing, "Vorgangsart", Vorgangsart, "Vorgangsnummer", Vorgangsnummer, "sWartanlagennummer", sWartanlagennummer, "sParam", sParam)
-            Return bOk
+            Return Komponente.Fenster(Me, "ShowBedarfsmeldung", False, Nothing, "Vorgangsart", Vorgangsart, "Vorgangsnummer", Vorgangsnummer, "sWartanlagennummer", sWartanlagennummer, "sParam", sParam)
         End Function
 
         Public Function BedarfsmeldungAnlegenExtern(ByRef IDBedarfsmeldung As Integer, ByRef sNummer As String, ByVal sBezeichnung As String, ByVal sSachbearbeiter As String, ByVal Vorgangsart As Global.ALVEDOR.Journale.Bedarfsmeldung.clsbnnetBedarfsmeldung.EnuVorgangsart, ByVal sVorgangsnummer As String, ByVal sWartauftragsNr As String, ByRef sParam As String) As Boolean

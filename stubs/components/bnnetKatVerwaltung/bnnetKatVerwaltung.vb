@@ -10,13 +10,11 @@ Namespace Global.ALVEDOR.Artikelverwaltung.Katalogverwaltung.Verwaltung
         End Sub
 
         Public Function showKatverwaltung(ByVal bModal As Boolean) As Boolean
-            Dim bOk As Boolean = Komponente.Fenster(Me, "showKatverwaltung", bModal, Nothing, "bModal", bModal)
-            Return bOk
+            Return Komponente.Fenster(Me, "showKatverwaltung", bModal, Nothing, "bModal", bModal)
         End Function
 
         Public Function Katalogauswahl(ByVal bModal As Boolean, ByRef KatKuerzelObjekt As Global.ALVEDOR.Artikelverwaltung.Katalogverwaltung.Srv.clsKatverwaltungSrvItem, ByRef sParam As String) As Boolean
-            Dim bOk As Boolean = Komponente.Fenster(Me, "Katalogauswahl", bModal, Nothing, "bModal", bModal, "KatKuerzelObjekt", KatKuerzelObjekt, "sParam", sParam)
-            Return bOk
+            Return Komponente.Fenster(Me, "Katalogauswahl", bModal, Nothing, "bModal", bModal, "KatKuerzelObjekt", KatKuerzelObjekt, "sParam", sParam)
         End Function
 
         Public Function Init(ByVal oInit As Global.ALVEDOR.Common.bnNETBasis.clsBnNETInit) As Boolean

@@ -51,8 +51,7 @@ Namespace Global.ALVEDOR.Projekt.clsbnNetProjekt.clsbnNetProjektverwaltung
         End Function
 
         Public Function Neuanlage(ByVal MDI As Boolean, ByRef Parentform As System.Windows.Forms.Form, ByRef bModal As Boolean, ByRef sProjektnummer As String, ByVal sBezeichnung As String, ByVal sAdrNrGES As String, ByRef sParam As String) As Boolean
-            Dim bOk As Boolean = Komponente.Fenster(Me, "Neuanlage", bModal, AddressOf Me.Geschlossen, "MDI", MDI, "Parentform", Parentform, "bModal", bModal, "sProjektnummer", sProjektnummer, "sBezeichnung", sBezeichnung, "sAdrNrGES", sAdrNrGES, "sParam", sParam)
-            Return bOk
+            Return Komponente.Fenster(Me, "Neuanlage", bModal, AddressOf Me.Geschlossen, "MDI", MDI, "Parentform", Parentform, "bModal", bModal, "sProjektnummer", sProjektnummer, "sBezeichnung", sBezeichnung, "sAdrNrGES", sAdrNrGES, "sParam", sParam)
         End Function
 
         Public Function Pos_Closed() As Boolean
@@ -61,8 +60,7 @@ Namespace Global.ALVEDOR.Projekt.clsbnNetProjekt.clsbnNetProjektverwaltung
         End Function
 
         Public Function show(ByVal MDI As Boolean, ByRef Parentform As System.Windows.Forms.Form, ByRef bModal As Boolean, ByVal UebergabeProjektnummer As String, ByRef sParam As String) As Boolean
-            Dim bOk As Boolean = Komponente.Fenster(Me, "show", bModal, AddressOf Me.Geschlossen, "MDI", MDI, "Parentform", Parentform, "bModal", bModal, "UebergabeProjektnummer", UebergabeProjektnummer, "sParam", sParam)
-            Return bOk
+            Return Komponente.Fenster(Me, "show", bModal, AddressOf Me.Geschlossen, "MDI", MDI, "Parentform", Parentform, "bModal", bModal, "UebergabeProjektnummer", UebergabeProjektnummer, "sParam", sParam)
         End Function
 
         Private Sub Geschlossen()

@@ -43,8 +43,7 @@ Namespace Global.ALVEDOR.Journale.bnnetRechnungsjournal
         End Function
 
         Public Function SHOW(ByVal bModal As Boolean, ByVal bUebernahme As Boolean, ByVal Vorgangsart As Global.ALVEDOR.Journale.bnnetRechnungsjournal.clsbnnetRechnungsjournal.VorgangsartRechJourn, ByVal Vorgangsnummer As String, ByVal WartAuftragsNr As String, ByVal Adresskuerzel As String, ByRef Rechnungsnummer As String, ByRef sparam As String) As Boolean
-            Dim bOk As Boolean = Komponente.Fenster(Me, "SHOW", bModal, Nothing, "bModal", bModal, "bUebernahme", bUebernahme, "Vorgangsart", Vorgangsart, "Vorgangsnummer", Vorgangsnummer, "WartAuftragsNr", WartAuftragsNr, "Adresskuerzel", Adresskuerzel, "Rechnungsnummer", Rechnungsnummer, "sparam", sparam)
-            Return bOk
+            Return Komponente.Fenster(Me, "SHOW", bModal, Nothing, "bModal", bModal, "bUebernahme", bUebernahme, "Vorgangsart", Vorgangsart, "Vorgangsnummer", Vorgangsnummer, "WartAuftragsNr", WartAuftragsNr, "Adresskuerzel", Adresskuerzel, "Rechnungsnummer", Rechnungsnummer, "sparam", sparam)
         End Function
 
     End Class

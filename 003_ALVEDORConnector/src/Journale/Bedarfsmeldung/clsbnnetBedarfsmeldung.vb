@@ -164,8 +164,7 @@ Public Class clsbnnetBedarfsmeldung : Implements IDisposable
             oParObjects(0) = sAppPath
             oParObjects(1) = sLoginInfo
             oParObjects(2) = bEigeneGrundDaten
-            Dim oResult As Object = oMethodInfoInit.Invoke(oBnnetBedarfsmeldung, oParObjects)
-            Return oResult
+            Return oMethodInfoInit.Invoke(oBnnetBedarfsmeldung, oParObjects)
         Catch ex As Exception
             clsBnNETErrorLog.ErrorLog(ex, "Fehler im BnnetBedarfsmeldung Connector")
             Return Nothing

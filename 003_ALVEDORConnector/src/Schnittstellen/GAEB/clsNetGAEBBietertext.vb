@@ -405,8 +405,7 @@ Public Class clsNETGAEBBietertext
                 oRetObject(3) = sVorgangsadresse
                 oRetObject(4) = bOENORM
 
-                Dim oPara As Object = oMethodInfo.Invoke(Me.oNETGAEBBietertext, oRetObject)
-                Return oPara
+                Return oMethodInfo.Invoke(Me.oNETGAEBBietertext, oRetObject)
             End If
         Catch ex As Exception
             Call clsBnNETErrorLog.ErrorLog(ex, "Fehler im NETGAEBBietertext Connector")
@@ -485,8 +484,7 @@ Public Class clsNETGAEBBietertext
                 Dim oMethodInfo As System.Reflection.MethodInfo = Me.oTypeNETGAEBBietertext.GetMethod("EnthaeltLangTextXMLBieterergaenzungen", oSubtypeArray)
                 Dim oRetObject(oMethodInfo.GetParameters.Length - 1) As Object
                 oRetObject(0) = sLangTextXML
-                Dim oPara As Object = oMethodInfo.Invoke(Me.oNETGAEBBietertext, oRetObject)
-                Return oPara
+                Return oMethodInfo.Invoke(Me.oNETGAEBBietertext, oRetObject)
             End If
         Catch ex As Exception
             Call clsBnNETErrorLog.ErrorLog(ex, "Fehler im NETGAEBBietertext Connector")
@@ -510,8 +508,7 @@ Public Class clsNETGAEBBietertext
                 Dim oMethodInfo As System.Reflection.MethodInfo = Me.oTypeNETGAEBBietertext.GetMethod("EnthaeltLangTextBieterergaenzungen", oSubtypeArray)
                 Dim oRetObject(oMethodInfo.GetParameters.Length - 1) As Object
                 oRetObject(0) = sLangText
-                Dim oPara As Object = oMethodInfo.Invoke(Me.oNETGAEBBietertext, oRetObject)
-                Return oPara
+                Return oMethodInfo.Invoke(Me.oNETGAEBBietertext, oRetObject)
             End If
         Catch ex As Exception
             Call clsBnNETErrorLog.ErrorLog(ex, "Fehler im NETGAEBBietertext Connector")
