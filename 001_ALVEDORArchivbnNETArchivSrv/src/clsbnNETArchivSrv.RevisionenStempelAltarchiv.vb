@@ -254,7 +254,7 @@ Partial Public Class clsbnNETArchivSrv
         Dim strSQL As String = ""
         Try
             ' Every converted row is stored with DateiLfdNr -1 instead of a running number.
-            oArchivFilesRevision.DateiLfdNr = CInt(-1)
+            oArchivFilesRevision.DateiLfdNr = -1
             '--- jetzt den neuen Eintrag erzeugen
             strSQL = "SELECT TOP 1 ArchivFilesRevision.* FROM ArchivFilesRevision ORDER BY ArchivFilesRevision.ID DESC"
 

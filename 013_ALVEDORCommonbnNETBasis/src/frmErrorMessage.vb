@@ -196,7 +196,7 @@ Friend Class frmErrorMessage
             ' Details are filled once from the exception on first open. The text box is only shown
             ' and hidden after that.
             If txtDetails.Text = "" Then
-                txtDetails.Text = CStr(m_oError.ToString)
+                txtDetails.Text = m_oError.ToString
             End If
 
         Else

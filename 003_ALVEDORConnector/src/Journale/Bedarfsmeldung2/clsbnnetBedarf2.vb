@@ -120,7 +120,7 @@ Public Class clsbnnetBedarf2
 		oBnnetBedarf2 = Nothing
 
 		Try
-			oBnnetBedarf2 = DirectCast(oObject, Object)
+			oBnnetBedarf2 = oObject
 
 			Dim oTyp As Type = oTypeBnnetBedarf2
 
