@@ -86,7 +86,7 @@ Partial Public Class Befehle
     <Description("Artikelverwaltung [Katalog] [ArtNr]: Artikelverwaltung öffnen (bnNetArtikelVerwaltung)")>
     Public Shared Function Artikelverwaltung(args() As String) As Integer
         Dim o = Neu(Of Connector.Artikel.bnNetArtikelVerwaltung.clsArtikelverwaltung)()
-        Zeige("ShowArtikelverwaltung", o.ShowArtikelverwaltung(False, Arg(args, 0, "DATANORM"), Arg(args, 1, "4711"), CType(1, Connector.Artikel.bnNetArtikelVerwaltung.clsArtikelverwaltung.Vorgangsart), "P-1", "F01-10001", ""))
+        Zeige("ShowArtikelverwaltung", o.ShowArtikelverwaltung(False, Arg(args, 0, "DATANORM"), Arg(args, 1, "4711"), Connector.Artikel.bnNetArtikelVerwaltung.clsArtikelverwaltung.Vorgangsart.Projekt, "P-1", "F01-10001", ""))
         o._Dispose()
         Return 0
     End Function
@@ -138,7 +138,7 @@ Partial Public Class Befehle
     Public Shared Function Eingangsrechnungsbuch(args() As String) As Integer
         Dim o = Neu(Of Connector.Eingangsrechnungsbuch.bnNETERBuch.clsERBuch)()
         o.callEinRechBuch(False, "")
-        Zeige("setZahlstatus(ERBuchNr, 1)", o.setZahlstatus(Arg(args, 0, "ER-1"), CType(1, Connector.Eingangsrechnungsbuch.bnNETERBuch.enuEinReStatus), "", ""))
+        Zeige("setZahlstatus(ERBuchNr, 1)", o.setZahlstatus(Arg(args, 0, "ER-1"), Connector.Eingangsrechnungsbuch.bnNETERBuch.enuEinReStatus.alle, "", ""))
         o._Dispose()
         Return 0
     End Function
@@ -188,14 +188,14 @@ Partial Public Class Befehle
     <Description("Montagejournal [VorgangsNr]: Montageauftrag erzeugen, zählen und zeigen, Druckdialog (bnNetMontJourn)")>
     Public Shared Function Montagejournal(args() As String) As Integer
         Dim o = Neu(Of Connector.Journale.bnNetMontJourn.clsbnMontJourn)()
-        Dim eArt = CType(1, Connector.Journale.bnNetMontJourn.VorgangsartMontJourn)
+        Dim eArt = Connector.Journale.bnNetMontJourn.VorgangsartMontJourn.Projekt
         Dim nID As Integer, sNummer As String = ""
         Zeige("erzeugeMontageauftrag", o.erzeugeMontageauftrag(nID, eArt, Arg(args, 0, "P-1"), "", sNummer, 0, Connector.Journale.bnNetMontJourn.clsbnMontJourn.MontageVorgangsart.Montageauftrag, "Montage", 8, ""))
         Zeige("  MontageAuftragsJournalID, Montageauftragsnummer", New Object() {nID, sNummer})
         Zeige("CountVorgang", o.CountVorgang(eArt, Arg(args, 0, "P-1"), "", ""))
         Zeige("showMontageauftraege", o.showMontageauftraege(False, eArt, Arg(args, 0, "P-1"), "", "", "", ""))
         Dim o2 = Neu(Of Connector.Journale.bnNetMontJourn.clsbnMontJournDruckdialog)()
-        Zeige("showDruckdialog", o2.showDruckdialog(False, eArt, Arg(args, 0, "P-1"), "", False, CType(0, Connector.Journale.bnNetMontJourn.clsbnMontJournDruckdialog.Montageauftragsart), ""))
+        Zeige("showDruckdialog", o2.showDruckdialog(False, eArt, Arg(args, 0, "P-1"), "", False, Connector.Journale.bnNetMontJourn.clsbnMontJournDruckdialog.Montageauftragsart.Montageauftrag, ""))
         Return 0
     End Function
 
@@ -223,7 +223,7 @@ Partial Public Class Befehle
         Dim o = Neu(Of Connector.Materialwirtschaft.Geraeteverwaltung.bnNetGuMVV2.clsBnNETGeraete)()
         Zeige("ShowGeraeteVerwaltung", o.ShowGeraeteVerwaltung(False, CType(1, Connector.Materialwirtschaft.Geraeteverwaltung.bnNetGuMVV2.clsBnNETGeraete.enuGeraeteVorgang), Arg(args, 0, "P-1")))
         Dim o2 = Neu(Of Connector.Materialwirtschaft.Geraeteverwaltung.bnNetGuMVnichtmehraktiv.clsBnNETGeraete)()
-        Zeige("ShowGeraeteVerwaltung", o2.ShowGeraeteVerwaltung(False, CType(1, Connector.Materialwirtschaft.Geraeteverwaltung.bnNetGuMVnichtmehraktiv.clsBnNETGeraete.enuGeraeteVorgang), Arg(args, 0, "P-1")))
+        Zeige("ShowGeraeteVerwaltung", o2.ShowGeraeteVerwaltung(False, Connector.Materialwirtschaft.Geraeteverwaltung.bnNetGuMVnichtmehraktiv.clsBnNETGeraete.enuGeraeteVorgang.Projektverwaltung, Arg(args, 0, "P-1")))
         Return 0
     End Function
 
@@ -258,7 +258,7 @@ Partial Public Class Befehle
     <Description("Positionen [VorgangsNr]: Positionserfassung öffnen (bnNETPosition)")>
     Public Shared Function Positionen(args() As String) As Integer
         Dim o = Neu(Of Connector.Positionserfassung.bnNETPosition.clsBnNETPosition)()
-        Zeige("ShowPostionserfassung", o.ShowPostionserfassung(False, CType(1, Connector.Positionserfassung.bnNETPosition.clsBnNETPosition.enuProgrammTeil), Arg(args, 0, "P-1")))
+        Zeige("ShowPostionserfassung", o.ShowPostionserfassung(False, Connector.Positionserfassung.bnNETPosition.clsBnNETPosition.enuProgrammTeil.Regie, Arg(args, 0, "P-1")))
         Return 0
     End Function
 
