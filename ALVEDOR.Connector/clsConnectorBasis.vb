@@ -247,6 +247,18 @@ Friend Class clsConnectorBasis
         End If
     End Sub
 
+    ''' <summary>
+    ''' Hängt an jedes genannte Ereignis des Modulobjekts den Weiterleiter "_" & Ereignisname des
+    ''' Connectors, wie initObject es für die selbst erzeugten Objekte tut. Für ein Objekt, das dem
+    ''' umhüllenden Konstruktor übergeben wird.
+    ''' </summary>
+    Public Shared Sub EreignisseVerbinden(ByVal oModul As Object, ByVal oTypeModul As Type, ByVal oConnector As Object, ByVal ParamArray sEreignisse() As String)
+        For Each sEreignis As String In sEreignisse
+            Dim oEventInfo As System.Reflection.EventInfo = oTypeModul.GetEvent(sEreignis)
+            oEventInfo.AddEventHandler(oModul, [Delegate].CreateDelegate(oEventInfo.EventHandlerType, oConnector, "_" & sEreignis))
+        Next
+    End Sub
+
     Public Shared Sub AppendToLogFile(ByRef sLine As List(Of String))
         ' AppendText creates the file but not the folder; if C:\tmp\Log is absent, it throws.
         Dim sw As StreamWriter = File.AppendText("C:\tmp\Log\Logfile.txt")

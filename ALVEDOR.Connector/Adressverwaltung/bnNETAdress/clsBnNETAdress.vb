@@ -160,43 +160,7 @@ Public Class clsBnNETAdress
 			' Reading the property loads the assembly and type now, so a load failure is logged at
 			' construction time.
 			Dim k As Type = oTypeBnNETAdress
-			If Not IsNothing(Me.oBnNETAdress) Then
-				Dim oEvent As System.Reflection.EventInfo
-				Dim oD As [Delegate]
-				oEvent = oTypeBnNETAdress.GetEvent("AdrClosed")
-				oD = [Delegate].CreateDelegate(oEvent.EventHandlerType, Me, "_AdrClosed")
-				oEvent.AddEventHandler(Me.oBnNETAdress, oD)
-				oEvent = oTypeBnNETAdress.GetEvent("AdrÜbernahme")
-				oD = [Delegate].CreateDelegate(oEvent.EventHandlerType, Me, "_AdrÜbernahme")
-				oEvent.AddEventHandler(Me.oBnNETAdress, oD)
-				oEvent = oTypeBnNETAdress.GetEvent("KonditionsNrChanged")
-				oD = [Delegate].CreateDelegate(oEvent.EventHandlerType, Me, "_KonditionsNrChanged")
-				oEvent.AddEventHandler(Me.oBnNETAdress, oD)
-				oEvent = oTypeBnNETAdress.GetEvent("Wartung")
-				oD = [Delegate].CreateDelegate(oEvent.EventHandlerType, Me, "_Wartung")
-				oEvent.AddEventHandler(Me.oBnNETAdress, oD)
-				oEvent = oTypeBnNETAdress.GetEvent("WartungInt")
-				oD = [Delegate].CreateDelegate(oEvent.EventHandlerType, Me, "_WartungInt")
-				oEvent.AddEventHandler(Me.oBnNETAdress, oD)
-				oEvent = oTypeBnNETAdress.GetEvent("AuftragOeffnen")
-				oD = [Delegate].CreateDelegate(oEvent.EventHandlerType, Me, "_AuftragOeffnen")
-				oEvent.AddEventHandler(Me.oBnNETAdress, oD)
-				oEvent = oTypeBnNETAdress.GetEvent("AuftragOeffnenInt")
-				oD = [Delegate].CreateDelegate(oEvent.EventHandlerType, Me, "_AuftragOeffnenInt")
-				oEvent.AddEventHandler(Me.oBnNETAdress, oD)
-				oEvent = oTypeBnNETAdress.GetEvent("AuftragUebernehmen")
-				oD = [Delegate].CreateDelegate(oEvent.EventHandlerType, Me, "_AuftragUebernehmen")
-				oEvent.AddEventHandler(Me.oBnNETAdress, oD)
-				oEvent = oTypeBnNETAdress.GetEvent("AuftragUebernehmenInt")
-				oD = [Delegate].CreateDelegate(oEvent.EventHandlerType, Me, "_AuftragUebernehmenInt")
-				oEvent.AddEventHandler(Me.oBnNETAdress, oD)
-				oEvent = oTypeBnNETAdress.GetEvent("NeuerVorgang")
-				oD = [Delegate].CreateDelegate(oEvent.EventHandlerType, Me, "_NeuerVorgang")
-				oEvent.AddEventHandler(Me.oBnNETAdress, oD)
-				oEvent = oTypeBnNETAdress.GetEvent("NeuerVorgangInt")
-				oD = [Delegate].CreateDelegate(oEvent.EventHandlerType, Me, "_NeuerVorgangInt")
-				oEvent.AddEventHandler(Me.oBnNETAdress, oD)
-			End If
+			If Not IsNothing(Me.oBnNETAdress) Then clsConnectorBasis.EreignisseVerbinden(Me.oBnNETAdress, oTypeBnNETAdress, Me, "AdrClosed", "AdrÜbernahme", "KonditionsNrChanged", "Wartung", "WartungInt", "AuftragOeffnen", "AuftragOeffnenInt", "AuftragUebernehmen", "AuftragUebernehmenInt", "NeuerVorgang", "NeuerVorgangInt")
 		Catch ex As Exception
 			ErrorLog(ex, "Fehler in der Selektionskriterien-New-WrapObject.", "", MessageBoxIcon.Hand)
 		End Try

@@ -108,20 +108,7 @@ Public Class clsbnNETArchiv
             ' Reading the property loads the assembly and caches the type now, so a load failure
             ' is logged at wrap time.
             Dim oType As Type = oTypeBnNETArchiv
-            If Not IsNothing(oBnNETArchiv) Then
-                Dim oEventInfo As System.Reflection.EventInfo = oTypeBnNETArchiv.GetEvent("ArchivFormClosed")
-                Dim _oDelegate As [Delegate] = [Delegate].CreateDelegate(oEventInfo.EventHandlerType, Me, "_ArchivFormClosed")
-                oEventInfo.AddEventHandler(oBnNETArchiv, _oDelegate)
-                oEventInfo = oTypeBnNETArchiv.GetEvent("ArchivNeuaufnahmeFormClosed")
-                _oDelegate = [Delegate].CreateDelegate(oEventInfo.EventHandlerType, Me, "_ArchivNeuaufnahmeFormClosed")
-                oEventInfo.AddEventHandler(oBnNETArchiv, _oDelegate)
-                oEventInfo = oTypeBnNETArchiv.GetEvent("ArchivNeuaufnahme_VorUebernahme")
-                _oDelegate = [Delegate].CreateDelegate(oEventInfo.EventHandlerType, Me, "_ArchivNeuaufnahme_VorUebernahme")
-                oEventInfo.AddEventHandler(oBnNETArchiv, _oDelegate)
-                oEventInfo = oTypeBnNETArchiv.GetEvent("ArchivFileUebernahme")
-                _oDelegate = [Delegate].CreateDelegate(oEventInfo.EventHandlerType, Me, "_ArchivFileUebernahme")
-                oEventInfo.AddEventHandler(oBnNETArchiv, _oDelegate)
-            End If
+            If Not IsNothing(oBnNETArchiv) Then clsConnectorBasis.EreignisseVerbinden(oBnNETArchiv, oTypeBnNETArchiv, Me, "ArchivFormClosed", "ArchivNeuaufnahmeFormClosed", "ArchivNeuaufnahme_VorUebernahme", "ArchivFileUebernahme")
         Catch ex As Exception
             clsBnNETErrorLog.ErrorLog(ex, "Fehler in der Selektionskriterien-New-WrapObject.", , System.Windows.Forms.MessageBoxIcon.Error)
         End Try

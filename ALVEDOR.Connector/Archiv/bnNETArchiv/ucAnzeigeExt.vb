@@ -1293,13 +1293,7 @@ Namespace Archiv.bnNETArchiv
                 ' library is logged at construction rather than on first use. The local variable
                 ' is not used further.
                 Dim oType As Type = Me.oTypeUcAnzeigeExt
-                If Not IsNothing(oUcAnzeigeExt) Then
-                    Dim oEventDelegate As System.Delegate
-                    Dim oEventInfo As System.Reflection.EventInfo
-                    oEventInfo = Me.oTypeUcAnzeigeExt.GetEvent("ArchivEintraegeVorhanden")
-                    oEventDelegate = [Delegate].CreateDelegate(oEventInfo.EventHandlerType, Me, "_ArchivEintraegeVorhanden")
-                    oEventInfo.AddEventHandler(oUcAnzeigeExt, oEventDelegate)
-                End If
+                If Not IsNothing(oUcAnzeigeExt) Then clsConnectorBasis.EreignisseVerbinden(oUcAnzeigeExt, Me.oTypeUcAnzeigeExt, Me, "ArchivEintraegeVorhanden")
             Catch ex As Exception
                 clsBnNETErrorLog.ErrorLog(ex, "Fehler in der Selektionskriterien-New-WrapObject.")
             End Try

@@ -36,37 +36,7 @@ Namespace Artikel.bnNetArtikelAuswahl
                 ' load failure is therefore logged here rather than at the first property or
                 ' method call.
                 Dim oType As Type = oTypeArtAusw
-                If Not IsNothing(oArtAusw) Then
-                    Dim oEvent As Reflection.EventInfo
-                    Dim oDelegate As [Delegate]
-                    oEvent = oTypeArtAusw.GetEvent("Artikelauswahl")
-                    oDelegate = [Delegate].CreateDelegate(oEvent.EventHandlerType, Me, "_Artikelauswahl")
-                    oEvent.AddEventHandler(oArtAusw, oDelegate)
-                    oEvent = oTypeArtAusw.GetEvent("ArtikelauswahlObjekt")
-                    oDelegate = [Delegate].CreateDelegate(oEvent.EventHandlerType, Me, "_ArtikelauswahlObjekt")
-                    oEvent.AddEventHandler(oArtAusw, oDelegate)
-                    oEvent = oTypeArtAusw.GetEvent("Textposition")
-                    oDelegate = [Delegate].CreateDelegate(oEvent.EventHandlerType, Me, "_Textposition")
-                    oEvent.AddEventHandler(oArtAusw, oDelegate)
-                    oEvent = oTypeArtAusw.GetEvent("MovePosition")
-                    oDelegate = [Delegate].CreateDelegate(oEvent.EventHandlerType, Me, "_MovePosition")
-                    oEvent.AddEventHandler(oArtAusw, oDelegate)
-                    oEvent = oTypeArtAusw.GetEvent("SaveLangtextA")
-                    oDelegate = [Delegate].CreateDelegate(oEvent.EventHandlerType, Me, "_SaveLangtextA")
-                    oEvent.AddEventHandler(oArtAusw, oDelegate)
-                    oEvent = oTypeArtAusw.GetEvent("ChangeTitelA")
-                    oDelegate = [Delegate].CreateDelegate(oEvent.EventHandlerType, Me, "_ChangeTitelA")
-                    oEvent.AddEventHandler(oArtAusw, oDelegate)
-                    oEvent = oTypeArtAusw.GetEvent("SetPositionA")
-                    oDelegate = [Delegate].CreateDelegate(oEvent.EventHandlerType, Me, "_SetPositionA")
-                    oEvent.AddEventHandler(oArtAusw, oDelegate)
-                    oEvent = oTypeArtAusw.GetEvent("PositionAUTOBepreist")
-                    oDelegate = [Delegate].CreateDelegate(oEvent.EventHandlerType, Me, "_PositionAUTOBepreist")
-                    oEvent.AddEventHandler(oArtAusw, oDelegate)
-                    oEvent = oTypeArtAusw.GetEvent("Einzelerfassung")
-                    oDelegate = [Delegate].CreateDelegate(oEvent.EventHandlerType, Me, "_Einzelerfassung")
-                    oEvent.AddEventHandler(oArtAusw, oDelegate)
-                End If
+                If Not IsNothing(oArtAusw) Then clsConnectorBasis.EreignisseVerbinden(oArtAusw, oTypeArtAusw, Me, "Artikelauswahl", "ArtikelauswahlObjekt", "Textposition", "MovePosition", "SaveLangtextA", "ChangeTitelA", "SetPositionA", "PositionAUTOBepreist", "Einzelerfassung")
             Catch ex As Exception
                 clsBnNETErrorLog.ErrorLog(ex, "Fehler in der Selektionskriterien-New-WrapObject.", "", MessageBoxIcon.Hand)
             End Try

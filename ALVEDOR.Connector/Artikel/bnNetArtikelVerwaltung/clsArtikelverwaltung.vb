@@ -107,11 +107,7 @@ Public Class clsArtikelverwaltung
             ' Reading the property loads the assembly and resolves the type now, so a failure is
             ' logged at construction time.
             Dim oType As Type = oTypeArtikelverwaltung
-            If Not IsNothing(oArtikelverwaltung) Then
-                Dim eventInfo2 As EventInfo = oTypeArtikelverwaltung.GetEvent("Auswahl")
-                Dim handler2 As [Delegate] = System.Delegate.CreateDelegate(eventInfo2.EventHandlerType, Me, "_Auswahl")
-                eventInfo2.AddEventHandler(oArtikelverwaltung, handler2)
-            End If
+            If Not IsNothing(oArtikelverwaltung) Then clsConnectorBasis.EreignisseVerbinden(oArtikelverwaltung, oTypeArtikelverwaltung, Me, "Auswahl")
         Catch ex As Exception
             ALVEDOR.Basics.bnNETBasis.clsBnNETErrorLog.ErrorLog(ex, "Fehler in der Selektionskriterien-New-WrapObject.", "", MessageBoxIcon.Hand)
         End Try

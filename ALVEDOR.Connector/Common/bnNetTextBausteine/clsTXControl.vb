@@ -1295,11 +1295,7 @@ Public Class clsTXControl
             ' A missing module is then logged here instead of surfacing at the first property
             ' access. The local tp is not used further.
             Dim tp As System.Type = oTypeTXControl
-            If Not IsNothing(oTXControl) Then
-                Dim ei As System.Reflection.EventInfo = oTypeTXControl.GetEvent("Leave")
-                Dim dl As System.Delegate = System.Delegate.CreateDelegate(ei.EventHandlerType, Me, "_Leave")
-                ei.AddEventHandler(oTXControl, dl)
-            End If
+            If Not IsNothing(oTXControl) Then clsConnectorBasis.EreignisseVerbinden(oTXControl, oTypeTXControl, Me, "Leave")
         Catch ex As Exception
             ' Errors are only logged. The constructor still completes and oTXControl keeps
             ' whatever oObject was.

@@ -137,10 +137,7 @@ Public Class clsbnnetTextBausteine
             ' module is logged at construction, and FormGeschlossen is subscribed as in initObject.
             ' The passed object stays assigned even if this fails.
             Dim bla As Type = oTypeBnnetTextBausteine
-            If bla IsNot Nothing AndAlso Not IsNothing(oBnnetTextBausteine) Then
-                Dim eventinfo As System.Reflection.EventInfo = bla.GetEvent("FormGeschlossen")
-                eventinfo.AddEventHandler(oBnnetTextBausteine, System.Delegate.CreateDelegate(eventinfo.EventHandlerType, Me, "_FormGeschlossen"))
-            End If
+            If bla IsNot Nothing AndAlso Not IsNothing(oBnnetTextBausteine) Then clsConnectorBasis.EreignisseVerbinden(oBnnetTextBausteine, bla, Me, "FormGeschlossen")
         Catch ex As System.Exception
             Call ALVEDOR.Basics.bnNETBasis.clsBnNETErrorLog.ErrorLog(ex, "Fehler in der Selektionskriterien-New-WrapObject.", "", MessageBoxIcon.Hand)
         End Try

@@ -128,16 +128,7 @@ Namespace Eingangsrechnungsbuch.bnNETERBuch
                 ' Reading the type forces the assembly load now, so a missing or broken module is
                 ' logged when the wrapper is built rather than on the first call.
                 iObjERBuch = oTypeERBuch
-                If Not IsNothing(oERBuch) Then
-                    Dim pEvent As EventInfo
-                    Dim oDelegate As [Delegate]
-                    pEvent = oTypeERBuch.GetEvent("FiBuUebergabeGeloescht")
-                    oDelegate = [Delegate].CreateDelegate(pEvent.EventHandlerType, Me, "_FiBuUebergabeGeloescht")
-                    pEvent.AddEventHandler(oERBuch, oDelegate)
-                    pEvent = oTypeERBuch.GetEvent("Closed")
-                    oDelegate = [Delegate].CreateDelegate(pEvent.EventHandlerType, Me, "_Closed")
-                    pEvent.AddEventHandler(oERBuch, oDelegate)
-                End If
+                If Not IsNothing(oERBuch) Then clsConnectorBasis.EreignisseVerbinden(oERBuch, oTypeERBuch, Me, "FiBuUebergabeGeloescht", "Closed")
 
             Catch ex As Exception
                 clsBnNETErrorLog.ErrorLog(ex, "Fehler in der Selektionskriterien-New-WrapObject.", , MessageBoxIcon.Error)

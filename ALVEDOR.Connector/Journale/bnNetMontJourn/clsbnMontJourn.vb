@@ -153,12 +153,7 @@ Namespace Journale.bnNetMontJourn
                 ' Reading the property forces the assembly load and type lookup now, so a failure
                 ' is logged at construction rather than at the first call.
                 Dim o As Type = oTypeBnMontJourn
-                If Not IsNothing(oBnMontJourn) Then
-                    Dim EventInfo As EventInfo
-                    EventInfo = oTypeBnMontJourn.GetEvent("AuftragOeffnen")
-                    Dim EventHandlerNewTermin As [Delegate] = [Delegate].CreateDelegate(EventInfo.EventHandlerType, Me, "_AuftragOeffnen")
-                    EventInfo.AddEventHandler(oBnMontJourn, EventHandlerNewTermin)
-                End If
+                If Not IsNothing(oBnMontJourn) Then clsConnectorBasis.EreignisseVerbinden(oBnMontJourn, oTypeBnMontJourn, Me, "AuftragOeffnen")
             Catch ex As Exception
                 ALVEDOR.Basics.bnNETBasis.clsBnNETErrorLog.ErrorLog(ex, "Fehler in der Selektionskriterien-New-WrapObject.", , System.Windows.Forms.MessageBoxIcon.Error)
             End Try

@@ -85,14 +85,7 @@ Public Sub New(ByRef oObject As Object, ByVal e As enumDummy)
         ' Reading the property loads the assembly and looks up the type now. The object passed in
         ' is kept as it is, so initObject will neither create it nor subscribe to its events.
         Dim oTypeTemp As Type = oTypeBstlgKomplettKonvert
-        If Not IsNothing(oBstlgKomplettKonvert) Then
-            Dim eventinfo As System.Reflection.EventInfo = oTypeBstlgKomplettKonvert.GetEvent("Uebernahme")
-            Dim handler As [Delegate] = [Delegate].CreateDelegate(eventinfo.EventHandlerType, Me, "_Uebernahme")
-            eventinfo.AddEventHandler(oBstlgKomplettKonvert, handler)
-            eventinfo = oTypeBstlgKomplettKonvert.GetEvent("ErrorMeldung")
-            handler = [Delegate].CreateDelegate(eventinfo.EventHandlerType, Me, "_ErrorMeldung")
-            eventinfo.AddEventHandler(oBstlgKomplettKonvert, handler)
-        End If
+        If Not IsNothing(oBstlgKomplettKonvert) Then clsConnectorBasis.EreignisseVerbinden(oBstlgKomplettKonvert, oTypeBstlgKomplettKonvert, Me, "Uebernahme", "ErrorMeldung")
     Catch ex As Exception
         clsBnNETErrorLog.ErrorLog(ex, "Fehler in der Selektionskriterien-New-WrapObject.", "", MessageBoxIcon.Error)
     End Try

@@ -129,11 +129,7 @@ Public Class clsBnNETPosition
 
             'prüfen ob Type Ok
             Dim oType As Type = Me.oTypeBnNETPosition
-            If Not IsNothing(Me.oBnNETPosition) Then
-                Dim oEvent = Me.oTypeBnNETPosition.GetEvent("Closed")
-                Dim oEventHandler As [Delegate] = [Delegate].CreateDelegate(oEvent.EventHandlerType, Me, "_Closed")
-                oEvent.AddEventHandler(Me.oBnNETPosition, oEventHandler)
-            End If
+            If Not IsNothing(Me.oBnNETPosition) Then clsConnectorBasis.EreignisseVerbinden(Me.oBnNETPosition, Me.oTypeBnNETPosition, Me, "Closed")
         Catch ex As Exception
             clsBnNETErrorLog.ErrorLog(ex, "Fehler in der Selektionskriterien-New-WrapObject.", "", MessageBoxIcon.Hand)
         End Try

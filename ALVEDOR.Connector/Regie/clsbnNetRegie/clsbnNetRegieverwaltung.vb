@@ -101,17 +101,7 @@ Public Class clsbnNetRegieverwaltung
             ' Reading the property loads the assembly and caches the type that the reflective
             ' calls below need.
             Dim oType As Type = oTypeBnNetRegieverwaltung
-            If Not IsNothing(oBnNetRegieverwaltung) Then
-                Dim eventInfo = oTypeBnNetRegieverwaltung.GetEvent("Close")
-                Dim delegateMethod = System.Delegate.CreateDelegate(eventInfo.EventHandlerType, Me, "_Close")
-                eventInfo.AddEventHandler(oBnNetRegieverwaltung, delegateMethod)
-                eventInfo = oTypeBnNetRegieverwaltung.GetEvent("RefreshBackground")
-                delegateMethod = System.Delegate.CreateDelegate(eventInfo.EventHandlerType, Me, "_RefreshBackground")
-                eventInfo.AddEventHandler(oBnNetRegieverwaltung, delegateMethod)
-                eventInfo = oTypeBnNetRegieverwaltung.GetEvent("CallPositionsverwaltung")
-                delegateMethod = System.Delegate.CreateDelegate(eventInfo.EventHandlerType, Me, "_CallPositionsverwaltung")
-                eventInfo.AddEventHandler(oBnNetRegieverwaltung, delegateMethod)
-            End If
+            If Not IsNothing(oBnNetRegieverwaltung) Then clsConnectorBasis.EreignisseVerbinden(oBnNetRegieverwaltung, oTypeBnNetRegieverwaltung, Me, "Close", "RefreshBackground", "CallPositionsverwaltung")
         Catch ex As Exception
             clsBnNETErrorLog.ErrorLog(ex, "Fehler in der Selektionskriterien-New-WrapObject.")
         End Try

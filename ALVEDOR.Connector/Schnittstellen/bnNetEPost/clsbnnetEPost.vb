@@ -103,12 +103,7 @@ Public Class clsbnnetEPost
             ' do not repeat the lookup.
             Dim oType As Type = oTypeBnnetEPost
             'Binde Event an das Object.
-            If Not IsNothing(oBnnetEPost) Then
-                Dim oEventInfo As EventInfo = oType.GetEvent("UebertragenerDatensatz")
-                Dim oDelegate As [Delegate] = [Delegate].CreateDelegate(oEventInfo.EventHandlerType, Me, _
-                                            "_UebertragenerDatensatz")
-                oEventInfo.AddEventHandler(oBnnetEPost, oDelegate)
-            End If
+            If Not IsNothing(oBnnetEPost) Then clsConnectorBasis.EreignisseVerbinden(oBnnetEPost, oType, Me, "UebertragenerDatensatz")
         Catch ex As Exception
             Call clsBnNETErrorLog.ErrorLog(ex, "Fehler in der Selektionskriterien-New-WrapObject.")
         End Try

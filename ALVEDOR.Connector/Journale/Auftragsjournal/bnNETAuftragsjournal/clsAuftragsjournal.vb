@@ -85,11 +85,7 @@ Namespace Journale.Auftragsjournal.bnNETAuftragsjournal
             Try
                 oAuftragsjournal = oObject
                 Dim o As Type = Me.oTypeAuftragsjournal
-                If Not IsNothing(oAuftragsjournal) Then
-                    Dim oEvent As Reflection.EventInfo = Me.oTypeAuftragsjournal.GetEvent("JournalGeschlossen")
-                    Dim oDelegate As [Delegate] = [Delegate].CreateDelegate(oEvent.EventHandlerType, Me, "_JournalGeschlossen")
-                    oEvent.AddEventHandler(oAuftragsjournal, oDelegate)
-                End If
+                If Not IsNothing(oAuftragsjournal) Then clsConnectorBasis.EreignisseVerbinden(oAuftragsjournal, Me.oTypeAuftragsjournal, Me, "JournalGeschlossen")
             Catch ex As Exception
                 ALVEDOR.Basics.bnNETBasis.clsBnNETErrorLog.ErrorLog(ex, "Fehler in der Selektionskriterien-New-WrapObject.", , MessageBoxIcon.Error)
             End Try

@@ -145,11 +145,7 @@ Public Class clsBnNETGeraete
             ' Read here only to load the assembly and resolve the type early. A failure is logged
             ' and not raised, and the wrapper keeps holding oObject.
             Dim oType As Type = oTypeBnNETGeraete
-            If Not IsNothing(oBnNETGeraete) Then
-                Dim eTemp As System.Reflection.EventInfo = Me.oTypeBnNETGeraete.GetEvent("sUebernommeneGeraeteNummer")
-                Dim eh As [Delegate] = [Delegate].CreateDelegate(eTemp.EventHandlerType, Me, "_sUebernommeneGeraeteNummer")
-                eTemp.AddEventHandler(oBnNETGeraete, eh)
-            End If
+            If Not IsNothing(oBnNETGeraete) Then clsConnectorBasis.EreignisseVerbinden(oBnNETGeraete, Me.oTypeBnNETGeraete, Me, "sUebernommeneGeraeteNummer")
         Catch ex As Exception
             clsBnNETErrorLog.ErrorLog(ex, "Fehler in der Selektionskriterien-New-WrapObject.")
         End Try

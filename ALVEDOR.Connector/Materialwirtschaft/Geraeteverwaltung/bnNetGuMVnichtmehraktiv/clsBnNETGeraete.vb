@@ -162,11 +162,7 @@ Public Class clsBnNETGeraete
             ' Reading the property loads the assembly and resolves the type now, so those failures
             ' are logged here rather than on the first call.
             Dim oTypeBnNET As System.Type = Me.oTypeBnNETGeraete
-            If Not IsNothing(oBnNETGeraete) Then
-                Dim oEvent As System.Reflection.EventInfo = Me.oTypeBnNETGeraete.GetEvent("sUebernommeneGeraeteNummer")
-                Dim oEventHandler As [Delegate] = [Delegate].CreateDelegate(oEvent.EventHandlerType, Me, "_sUebernommeneGeraeteNummer")
-                oEvent.AddEventHandler(oBnNETGeraete, oEventHandler)
-            End If
+            If Not IsNothing(oBnNETGeraete) Then clsConnectorBasis.EreignisseVerbinden(oBnNETGeraete, Me.oTypeBnNETGeraete, Me, "sUebernommeneGeraeteNummer")
         Catch ex As Exception
             clsBnNETErrorLog.ErrorLog(ex, "Fehler in der Selektionskriterien-New-WrapObject.", , MessageBoxIcon.Error)
         End Try

@@ -81,12 +81,7 @@ Namespace Materialwirtschaft.Stundenerfassung.bnNetStdErfassung
                 ' Reading the property loads the assembly and resolves the type now, so a missing
                 ' DLL is logged at construction.
                 Dim oType As Type = oTypeStdVerwaltung
-                If Not IsNothing(oStdVerwaltung) Then
-                    Dim ei As EventInfo = oTypeStdVerwaltung.GetEvent("Changed")
-                    Dim d As [Delegate]
-                    d = [Delegate].CreateDelegate(ei.EventHandlerType, Me, "_Changed")
-                    ei.AddEventHandler(oStdVerwaltung, d)
-                End If
+                If Not IsNothing(oStdVerwaltung) Then clsConnectorBasis.EreignisseVerbinden(oStdVerwaltung, oTypeStdVerwaltung, Me, "Changed")
             Catch ex As Exception
                 clsBnNETErrorLog.ErrorLog(ex, "Fehler in der Selektionskriterien-New-WrapObject.", "", MessageBoxIcon.Hand)
             End Try

@@ -118,17 +118,7 @@ Public Class clsbnNetProjektverwaltung
             ' Reading the property forces the assembly load and type lookup here, so a missing DLL
             ' or type is logged at construction rather than on first use.
             Dim oTyp As Type = oTypeBnNetProjektverwaltung 'Test 
-            If Not IsNothing(oBnNetProjektverwaltung) Then
-                Dim evClose As System.Reflection.EventInfo = oTypeBnNetProjektverwaltung.GetEvent("Close")
-                Dim deClose As System.Delegate = System.Delegate.CreateDelegate(evClose.EventHandlerType, Me, "_Close")
-                evClose.AddEventHandler(oBnNetProjektverwaltung, deClose)
-                Dim evRefreshBackground As System.Reflection.EventInfo = oTypeBnNetProjektverwaltung.GetEvent("RefreshBackground")
-                Dim deRefreshBackground As System.Delegate = System.Delegate.CreateDelegate(evRefreshBackground.EventHandlerType, Me, "_RefreshBackground")
-                evRefreshBackground.AddEventHandler(oBnNetProjektverwaltung, deRefreshBackground)
-                Dim evCallPositionsverwaltung As System.Reflection.EventInfo = oTypeBnNetProjektverwaltung.GetEvent("CallPositionsverwaltung")
-                Dim deCallPositionsverwaltung As System.Delegate = System.Delegate.CreateDelegate(evCallPositionsverwaltung.EventHandlerType, Me, "_CallPositionsverwaltung")
-                evCallPositionsverwaltung.AddEventHandler(oBnNetProjektverwaltung, deCallPositionsverwaltung)
-            End If
+            If Not IsNothing(oBnNetProjektverwaltung) Then clsConnectorBasis.EreignisseVerbinden(oBnNetProjektverwaltung, oTypeBnNetProjektverwaltung, Me, "Close", "RefreshBackground", "CallPositionsverwaltung")
         Catch exp As Exception
             Call clsBnNETErrorLog.ErrorLog(exp, "Fehler in der Selektionskriterien-New-WrapObject.", "", MessageBoxIcon.Error)
         End Try

@@ -107,11 +107,7 @@ Namespace Journale.Kasse.bnNETKassenbuch.GUI
                 ' Reading the property loads and caches the assembly and the type now. Failures
                 ' are logged inside the property rather than thrown here.
                 Dim sType As Type = oTypeKassenbuch
-                If Not IsNothing(oKassenbuch) Then
-                    Dim oEventInfo As System.Reflection.EventInfo = oTypeKassenbuch.GetEvent("KassenbuchGeschlossen")
-                    Dim oDelegate As System.Delegate = System.Delegate.CreateDelegate(oEventInfo.EventHandlerType, Me, "_KassenbuchGeschlossen")
-                    oEventInfo.AddEventHandler(oKassenbuch, oDelegate)
-                End If
+                If Not IsNothing(oKassenbuch) Then clsConnectorBasis.EreignisseVerbinden(oKassenbuch, oTypeKassenbuch, Me, "KassenbuchGeschlossen")
 
             Catch ex As Exception
                 clsBnNETErrorLog.ErrorLog(ex, "Fehler in der Selektionskriterien-New-WrapObject.", "", MessageBoxIcon.Hand)
