@@ -23,7 +23,7 @@ Public Class Security
             cs.FlushFinalBlock()
             Return Convert.ToBase64String(ms.ToArray())
         Catch ex As Exception
-            Return ex.Message
+            Throw
         End Try
     End Function
     Private Shared Function Decrypt(strText As String, sDecrKey As String) As String

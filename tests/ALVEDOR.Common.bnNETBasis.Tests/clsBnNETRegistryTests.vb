@@ -17,6 +17,10 @@ Public Class clsBnNETRegistryTests
         Assert.Equal(Security.encryptString("geheim"), sRoh)
         Assert.True(clsBnNETRegistry.ValueFromRegistryLocalMachine1(sWert, clsBnNETRegistry.KEY_BASISTEST, "Kennwort", True))
         Assert.Equal("geheim", sWert)
+        ' Ein Wert, der sich nicht verschlüsseln lässt, ist ein Fehler und überschreibt nichts.
+        Assert.False(clsBnNETRegistry.ValueToRegistryLocalMachine(Nothing, clsBnNETRegistry.KEY_BASISTEST, "Kennwort", True))
+        Assert.True(clsBnNETRegistry.ValueFromRegistryLocalMachine1(sWert, clsBnNETRegistry.KEY_BASISTEST, "Kennwort", True))
+        Assert.Equal("geheim", sWert)
     End Sub
 
     <Fact>
