@@ -243,11 +243,13 @@ Friend Class clsSettingsManager
 
                     Dim s As New Xml.Serialization.XmlSerializer(GetType(clsSettings))
                     ' If the stored XML does not fit clsSettings, objSettings keeps the value the
-                    ' caller passed in and bReturn becomes False.
+                    ' caller passed in (or gets the field defaults when none was passed) and
+                    ' bReturn becomes False.
                     objSettings = CType(s.Deserialize(ms), clsSettings)
                     ms.Close()
                 Catch
                     bReturn = False
+                    If objSettings Is Nothing Then objSettings = New clsSettings
                 End Try
             Else
                 ' No stored record: an object passed in is kept as it is, otherwise a new one with

@@ -29,6 +29,25 @@ Public Class VerwaltungTests
     End Sub
 
     <Fact>
+    Public Sub Unlesbare_gespeicherte_Einstellungen_geben_die_Vorgaben()
+        clsBnNETErrorLog.SilentMode = True
+        Using oGrd As New ALVEDOR.Basics.bnNETGrdSrv.clsBnNETGrdSrv
+            oGrd.Init(clsBnNETInit.AppPath, clsBnNETInit.LoginInfo, clsBnNETInit.EigeneGrundDaten)
+            Dim sGespeichert As String = oGrd.Lesen("bnNETArchiv", ALVEDOR.Basics.bnNETGrdSrv.enumFeldtyp.t1_Memo)
+            oGrd.Schreiben("bnNETArchiv", ALVEDOR.Basics.bnNETGrdSrv.enumFeldtyp.t1_Memo, "<clsSettings><VolltextSuche>eins")
+            Try
+                Using oSrv = oUmgebung.Server()
+                    Assert.False(oSrv.loadSettings())
+                    Assert.Equal(0, oSrv.objSettings.VolltextSuche)
+                    Assert.True(oSrv.objSettings.RechtevergabeAktiv20Scharf)
+                End Using
+            Finally
+                oGrd.Schreiben("bnNETArchiv", ALVEDOR.Basics.bnNETGrdSrv.enumFeldtyp.t1_Memo, sGespeichert)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Altes_Archiv_wird_gelesen()
         clsBnNETErrorLog.SilentMode = True
         Dim sDb As String = oUmgebung.AltesArchiv()
