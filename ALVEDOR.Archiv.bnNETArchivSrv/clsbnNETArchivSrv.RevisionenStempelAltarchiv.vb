@@ -15,7 +15,8 @@ Partial Public Class clsbnNETArchivSrv
     ''' <returns>Neuen primary key in der ArchivFilesRevision Tabelle updated dann auch oArchivFilesRevision.ID</returns>
     Public Function insertArchivFilesRevision(oArchivFilesRevision As clsArchivFileRevision) As clsArchivFileRevision
         ' Opens its own connection to Path2ArchiveDB, reads the highest DateiLfdNr, then inserts
-        ' the new row on that same connection. The passed object is filled in and returned in
+        ' the new row on that same connection in one transaction, so that a concurrent call waits
+        ' and reads the new maximum. The passed object is filled in and returned in
         ' every case; a failure is only logged, so an unchanged ID is the caller's only sign that
         ' the insert did not happen.
         Dim bSuccessDB As Boolean = True
@@ -41,6 +42,7 @@ Partial Public Class clsbnNETArchivSrv
                     ' --- öffnet die DB und ein RecordSet
                     oConnDB.OpenDatabase(Path2ArchiveDB, nTErr, bDefaultDB, strConnectionstring, strErrMsg)
                     oConnRS.Database = oConnDB
+                    oConnDB.Begintrans()
 
                     ' The next running number is MAX(DateiLfdNr) + 1, for example 41 gives 42. An
                     ' empty table gives a NULL maximum, and that case starts the count at 1.
@@ -109,6 +111,7 @@ Partial Public Class clsbnNETArchivSrv
                         ' whatever ID it had before.
                         oArchivFilesRevision.ID = CInt(oConnRS.Field("ID"))
                     End If
+                    oConnDB.CommitTrans()
 
                 Catch ex As Exception
                     bSuccessDB = False
@@ -117,7 +120,8 @@ Partial Public Class clsbnNETArchivSrv
                         oArchivFilesRevision.ZipName = strOldZipName
                     End If
 
-                    ' Closes the database before the Using blocks dispose the objects.
+                    ' Closes the database, which discards an open transaction, before the Using
+                    ' blocks dispose the objects.
                     If oConnDB.SQLOpend Then
                         oConnDB.CloseDatabase()
                     End If

@@ -62,6 +62,26 @@ Public Class ArchivierenTests
     End Sub
 
     <Fact>
+    Public Sub Gleichzeitig_angelegte_Revisionen_bekommen_verschiedene_Laufnummern()
+        clsBnNETErrorLog.SilentMode = True
+        Using oSrv1 = oUmgebung.Server(), oSrv2 = oUmgebung.Server()
+            Dim c = oSrv1.getArchivFilesRevisionFull(Archivieren(oSrv1, "Plan.txt", "Plan eins", New clsNeuanlageInfos With {.Betreff = "Plan"}))
+            ' Zwei Server (zwei Aufrufer) legen zugleich je 20 Revisionen derselben Datei an.
+            Dim Anlegen = Function(oSrv As clsbnNETArchivSrv) Threading.Tasks.Task.Run(
+                Sub()
+                    clsBnNETErrorLog.SilentMode = True
+                    For i As Integer = 1 To 20
+                        oSrv.insertArchivFilesRevision(New clsArchivFileRevision With {.fkArchivFiles = c.objArchivFile.ID, .fkArchive = c.objArchiv.ID, .Revision = i, .Dateiname = "Plan.txt", .ErstelltAm = Now})
+                    Next
+                End Sub)
+            Threading.Tasks.Task.WaitAll(Anlegen(oSrv1), Anlegen(oSrv2))
+            Dim revisionen = oSrv1.getArchivFilesRevision(c.objArchivFile.ID)
+            Assert.Equal(41, revisionen.Count)
+            Assert.Equal(41, revisionen.Select(Function(r) r.ZipName).Distinct().Count())
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Klonen_uebernimmt_Dateien_und_Bezuege_der_Quelle_und_des_Aufrufers()
         clsBnNETErrorLog.SilentMode = True
         Using oSrv = oUmgebung.Server()
