@@ -260,16 +260,16 @@ Public Class bnNETFilterManager
                             oFeld_.sSQLWhereClause = clsDBManager.Instance.erzeugeWhereClauseFuerStrukturierteDaten(oFeld_.oDBParameter, oFeld_.oWerte, True)
 
                         Case Basics.Controls.bnNETControls.FilterAttribute.FilterDialogType.Datum
-                            ' The date cases read the time span from oCurrentFilterForm. They
-                            ' depend on a ucFilterFuerDatum dialog having been created before this
-                            ' call.
-                            oFeld_.sSQLWhereClause = clsDBManager.Instance.erzeugeWhereClauseFuerDatum(oFeld_.oDBParameter, oFeld_.oWerte, DirectCast(oCurrentFilterForm.bnFilterControl, ucFilterFuerDatum).TimeSpan)
+                            ' No date dialog is open for a fixed field, so the date cases build the
+                            ' time spans from the field's own values ("start|end" or one day, as
+                            ' the dialog reads them back); "ohne Datum" is no span.
+                            oFeld_.sSQLWhereClause = clsDBManager.Instance.erzeugeWhereClauseFuerDatum(oFeld_.oDBParameter, oFeld_.oWerte, oFeld_.oWerte.Where(Function(w) w <> "ohne Datum").Select(Function(w) New clsTimeSpan(w)).ToList())
 
                         Case Basics.Controls.bnNETControls.FilterAttribute.FilterDialogType.Zahlen
                             oFeld_.sSQLWhereClause = clsDBManager.Instance.erzeugeWhereClauseFuerZahlen(oFeld_.oDBParameter, oFeld_.oWerte)
 
                         Case Basics.Controls.bnNETControls.FilterAttribute.FilterDialogType.DatumMitJoin
-                            oFeld_.sSQLWhereClause = clsDBManager.Instance.erzeugeWhereClauseFuerDatumMitJoin(oFeld_.oDBParameter, oFeld_.oWerte, DirectCast(oCurrentFilterForm.bnFilterControl, ucFilterFuerDatum).TimeSpan)
+                            oFeld_.sSQLWhereClause = clsDBManager.Instance.erzeugeWhereClauseFuerDatumMitJoin(oFeld_.oDBParameter, oFeld_.oWerte, oFeld_.oWerte.Where(Function(w) w <> "ohne Datum").Select(Function(w) New clsTimeSpan(w)).ToList())
 
                         Case Basics.Controls.bnNETControls.FilterAttribute.FilterDialogType.UserDefinedFilterDialog
                             RaiseEvent bnGiveMeSQLWhereClause(oFeld_.sID, oFeld_.sSQLWhereClause, oFeld_.sFilterElementText)

@@ -147,4 +147,16 @@ Public Class FilterdialogeTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub Fester_Datumsfilter_gilt_seinem_Zeitraum_auch_nach_anderem_Dialog()
+        Using f As New clsFenster
+            ' Vorher offen war nur der Dialog einer Werteliste, kein Datumsdialog.
+            f.FilterOeffnen("Ort").CancelButton.PerformClick()
+            Application.DoEvents()
+            f.oManager.InitFixedFilters(New Dictionary(Of String, String) From {{"Angelegt", "01.03.2024|31.05.2024"}}, "")
+            Assert.Equal("((Angelegt>=#03/01/2024# AND Angelegt < #06/01/2024#))", f.oManager.sSQLWhere)
+            Assert.Equal(3, Testdaten.AnzahlAdressen(f.oManager.sSQLWhere))
+        End Using
+    End Sub
+
 End Class
