@@ -651,7 +651,8 @@ Namespace bnNETFilter
             If dt1.Columns(1).DataType Is GetType(Int16) Then
                 ' Join compares the boxed values with Equals, so the types must match exactly: a
                 ' boxed Int16 5 does not equal a boxed Int32 5. That is why each branch picks the
-                ' lookup column whose type matches column 1 of dt1 (id16, id32 or float). Join is
+                ' lookup column whose type matches column 1 of dt1 (id16, id32 or float), or converts
+                ' both sides to Long (Int64, Boolean). Join is
                 ' an inner join, so a row of dt1 whose code has no lookup text is dropped from the
                 ' result.
                 Dim query = From T1 In dt1 Join T2 In dtA On T1.Item(1) Equals T2.Item(0) Where T2.Item(5) = LookUpId Select Display = CType(T1.Item(0), Object), text = T2.Item(3).ToString, ID = CType(T1.Item(1), Object)
@@ -675,7 +676,9 @@ Namespace bnNETFilter
                 '// LINQ to DataSet
                 _joined = CustomLINQtoDataSetMethods.CopyToDataTable(query)
             ElseIf dt1.Columns(1).DataType Is GetType(Boolean) Then
-                Dim query = From T1 In dt1 Join T2 In dtA On T1.Item(1) Equals T2.Item(2) Where T2.Item(5) = LookUpId Select Display = CType(T1.Item(0), Object), text = T2.Item(3).ToString, ID = CType(T1.Item(1), Object)
+                ' A boxed Boolean equals no code column, so it is compared as a number like Int64:
+                ' True is -1, False is 0 (ja_nein: Ja, Nein).
+                Dim query = From T1 In dt1 Join T2 In dtA On CLng(T1.Item(1)) Equals CLng(T2.Item(1)) Where T2.Item(5) = LookUpId Select Display = CType(T1.Item(0), Object), text = T2.Item(3).ToString, ID = CType(T1.Item(1), Object)
                 '// LINQ to DataSet
                 _joined = CustomLINQtoDataSetMethods.CopyToDataTable(query)
             End If

@@ -94,6 +94,20 @@ Public Class FilterdialogeTests
     End Sub
 
     <Fact>
+    Public Sub Nachschlagewerte_einer_Ja_Nein_Spalte_vom_Typ_Boolean_finden_ihren_Text()
+        Dim sDaten As String = Testdaten.Pfad
+        Dim dt As New DataTable
+        dt.Columns.Add("bitfeld", GetType(Boolean))
+        dt.Columns.Add("genericfieldname", GetType(Boolean))
+        dt.Rows.Add(False, False)
+        dt.Rows.Add(False, True)
+        Dim oJoined As DataTable = DirectCast(GetType(clsLookUp).GetMethod("getJoinedTable", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static) _
+            .Invoke(Nothing, New Object() {dt, "Aktiv", CInt(clsLookUp.LookUpIDs.ja_nein)}), DataTable)
+        Assert.Equal({"Nein", "Ja"}, oJoined.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("text"))))
+        Assert.Equal({False, True}, oJoined.Rows.Cast(Of DataRow)().Select(Function(r) CBool(r("Aktiv"))))
+    End Sub
+
+    <Fact>
     Public Sub Datumsbaum_Jahr_abwaehlen_ergibt_Zeitraum_und_ohne_Datum()
         Using f As New clsFenster
             Dim oDialog As Form = f.FilterOeffnen("Angelegt")
